@@ -1,0 +1,6 @@
+''' <summary>
+''' Only designer settings apply: a borderless, topmost picture centred on screen.
+''' </summary>
+Public Class Loading
+
+End Class

@@ -1,0 +1,60 @@
+Partial Class frmMainMDI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RuleFormsIntimation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsLetterOfAuthority As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsLuxuryTax As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsMiscellaneous As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsNotice As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsOrder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsRegistration As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsReturns As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsReturnComposition As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsStayOrder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsTaxClearance As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RuleFormsTDS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MiscFormsAllDefault As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MiscFormsApplications As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MiscFormsCSTForms As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MiscFormsLuxuryTax As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MiscFormsOtherMISCForm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MiscFormsPTForms As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UtilitiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WindowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolBar As System.Windows.Forms.ToolStrip
+    Public WithEvents toolshedule As System.Windows.Forms.ToolStripDropDownButton
+    Public WithEvents toolacts As System.Windows.Forms.ToolStripDropDownButton
+    Public WithEvents toolrules As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents toolNotification As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents toolCircular As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents toolRulesForms As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolNotiForms As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolMiscForms As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolLists As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolDDQs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolAlphaindex As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents UtilitiesUserInformation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UtilitiesEntireView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UtilitiesViewExplorer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Help As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutUs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents statusText As System.Windows.Forms.Label
+
+End Class
