@@ -1,6 +1,5 @@
 Imports ADODB
 Imports System.Text
-Imports System.String
 Module DDQs
     ''' <summary>
     ''' This holds the last SQL text built in this module and is shared by every routine.

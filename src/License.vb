@@ -30,7 +30,7 @@ Public Class License
     Dim remain_day As String
     Private Sub License_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '--Check Localdb
-        con.ConnectionString = My.Settings.Conn
+        con.ConnectionString = My.Settings.con
         txtClientName.Focus()
         MachineCode()
         CheckValidKey2()
@@ -449,7 +449,7 @@ Public Class License
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         KeyGenerate()
         '--Check Localdb
-        con.ConnectionString = My.Settings.Conn
+        con.ConnectionString = My.Settings.con
         'License Validation
 
         If con.State = ConnectionState.Open Then
