@@ -1,0 +1,71 @@
+Imports System.Runtime.CompilerServices
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>What the tests share: a fresh database, the program's own windows, and answers to its dialogs.</summary>
+Friend Module TestSupport
+
+    Public ReadOnly Property Folder As String
+        Get
+            Return Application.StartupPath
+        End Get
+    End Property
+
+    ''' <summary>Removes the database, so the next connection builds it anew from mVAt.sql.</summary>
+    Public Sub FreshDatabase()
+        File.Delete(Path.Combine(Folder, "mVAt.mdb"))
+    End Sub
+
+    ''' <summary>Runs SQL on the program's database, through the Jet stand-in the program uses.</summary>
+    Public Function Query(ByVal sql As String) As DataTable
+        Using cn As Mono.Data.Sqlite.SqliteConnection = OleDb.JetSqlite.Open(My.MySettings.Default.con), cmd = OleDb.JetSqlite.Command(sql, cn, Nothing), r = cmd.ExecuteReader()
+            Return OleDb.JetSqlite.Load(r, New DataTable())
+        End Using
+    End Function
+
+    Public Sub Execute(ByVal sql As String)
+        Using cn As Mono.Data.Sqlite.SqliteConnection = OleDb.JetSqlite.Open(My.MySettings.Default.con), cmd = OleDb.JetSqlite.Command(sql, cn, Nothing)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>The main window, opened as the start opens it once the licence check has passed.</summary>
+    Public Function OpenMain() As frmMainMDI
+        Dim main As frmMainMDI = My.MyProject.Forms.frmMainMDI
+        main.Show()
+        Pump()
+        Return main
+    End Function
+
+    Public Sub Pump()
+        For i As Integer = 1 To 5
+            Application.DoEvents()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next message boxes with the given result while the action runs, and returns their
+    ''' texts. A message box is modal, so a timer on the same thread closes it.
+    ''' </summary>
+    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim t As New Timer() With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
+                                       texts.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                       f.DialogResult = answer
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return texts
+    End Function
+
+End Module
