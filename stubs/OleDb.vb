@@ -116,7 +116,9 @@ Namespace Global.System.Data.OleDb
                     Try
                         values(c) = reader.GetValue(c)
                     Catch ex As FormatException
-                        values(c) = DBNull.Value
+                        ' A date Jet took as text in the machine's own format.
+                        Dim text As String = reader.GetString(c)
+                        values(c) = If(IsDate(text), CObj(CDate(text)), DBNull.Value)
                     End Try
                 Next
                 table.Rows.Add(values)

@@ -44,8 +44,8 @@ Friend Module TestSupport
     End Sub
 
     ''' <summary>
-    ''' Answers the next message boxes with the given result while the action runs, and returns their
-    ''' texts. A message box is modal, so a timer on the same thread closes it.
+    ''' Answers the message boxes and closes the other dialogs that open while the action runs, and
+    ''' returns their texts. They are modal, so a timer on the same thread closes them.
     ''' </summary>
     Public Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
         Dim texts As New List(Of String)
@@ -53,8 +53,11 @@ Friend Module TestSupport
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                    If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
-                                       texts.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                       texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                                        f.DialogResult = answer
+                                   ElseIf f.Modal Then
+                                       texts.Add(f.GetType().Name)
+                                       f.DialogResult = DialogResult.Cancel
                                    End If
                                Next
                            End Sub
