@@ -212,7 +212,7 @@ Partial Public Class frmMainMDI
                     cmd.Dispose()
                     con.Close()
                 End If
-
+                End
             End If
         Catch ex As Exception
             ' A failure before ExecuteNonQuery leaves the stored count unchanged.
