@@ -98,8 +98,10 @@ Namespace Global.System.Data.OleDb
                 names(c) = reader.GetName(c)
             Next
             Dim schema As DataTable = Nothing
+            Dim original() As String = CType(names.Clone(), String())
             For c As Integer = 0 To names.Length - 1
-                If Array.FindAll(names, Function(n) String.Equals(n, names(c), StringComparison.OrdinalIgnoreCase)).Length > 1 Then
+                Dim name As String = names(c)
+                If Array.FindAll(original, Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase)).Length > 1 Then
                     If schema Is Nothing Then schema = reader.GetSchemaTable()
                     names(c) = schema.Rows(c)("BaseTableName").ToString() & "." & names(c)
                 End If

@@ -76,6 +76,7 @@ Public Class MainWindowTests
             Answering(DialogResult.Yes, Sub() main.ExitToolStrip.PerformClick())
             Return
         End If
+        FreshDatabase()
         Execute("insert into User_Details (Login_User) values (3)")
         Try
             Dim psi As New ProcessStartInfo("mono", "xunit.console.exe ViewerVAT.Tests.dll -noappdomain -method " & GetType(MainWindowTests).FullName & ".ExitLowersLoginUserAndEndsTheProgram") With {
