@@ -353,11 +353,16 @@ CREATE TABLE Registration (
   LicenseYES     TEXT DEFAULT 'YES'
 );
 
+-- End_Date is TEXT, not DATETIME: frmRegistration.vb writes it into the SQL as
+-- the culture's date text (e.g. '01/15/2028'), which a DATETIME column reads back
+-- as NULL under Mono.Data.Sqlite, so frmRenewal.vb's CDate(End_Date.ToString())
+-- would fail. As TEXT it reads back as written; frmRenewal's later update (a
+-- Date parameter) stores 'yyyy-MM-dd', which CDate also reads.
 CREATE TABLE User_Details (
   User_Name     TEXT DEFAULT '',
   User_Password TEXT DEFAULT '',
   Lock_Status   TEXT DEFAULT '',
-  End_Date      DATETIME,
+  End_Date      TEXT,
   clientMsg     TEXT DEFAULT '',
   Login_User    INTEGER DEFAULT 0
 );
