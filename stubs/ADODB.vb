@@ -63,7 +63,7 @@ Namespace Global.ADODB
         Friend Function Query(ByVal sql As String) As DataTable
             If sqlite Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
             Using cmd As SqliteCommand = JetSqlite.Command(sql, sqlite, Nothing), r As SqliteDataReader = cmd.ExecuteReader()
-                Return JetSqlite.Load(r, New DataTable())
+                Return JetSqlite.Load(r, New DataTable(), cmd.CommandText)
             End Using
         End Function
     End Class

@@ -69,7 +69,8 @@ Namespace Global.System.Data.OleDb
                     i += 1
                 End If
             Loop
-            Return Regex.Replace(sb.ToString(), "\bdelete\s+\*\s+from\b", "delete from", RegexOptions.IgnoreCase)
+            ' Table.References: a column name Jet takes after the dot, a keyword to SQLite.
+            Return Regex.Replace(Regex.Replace(sb.ToString(), "\bdelete\s+\*\s+from\b", "delete from", RegexOptions.IgnoreCase), "\.References\b", ".""References""", RegexOptions.IgnoreCase)
         End Function
 
         ''' <summary>Dates are stored as text: a day alone, or with its time when it has one.</summary>
@@ -91,17 +92,18 @@ Namespace Global.System.Data.OleDb
             Return cmd
         End Function
 
-        ''' <summary>Reads every row into a table; a column name that repeats takes Jet's Table.Column form.</summary>
-        Public Function Load(ByVal reader As SqliteDataReader, ByVal table As DataTable) As DataTable
+        ''' <summary>Reads every row into a table; a column name that repeats takes Jet's Table.Column form, unless the SQL names it with "as".</summary>
+        Public Function Load(ByVal reader As SqliteDataReader, ByVal table As DataTable, Optional ByVal sql As String = "") As DataTable
             Dim names(reader.FieldCount - 1) As String
             For c As Integer = 0 To reader.FieldCount - 1
                 names(c) = reader.GetName(c)
             Next
             Dim schema As DataTable = Nothing
             Dim original() As String = CType(names.Clone(), String())
+            Dim named As List(Of Boolean) = Aliased(sql)
             For c As Integer = 0 To names.Length - 1
                 Dim name As String = names(c)
-                If Array.FindAll(original, Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase)).Length > 1 Then
+                If Array.FindAll(original, Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase)).Length > 1 AndAlso Not (c < named.Count AndAlso named(c)) Then
                     If schema Is Nothing Then schema = reader.GetSchemaTable()
                     names(c) = schema.Rows(c)("BaseTableName").ToString() & "." & names(c)
                 End If
@@ -126,6 +128,26 @@ Namespace Global.System.Data.OleDb
                 table.Rows.Add(values)
             Loop
             Return table
+        End Function
+
+        ''' <summary>For each item of the select list, whether it ends in "as name"; empty for a list with *.</summary>
+        Private Function Aliased(ByVal sql As String) As List(Of Boolean)
+            Dim items As New List(Of String), depth As Integer, start As Integer
+            Dim m As Match = Regex.Match(sql, "^\s*select\s+(distinct\s+)?", RegexOptions.IgnoreCase)
+            If Not m.Success Then Return New List(Of Boolean)
+            start = m.Length
+            For i As Integer = start To sql.Length - 1
+                If sql(i) = "("c Then depth += 1
+                If sql(i) = ")"c Then depth -= 1
+                Dim atFrom As Boolean = depth = 0 AndAlso Regex.IsMatch(sql.Substring(i), "^\sfrom\b", RegexOptions.IgnoreCase)
+                If depth = 0 AndAlso (sql(i) = ","c OrElse atFrom) Then
+                    items.Add(sql.Substring(start, i - start).Trim())
+                    start = i + 1
+                    If atFrom Then Exit For
+                End If
+            Next
+            If items.Exists(Function(t) t.EndsWith("*")) Then Return New List(Of Boolean)
+            Return items.ConvertAll(Function(t) Regex.IsMatch(t, "\sas\s+\S+$", RegexOptions.IgnoreCase))
         End Function
     End Module
 
@@ -255,7 +277,7 @@ Namespace Global.System.Data.OleDb
 
         Public Function ExecuteReader() As OleDbDataReader
             Using cmd As SqliteCommand = Prepare(), r As SqliteDataReader = cmd.ExecuteReader()
-                Return New OleDbDataReader(JetSqlite.Load(r, New DataTable()))
+                Return New OleDbDataReader(JetSqlite.Load(r, New DataTable(), cmd.CommandText))
             End Using
         End Function
     End Class
@@ -318,7 +340,7 @@ Namespace Global.System.Data.OleDb
                 Dim table As DataTable = If(dataSet.Tables.Contains(srcTable), dataSet.Tables(srcTable), dataSet.Tables.Add(srcTable))
                 Dim before As Integer = table.Rows.Count
                 Using cmd As SqliteCommand = JetSqlite.Command(SelectCommand.CommandText, cn.Engine, SelectCommand.Parameters), r As SqliteDataReader = cmd.ExecuteReader()
-                    JetSqlite.Load(r, table)
+                    JetSqlite.Load(r, table, cmd.CommandText)
                 End Using
                 Return table.Rows.Count - before
             Finally
