@@ -15,7 +15,7 @@
 -- ---------------------------------------------------------------- Schedule
 CREATE TABLE Schedule (
   ID                INTEGER PRIMARY KEY,
-  ScheduleType      TEXT DEFAULT '',      -- 'A'..'E'
+  ScheduleType      TEXT DEFAULT '' COLLATE NOCASE, -- 'A'..'E'; Jet compares text ignoring case
   ScheduleID        TEXT DEFAULT '',      -- entry number shown, e.g. 'A-1'
   Heading           TEXT DEFAULT '',
   Description       TEXT DEFAULT '',
@@ -48,7 +48,11 @@ INSERT INTO Schedule (ID,ScheduleType,ScheduleID,Heading,Description,Conditions,
  (10,'D','D-1','Liquor','<p>Country liquor and foreign liquor.</p>','','','20','20','2005-04-01',NULL,1,'','',0,0,8,0,'tax liquor'),
  (11,'D','D-2','Aviation fuel','<p>Aviation turbine fuel.</p>','','','25','25','2005-04-01',NULL,1,'','',0,0,9,0,'tax aviation fuel'),
  (12,'E','E-1','Goods not covered by other schedules','<p>All goods not covered by Schedules A to D.</p>','','','12.5','12.5','2005-04-01',NULL,1,'','',0,0,10,0,'tax residual goods'),
- (13,'E','E-2','Goods sold in sealed packs','<p>Other goods sold in sealed packs.</p>','','','12.5','12.5','2006-04-01',NULL,1,'','',0,0,11,0,'tax packed goods');
+ (13,'E','E-2','Goods sold in sealed packs','<p>Other goods sold in sealed packs.</p>','','','12.5','12.5','2006-04-01',NULL,1,'','',0,0,11,0,'tax packed goods'),
+ (14,'B','B-2','Precious and semi-precious stones','<p>Precious and semi-precious stones, cut or uncut.</p>','','','1.1','1.1','2006-04-01',NULL,1,'Entry as amended from 1-4-2006.','',0,7,5,1,''),
+ (15,'C','C-2','Tractors and trailers','<p>Tractors, trailers and their parts.</p>','','','5','5','2006-04-01',NULL,1,'Entry as amended from 1-4-2006.','',0,9,7,1,''),
+ (16,'D','D-2','Aviation turbine fuel','<p>Aviation turbine fuel sold to airlines.</p>','','','30','30','2006-04-01',NULL,1,'Entry as amended from 1-4-2006.','',0,11,9,1,''),
+ (17,'E','E-2','Goods sold in sealed containers','<p>Other goods sold in sealed packs or containers.</p>','','','12.5','12.5','2007-04-01',NULL,1,'Entry as amended from 1-4-2007.','',0,13,11,1,'');
 
 -- ---------------------------------------------------------------- Acts
 CREATE TABLE Acts (
@@ -235,6 +239,7 @@ CREATE TABLE DDQ (
   Popup          TEXT DEFAULT '',
   ParentID       INTEGER DEFAULT 0,
   PID            INTEGER DEFAULT 0,
+  Individual     BOOLEAN DEFAULT 0,
   GID            INTEGER DEFAULT 0,
   Keywords       TEXT DEFAULT ''
 );
