@@ -239,7 +239,6 @@ CREATE TABLE DDQ (
   Popup          TEXT DEFAULT '',
   ParentID       INTEGER DEFAULT 0,
   PID            INTEGER DEFAULT 0,
-  Individual     BOOLEAN DEFAULT 0,
   GID            INTEGER DEFAULT 0,
   Keywords       TEXT DEFAULT ''
 );
