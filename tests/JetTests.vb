@@ -43,7 +43,7 @@ Public Class JetTests
         again.DisplayRecord()
         Assert.Equal("Test Trader", again.username.Text)
         Assert.Equal("2", again.No_of_Licenses.Text)
-        Assert.Equal(DateAdd("M", 13, Today), Query("select End_Date from User_Details").Rows(0)("End_Date"))
+        Assert.Equal(DateAdd("M", 13, Today), CDate(Query("select End_Date from User_Details").Rows(0)("End_Date")))
         reg.Dispose()
         again.Dispose()
     End Sub
