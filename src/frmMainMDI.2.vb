@@ -236,8 +236,8 @@ Partial Public Class frmMainMDI
         frmhtml.MdiParent = Me
         frmhtml.WindowState = FormWindowState.Maximized
         frmhtml.FileName = "Rules"
-        frmhtml.frmhtml_Load(sender, e)
         Rules.RulesAlphabetical = False
+        frmhtml.frmhtml_Load(sender, e)
         frmhtml.Show()
 
     End Sub
@@ -246,8 +246,8 @@ Partial Public Class frmMainMDI
         frmhtml.MdiParent = Me
         frmhtml.WindowState = FormWindowState.Maximized
         frmhtml.FileName = "Rules"
-        frmhtml.frmhtml_Load(sender, e)
         Rules.RulesAlphabetical = True
+        frmhtml.frmhtml_Load(sender, e)
 
         frmhtml.Show()
 

@@ -41,7 +41,7 @@ Namespace Global.System.Data.OleDb
             Return cn
         End Function
 
-        ''' <summary>Rewrites what SQLite reads otherwise: text joined with +, #date# literals, delete *.</summary>
+        ''' <summary>Rewrites what SQLite reads otherwise: text joined with +, #date# literals, delete *, .References.</summary>
         Public Function Translate(ByVal sql As String) As String
             Dim sb As New StringBuilder()
             Dim i As Integer = 0
@@ -69,7 +69,7 @@ Namespace Global.System.Data.OleDb
                     i += 1
                 End If
             Loop
-            Return Regex.Replace(sb.ToString(), "\bdelete\s+\*\s+from\b", "delete from", RegexOptions.IgnoreCase)
+            Return Regex.Replace(Regex.Replace(sb.ToString(), "\bdelete\s+\*\s+from\b", "delete from", RegexOptions.IgnoreCase), "\.References\b", ".""References""", RegexOptions.IgnoreCase)
         End Function
 
         ''' <summary>Dates are stored as text: a day alone, or with its time when it has one.</summary>
@@ -91,7 +91,7 @@ Namespace Global.System.Data.OleDb
             Return cmd
         End Function
 
-        ''' <summary>Reads every row into a table; a column name that repeats takes Jet's Table.Column form.</summary>
+        ''' <summary>Reads every row into a table; a column name that repeats takes Jet's Table.Column form (Table_1.Column for a table's second copy).</summary>
         Public Function Load(ByVal reader As SqliteDataReader, ByVal table As DataTable) As DataTable
             Dim names(reader.FieldCount - 1) As String
             For c As Integer = 0 To reader.FieldCount - 1
@@ -104,6 +104,8 @@ Namespace Global.System.Data.OleDb
                 If Array.FindAll(original, Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase)).Length > 1 Then
                     If schema Is Nothing Then schema = reader.GetSchemaTable()
                     names(c) = schema.Rows(c)("BaseTableName").ToString() & "." & names(c)
+                    ' A table's second copy in a query takes Access's own alias form, Table_1.
+                    If Array.IndexOf(names, names(c)) < c Then names(c) = schema.Rows(c)("BaseTableName").ToString() & "_1." & name
                 End If
             Next
             If table.Columns.Count = 0 Then
