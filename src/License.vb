@@ -239,7 +239,7 @@ Public Class License
 
         Try
             If Cn.State = ConnectionState.Open Then Cn.Close()
-            Cn.ConnectionString = "Data Source=203.0.113.10;Initial Catalog=steasylicense;User ID=renbevan;Password =YOUR_PASSWORD"
+            Cn.ConnectionString = "Data Source=" & My.Settings.LicenseServer & ";Initial Catalog=steasylicense;User ID=renbevan;Password =YOUR_PASSWORD"
             Cn.Open()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
