@@ -1,4 +1,4 @@
-' PLACEHOLDER: to be written.
+''' <summary>The splash window: the product's logo and name. frmRegistration hides it on save.</summary>
 Public Class frmSplash
-    Inherits System.Windows.Forms.Form
+
 End Class

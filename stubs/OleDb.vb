@@ -116,7 +116,8 @@ Namespace Global.System.Data.OleDb
                     Try
                         values(c) = reader.GetValue(c)
                     Catch ex As FormatException
-                        values(c) = DBNull.Value
+                        ' A date Jet reads from text in the current culture (as '01/15/2028'), which SQLite can't parse.
+                        values(c) = If(IsDate(reader.GetString(c)), CDate(reader.GetString(c)), DBNull.Value)
                     End Try
                 Next
                 table.Rows.Add(values)

@@ -53,7 +53,7 @@ Friend Module TestSupport
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                    If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
-                                       texts.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                       texts.Add(String.Join(" ", {f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)}.Concat(f.Controls.Cast(Of Control)().Select(Function(c) c.Text))))
                                        f.DialogResult = answer
                                    End If
                                Next
