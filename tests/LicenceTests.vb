@@ -135,4 +135,35 @@ Public Class LicenceTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SoftwareDetailsShowsTheRegisteredName()
+        FreshDatabase()
+        Register("2")
+        Dim main As frmMainMDI = OpenMain()
+        Dim details As Form2 = My.MyProject.Forms.Form2
+        Try
+            Assert.True(Shows(details, Sub() main.SoftwareDetailsToolStripMenuItem.PerformClick()))
+            Assert.Equal("Test Firm", details.lblLicenseName.Text)
+        Finally
+            main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportLicenseRestoresNothingFromABackupWithoutActivation()
+        FreshDatabase()
+        Query("select * from Registration")
+        Dim backup As String = Path.Combine(Folder, "Backup")
+        Directory.CreateDirectory(backup)
+        File.Copy(Path.Combine(Folder, "mVAt.mdb"), Path.Combine(backup, "mVAt.mdb"), True)
+        Register("2")
+        Using f As New frmBackup()
+            f.Show()
+            Dim texts = Answering(DialogResult.OK, Sub() f.btnRestore.PerformClick())
+            Assert.Equal("The backup holds no activated license. OK", texts.Single())
+        End Using
+        Assert.Equal("Test Firm", Query("select License_Name from Registration").Rows(0)(0))
+        Directory.Delete(backup, True)
+    End Sub
+
 End Class
