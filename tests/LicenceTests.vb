@@ -14,6 +14,7 @@ Public Class LicenceTests
         t.Start()
         Try
             Dim said = Answering(DialogResult.OK, action)
+            seen = seen OrElse said.Contains(f.GetType().Name)
             If texts IsNot Nothing Then texts.AddRange(said)
         Finally
             t.Stop()
@@ -129,7 +130,7 @@ Public Class LicenceTests
             lic.txtClientName.Text = "TEST FIRM" : lic.txtNode.Text = "1" : lic.txtProductNo.Text = "P100"
             lic.Text1.Text = "AAAA" : lic.Text2.Text = "BBBB" : lic.Text3.Text = "CCCC" : lic.Text4.Text = "DDDD"
             texts = Answering(DialogResult.OK, Sub() lic.Button1.PerformClick())
-            Assert.Equal("Invalid License Key OK", texts.Last())
+            Assert.Equal("Invalid License Key", texts.Last())
         Finally
             lic.Hide()
         End Try
@@ -160,7 +161,7 @@ Public Class LicenceTests
         Using f As New frmBackup()
             f.Show()
             Dim texts = Answering(DialogResult.OK, Sub() f.btnRestore.PerformClick())
-            Assert.Equal("The backup holds no activated license. OK", texts.Single())
+            Assert.Equal("The backup holds no activated license.", texts.Single())
         End Using
         Assert.Equal("Test Firm", Query("select License_Name from Registration").Rows(0)(0))
         Directory.Delete(backup, True)
