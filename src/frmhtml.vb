@@ -330,7 +330,7 @@ a:
                 ' This test must stay ahead of the "Circulars.html" test, because
                 ' "InternalCirculars.html" contains that text.
                 strSQL = "SELECT id,CircularNO,CDate,Subject From InternalCircular m WHERE (((m.ID) In (select id from InternalCircular a  where gid = (select max(gid) from InternalCircular b where a.pid=b.pid) and a.pid=m.pid and  gid<>0) Or (m.ID) In (select max(id ) from InternalCircular sub  where sub.pid=m.pid having sum(gid)=0 ))) order by val(pid),gid,id"
-                FileName = "InternalCirculars"
+                FileName = "InternalCirc"
                 FillCirculars(strSQL)
             ElseIf InStr(1, UCase(u), UCase("Circulars.html")) <> 0 Then
                 ' Descending on pid, gid and id, unlike the other sections.

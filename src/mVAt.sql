@@ -278,7 +278,9 @@ INSERT INTO vForm (ID,FormType,Subject,FormName,Heading,ActualForm,LinkedRule,Li
  (8,'P','PT forms','PT Form I','Profession tax return','PTFormI.doc','','Profession Tax Act','<p>Return of profession tax.</p>','','','',0,12,0,'tax profession form'),
  (9,'P','applications','Form R1','Application for refund','FormR1.doc','Rule 6','Section 7','<p>Application for refund of excess tax.</p>','','','',0,13,0,'tax refund application form'),
  (10,'N','Notification','Form N-1','Certificate under Notification 1','FormN1.doc','','Section 41','<p>Certificate required for the exemption in Notification 1.</p>','Notification 1','','',0,20,0,'tax notification certificate form'),
- (11,'N','Notification','Form N-4','Entitlement certificate under Notification 4','FormN4.doc','','Section 8','<p>Certificate of entitlement for deferment.</p>','Notification 4','','',0,21,0,'tax notification deferment form');
+ (11,'N','Notification','Form N-4','Entitlement certificate under Notification 4','FormN4.doc','','Section 8','<p>Certificate of entitlement for deferment.</p>','Notification 4','','',0,21,0,'tax notification deferment form'),
+ (12,'N','Notification','Form N-1','Certificate under Notification 1 (revised)','FormN1R.doc','','Section 41','<p>Revised certificate for the exemption in Notification 1.</p>','Notification 1','Revised form.','Revised form',10,20,1,'tax notification certificate form revised'),
+ (13,'P','CST Forms','Form C','Declaration for inter-State purchase (revised)','FormCR.doc','','Central Sales Tax Act','<p>Revised declaration given by the purchasing dealer.</p>','','Revised form.','Revised form',6,10,1,'tax cst declaration form revised');
 
 -- ---------------------------------------------------------------- List (printable lists)
 CREATE TABLE List (
