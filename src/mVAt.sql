@@ -280,7 +280,23 @@ INSERT INTO vForm (ID,FormType,Subject,FormName,Heading,ActualForm,LinkedRule,Li
  (10,'N','Notification','Form N-1','Certificate under Notification 1','FormN1.doc','','Section 41','<p>Certificate required for the exemption in Notification 1.</p>','Notification 1','','',0,20,0,'tax notification certificate form'),
  (11,'N','Notification','Form N-4','Entitlement certificate under Notification 4','FormN4.doc','','Section 8','<p>Certificate of entitlement for deferment.</p>','Notification 4','','',0,21,0,'tax notification deferment form'),
  (12,'N','Notification','Form N-1','Certificate under Notification 1 (revised)','FormN1R.doc','','Section 41','<p>Revised certificate for the exemption in Notification 1.</p>','Notification 1','Revised form.','Revised form',10,20,1,'tax notification certificate form revised'),
- (13,'P','CST Forms','Form C','Declaration for inter-State purchase (revised)','FormCR.doc','','Central Sales Tax Act','<p>Revised declaration given by the purchasing dealer.</p>','','Revised form.','Revised form',6,10,1,'tax cst declaration form revised');
+ (13,'P','CST Forms','Form C','Declaration for inter-State purchase (revised)','FormCR.doc','','Central Sales Tax Act','<p>Revised declaration given by the purchasing dealer.</p>','','Revised form.','Revised form',6,10,1,'tax cst declaration form revised'),
+ (14,'R','Acknowledgement','Form 102','Acknowledgement of application','','','','','','','',0,30,0,''),
+ (15,'R','Agent','Form 103','Appointment of an agent','','','','','','','',0,31,0,''),
+ (16,'R','Applications','Form 104','Application for a certificate','','','','','','','',0,32,0,''),
+ (17,'R','Assessment Order','Form 305','Order of assessment','','','','','','','',0,33,0,''),
+ (18,'R','Cancellation of Registration','Form 106','Application for cancellation of registration','','','','','','','',0,34,0,''),
+ (19,'R','Declarations','Form 107','Declaration of business','','','','','','','',0,35,0,''),
+ (20,'R','Intimation','Form 108','Intimation of change','','','','','','','',0,36,0,''),
+ (21,'R','Letter of Authority','Form 109','Letter of authority','','','','','','','',0,37,0,''),
+ (22,'R','Luxury Tax','Form LT-1','Luxury tax return','','','','','','','',0,38,0,''),
+ (23,'R','Miscellaneous','Form 501','Miscellaneous declaration','','','','','','','',0,39,0,''),
+ (24,'R','Notice','Form 302','Notice of hearing','','','','','','','',0,40,0,''),
+ (25,'R','Order','Form 303','Order on appeal','','','','','','','',0,41,0,''),
+ (26,'R','Return/Composition','Form 234','Return for composition dealers','','','','','','','',0,42,0,''),
+ (27,'R','TDS','Form 402','Certificate of tax deducted at source','','','','','','','',0,43,0,''),
+ (28,'P','luxury Tax','Form LT-A','Application under the luxury tax','','','','','','','',0,44,0,''),
+ (29,'P','Other misc. Form','Form M-1','Other miscellaneous form','','','','','','','',0,45,0,'');
 
 -- ---------------------------------------------------------------- List (printable lists)
 CREATE TABLE List (
