@@ -7,6 +7,7 @@
 --    original row and 1, 2, ... for amendments (the lists show, per PID, the row with
 --    the highest GID, or the highest ID when all GIDs are 0). ParentID points an
 --    amendment or an "individual" row at the row it belongs to.
+--  * Text columns compare ignoring case, as Jet's do (COLLATE NOCASE).
 --  * Dates are DATETIME columns holding 'yyyy-MM-dd' text; booleans are BOOLEAN 0/1.
 --  * Text columns default to '' because the pages call Trim()/Len() on them.
 --  * PID values are unique per table (also across ScheduleType and FormType),
@@ -15,24 +16,24 @@
 -- ---------------------------------------------------------------- Schedule
 CREATE TABLE Schedule (
   ID                INTEGER PRIMARY KEY,
-  ScheduleType      TEXT DEFAULT '' COLLATE NOCASE, -- 'A'..'E'; Jet compares text ignoring case
-  ScheduleID        TEXT DEFAULT '',      -- entry number shown, e.g. 'A-1'
-  Heading           TEXT DEFAULT '',
-  Description       TEXT DEFAULT '',
-  Conditions        TEXT DEFAULT '',
-  Notification      TEXT DEFAULT '',
-  RateofSalesTax    TEXT DEFAULT '',      -- searched with LIKE
-  RateOFPurchaseTax TEXT DEFAULT '',
+  ScheduleType      TEXT COLLATE NOCASE DEFAULT '',      -- 'A'..'E'
+  ScheduleID        TEXT COLLATE NOCASE DEFAULT '',      -- entry number shown, e.g. 'A-1'
+  Heading           TEXT COLLATE NOCASE DEFAULT '',
+  Description       TEXT COLLATE NOCASE DEFAULT '',
+  Conditions        TEXT COLLATE NOCASE DEFAULT '',
+  Notification      TEXT COLLATE NOCASE DEFAULT '',
+  RateofSalesTax    TEXT COLLATE NOCASE DEFAULT '',      -- searched with LIKE
+  RateOFPurchaseTax TEXT COLLATE NOCASE DEFAULT '',
   DateFrom          DATETIME,
   DateTo            DATETIME,             -- read only when TillDate is false
   TillDate          BOOLEAN DEFAULT 0,
-  Comments          TEXT DEFAULT '',
-  Popup             TEXT DEFAULT '',
+  Comments          TEXT COLLATE NOCASE DEFAULT '',
+  Popup             TEXT COLLATE NOCASE DEFAULT '',
   Individual        BOOLEAN DEFAULT 0,
   ParentID          INTEGER DEFAULT 0,
   PID               INTEGER DEFAULT 0,
   GID               INTEGER DEFAULT 0,
-  Keywords          TEXT DEFAULT ''
+  Keywords          TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO Schedule (ID,ScheduleType,ScheduleID,Heading,Description,Conditions,Notification,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate,Comments,Popup,Individual,ParentID,PID,GID,Keywords) VALUES
@@ -57,25 +58,25 @@ INSERT INTO Schedule (ID,ScheduleType,ScheduleID,Heading,Description,Conditions,
 -- ---------------------------------------------------------------- Acts
 CREATE TABLE Acts (
   ID            INTEGER PRIMARY KEY,
-  Chapter       TEXT DEFAULT '',
-  Heading       TEXT DEFAULT '',          -- chapter heading
-  ActID         TEXT DEFAULT '',          -- section number
-  SubSection    TEXT DEFAULT '',
-  SubHeading    TEXT DEFAULT '',          -- section heading
-  Description   TEXT DEFAULT '',
-  Rules         TEXT DEFAULT '',
-  Acts          TEXT DEFAULT '',
-  Act           TEXT DEFAULT '',          -- Acts.vb ShowAct reads Fields("Act") when Acts has no '*'; kept equal to Acts
-  Circulars     TEXT DEFAULT '',
-  Schedules     TEXT DEFAULT '',
-  Notifications TEXT DEFAULT '',
-  Comments      TEXT DEFAULT '',
-  Popup         TEXT DEFAULT '',
+  Chapter       TEXT COLLATE NOCASE DEFAULT '',
+  Heading       TEXT COLLATE NOCASE DEFAULT '',          -- chapter heading
+  ActID         TEXT COLLATE NOCASE DEFAULT '',          -- section number
+  SubSection    TEXT COLLATE NOCASE DEFAULT '',
+  SubHeading    TEXT COLLATE NOCASE DEFAULT '',          -- section heading
+  Description   TEXT COLLATE NOCASE DEFAULT '',
+  Rules         TEXT COLLATE NOCASE DEFAULT '',
+  Acts          TEXT COLLATE NOCASE DEFAULT '',
+  Act           TEXT COLLATE NOCASE DEFAULT '',          -- Acts.vb ShowAct reads Fields("Act") when Acts has no '*'; kept equal to Acts
+  Circulars     TEXT COLLATE NOCASE DEFAULT '',
+  Schedules     TEXT COLLATE NOCASE DEFAULT '',
+  Notifications TEXT COLLATE NOCASE DEFAULT '',
+  Comments      TEXT COLLATE NOCASE DEFAULT '',
+  Popup         TEXT COLLATE NOCASE DEFAULT '',
   Individual    BOOLEAN DEFAULT 0,
   ParentID      INTEGER DEFAULT 0,
   PID           INTEGER DEFAULT 0,
   GID           INTEGER DEFAULT 0,
-  Keywords      TEXT DEFAULT ''
+  Keywords      TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO Acts (ID,Chapter,Heading,ActID,SubSection,SubHeading,Description,Rules,Acts,Act,Circulars,Schedules,Notifications,Comments,Popup,Individual,ParentID,PID,GID,Keywords) VALUES
@@ -88,24 +89,24 @@ INSERT INTO Acts (ID,Chapter,Heading,ActID,SubSection,SubHeading,Description,Rul
 -- ---------------------------------------------------------------- Rules
 CREATE TABLE Rules (
   ID            INTEGER PRIMARY KEY,
-  Chapter       TEXT DEFAULT '',
-  Heading       TEXT DEFAULT '',
-  RuleID        TEXT DEFAULT '',
-  SubSection    TEXT DEFAULT '',
-  SubHeading    TEXT DEFAULT '',
-  Description   TEXT DEFAULT '',
-  Rules         TEXT DEFAULT '',
-  Acts          TEXT DEFAULT '',
-  Circulars     TEXT DEFAULT '',
-  Schedules     TEXT DEFAULT '',
-  Notifications TEXT DEFAULT '',
-  Comments      TEXT DEFAULT '',
-  Popup         TEXT DEFAULT '',
+  Chapter       TEXT COLLATE NOCASE DEFAULT '',
+  Heading       TEXT COLLATE NOCASE DEFAULT '',
+  RuleID        TEXT COLLATE NOCASE DEFAULT '',
+  SubSection    TEXT COLLATE NOCASE DEFAULT '',
+  SubHeading    TEXT COLLATE NOCASE DEFAULT '',
+  Description   TEXT COLLATE NOCASE DEFAULT '',
+  Rules         TEXT COLLATE NOCASE DEFAULT '',
+  Acts          TEXT COLLATE NOCASE DEFAULT '',
+  Circulars     TEXT COLLATE NOCASE DEFAULT '',
+  Schedules     TEXT COLLATE NOCASE DEFAULT '',
+  Notifications TEXT COLLATE NOCASE DEFAULT '',
+  Comments      TEXT COLLATE NOCASE DEFAULT '',
+  Popup         TEXT COLLATE NOCASE DEFAULT '',
   Individual    BOOLEAN DEFAULT 0,
   ParentID      INTEGER DEFAULT 0,
   PID           INTEGER DEFAULT 0,
   GID           INTEGER DEFAULT 0,
-  Keywords      TEXT DEFAULT ''
+  Keywords      TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO Rules (ID,Chapter,Heading,RuleID,SubSection,SubHeading,Description,Rules,Acts,Circulars,Schedules,Notifications,Comments,Popup,Individual,ParentID,PID,GID,Keywords) VALUES
@@ -117,20 +118,20 @@ INSERT INTO Rules (ID,Chapter,Heading,RuleID,SubSection,SubHeading,Description,R
 -- ---------------------------------------------------------------- Notifications
 CREATE TABLE Notifications (
   ID                INTEGER PRIMARY KEY,
-  NotificationID    TEXT DEFAULT '',      -- serial number shown
-  ShortNo           TEXT DEFAULT '',      -- short number shown in the alphabetical index
-  Authority         TEXT DEFAULT '',
-  Heading           TEXT DEFAULT '',
-  Description       TEXT DEFAULT '',
-  Description1      TEXT DEFAULT '',
-  Description2      TEXT DEFAULT '',
-  ExtentofExemption TEXT DEFAULT '',
-  PTRate            TEXT DEFAULT '',
-  PTRateURD         TEXT DEFAULT '',
-  STRate            TEXT DEFAULT '',
-  Conditions        TEXT DEFAULT '',
-  Comments          TEXT DEFAULT '',
-  Popup             TEXT DEFAULT '',
+  NotificationID    TEXT COLLATE NOCASE DEFAULT '',      -- serial number shown
+  ShortNo           TEXT COLLATE NOCASE DEFAULT '',      -- short number shown in the alphabetical index
+  Authority         TEXT COLLATE NOCASE DEFAULT '',
+  Heading           TEXT COLLATE NOCASE DEFAULT '',
+  Description       TEXT COLLATE NOCASE DEFAULT '',
+  Description1      TEXT COLLATE NOCASE DEFAULT '',
+  Description2      TEXT COLLATE NOCASE DEFAULT '',
+  ExtentofExemption TEXT COLLATE NOCASE DEFAULT '',
+  PTRate            TEXT COLLATE NOCASE DEFAULT '',
+  PTRateURD         TEXT COLLATE NOCASE DEFAULT '',
+  STRate            TEXT COLLATE NOCASE DEFAULT '',
+  Conditions        TEXT COLLATE NOCASE DEFAULT '',
+  Comments          TEXT COLLATE NOCASE DEFAULT '',
+  Popup             TEXT COLLATE NOCASE DEFAULT '',
   DateFrom          DATETIME,
   DateTo            DATETIME,
   TillDate          BOOLEAN DEFAULT 0,
@@ -144,7 +145,7 @@ CREATE TABLE Notifications (
   ParentID          INTEGER DEFAULT 0,
   PID               INTEGER DEFAULT 0,
   GID               INTEGER DEFAULT 0,
-  Keywords          TEXT DEFAULT ''
+  Keywords          TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO Notifications (ID,NotificationID,ShortNo,Authority,Heading,Description,Description1,Description2,ExtentofExemption,PTRate,PTRateURD,STRate,Conditions,Comments,Popup,DateFrom,DateTo,TillDate,Actwise,Rulewise,Circularwise,Schedulewise,Listwise,DDQwise,Formwise,ParentID,PID,GID,Keywords) VALUES
@@ -157,16 +158,16 @@ INSERT INTO Notifications (ID,NotificationID,ShortNo,Authority,Heading,Descripti
 -- ---------------------------------------------------------------- Circular
 CREATE TABLE Circular (
   ID               INTEGER PRIMARY KEY,
-  CircularNo       TEXT DEFAULT '',
+  CircularNo       TEXT COLLATE NOCASE DEFAULT '',
   CDate            DATETIME,              -- circular date (a column name, not the cdate() function)
-  Subject          TEXT DEFAULT '',
-  Reference        TEXT DEFAULT '',
-  Description      TEXT DEFAULT '',
-  MoreDescription  TEXT DEFAULT '',
-  MoreDescription1 TEXT DEFAULT '',
-  MoreDescription2 TEXT DEFAULT '',
-  Comments         TEXT DEFAULT '',
-  Popup            TEXT DEFAULT '',
+  Subject          TEXT COLLATE NOCASE DEFAULT '',
+  Reference        TEXT COLLATE NOCASE DEFAULT '',
+  Description      TEXT COLLATE NOCASE DEFAULT '',
+  MoreDescription  TEXT COLLATE NOCASE DEFAULT '',
+  MoreDescription1 TEXT COLLATE NOCASE DEFAULT '',
+  MoreDescription2 TEXT COLLATE NOCASE DEFAULT '',
+  Comments         TEXT COLLATE NOCASE DEFAULT '',
+  Popup            TEXT COLLATE NOCASE DEFAULT '',
   Actwise          BOOLEAN DEFAULT 0,     -- the -wise flags drive the Circular menu items
   Rulewise         BOOLEAN DEFAULT 0,
   Notificationwise BOOLEAN DEFAULT 0,
@@ -177,7 +178,7 @@ CREATE TABLE Circular (
   ParentID         INTEGER DEFAULT 0,
   PID              INTEGER DEFAULT 0,
   GID              INTEGER DEFAULT 0,
-  Keywords         TEXT DEFAULT ''
+  Keywords         TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO Circular (ID,CircularNo,CDate,Subject,Reference,Description,MoreDescription,MoreDescription1,MoreDescription2,Comments,Popup,Actwise,Rulewise,Notificationwise,Schedulewise,Listwise,DDQwise,Formwise,ParentID,PID,GID,Keywords) VALUES
@@ -189,20 +190,20 @@ INSERT INTO Circular (ID,CircularNo,CDate,Subject,Reference,Description,MoreDesc
 -- ---------------------------------------------------------------- InternalCircular
 CREATE TABLE InternalCircular (
   ID               INTEGER PRIMARY KEY,
-  CircularNo       TEXT DEFAULT '',
+  CircularNo       TEXT COLLATE NOCASE DEFAULT '',
   CDate            DATETIME,
-  Subject          TEXT DEFAULT '',
-  Reference        TEXT DEFAULT '',
-  Description      TEXT DEFAULT '',
-  MoreDescription  TEXT DEFAULT '',
-  MoreDescription1 TEXT DEFAULT '',
-  MoreDescription2 TEXT DEFAULT '',
-  Comments         TEXT DEFAULT '',
-  Popup            TEXT DEFAULT '',
+  Subject          TEXT COLLATE NOCASE DEFAULT '',
+  Reference        TEXT COLLATE NOCASE DEFAULT '',
+  Description      TEXT COLLATE NOCASE DEFAULT '',
+  MoreDescription  TEXT COLLATE NOCASE DEFAULT '',
+  MoreDescription1 TEXT COLLATE NOCASE DEFAULT '',
+  MoreDescription2 TEXT COLLATE NOCASE DEFAULT '',
+  Comments         TEXT COLLATE NOCASE DEFAULT '',
+  Popup            TEXT COLLATE NOCASE DEFAULT '',
   ParentID         INTEGER DEFAULT 0,
   PID              INTEGER DEFAULT 0,
   GID              INTEGER DEFAULT 0,
-  Keywords         TEXT DEFAULT ''
+  Keywords         TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO InternalCircular (ID,CircularNo,CDate,Subject,Reference,Description,MoreDescription,MoreDescription1,MoreDescription2,Comments,Popup,ParentID,PID,GID,Keywords) VALUES
@@ -219,28 +220,28 @@ INSERT INTO InternalCircular (ID,CircularNo,CDate,Subject,Reference,Description,
 -- on a DateTime value. TillDate is never NULL (the history pages test = False).
 CREATE TABLE DDQ (
   ID             INTEGER PRIMARY KEY,
-  DDQRefNo       TEXT DEFAULT '',
+  DDQRefNo       TEXT COLLATE NOCASE DEFAULT '',
   ODate          DATETIME,                -- order date
-  Heading        TEXT DEFAULT '',
-  Commodity      TEXT DEFAULT '',
-  Applicants     TEXT DEFAULT '',
+  Heading        TEXT COLLATE NOCASE DEFAULT '',
+  Commodity      TEXT COLLATE NOCASE DEFAULT '',
+  Applicants     TEXT COLLATE NOCASE DEFAULT '',
   ScheduleID     INTEGER,                 -- Schedule.ID of the related entry (LEFT JOIN)
-  OtherLink      TEXT DEFAULT '',
-  BriefFacts     TEXT DEFAULT '',
-  MoreBriefFacts TEXT DEFAULT '',
-  BriefFacts1    TEXT DEFAULT '',
-  BriefFacts2    TEXT DEFAULT '',
-  OrderText      TEXT DEFAULT '',
-  DateFrom       TEXT DEFAULT '',
-  DateTo         TEXT DEFAULT '',
+  OtherLink      TEXT COLLATE NOCASE DEFAULT '',
+  BriefFacts     TEXT COLLATE NOCASE DEFAULT '',
+  MoreBriefFacts TEXT COLLATE NOCASE DEFAULT '',
+  BriefFacts1    TEXT COLLATE NOCASE DEFAULT '',
+  BriefFacts2    TEXT COLLATE NOCASE DEFAULT '',
+  OrderText      TEXT COLLATE NOCASE DEFAULT '',
+  DateFrom       TEXT COLLATE NOCASE DEFAULT '',
+  DateTo         TEXT COLLATE NOCASE DEFAULT '',
   TillDate       BOOLEAN DEFAULT 0,
-  "References"   TEXT DEFAULT '',
-  Comments       TEXT DEFAULT '',
-  Popup          TEXT DEFAULT '',
+  "References"   TEXT COLLATE NOCASE DEFAULT '',
+  Comments       TEXT COLLATE NOCASE DEFAULT '',
+  Popup          TEXT COLLATE NOCASE DEFAULT '',
   ParentID       INTEGER DEFAULT 0,
   PID            INTEGER DEFAULT 0,
   GID            INTEGER DEFAULT 0,
-  Keywords       TEXT DEFAULT ''
+  Keywords       TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO DDQ (ID,DDQRefNo,ODate,Heading,Commodity,Applicants,ScheduleID,OtherLink,BriefFacts,MoreBriefFacts,BriefFacts1,BriefFacts2,OrderText,DateFrom,DateTo,TillDate,"References",Comments,Popup,ParentID,PID,GID,Keywords) VALUES
@@ -254,21 +255,21 @@ INSERT INTO DDQ (ID,DDQRefNo,ODate,Heading,Commodity,Applicants,ScheduleID,Other
 -- (frmMainMDI.Designer.vb), compared with LIKE (case-insensitive).
 CREATE TABLE vForm (
   ID           INTEGER PRIMARY KEY,
-  FormType     TEXT DEFAULT '',
-  Subject      TEXT DEFAULT '',
-  FormName     TEXT DEFAULT '',
-  Heading      TEXT DEFAULT '',
-  ActualForm   TEXT DEFAULT '',           -- file name under Reports\ (EditableForm link)
-  LinkedRule   TEXT DEFAULT '',
-  LinkedAct    TEXT DEFAULT '',
-  BriefFacts   TEXT DEFAULT '',
-  "References" TEXT DEFAULT '',
-  Comments     TEXT DEFAULT '',
-  Popup        TEXT DEFAULT '',
+  FormType     TEXT COLLATE NOCASE DEFAULT '',
+  Subject      TEXT COLLATE NOCASE DEFAULT '',
+  FormName     TEXT COLLATE NOCASE DEFAULT '',
+  Heading      TEXT COLLATE NOCASE DEFAULT '',
+  ActualForm   TEXT COLLATE NOCASE DEFAULT '',           -- file name under Reports\ (EditableForm link)
+  LinkedRule   TEXT COLLATE NOCASE DEFAULT '',
+  LinkedAct    TEXT COLLATE NOCASE DEFAULT '',
+  BriefFacts   TEXT COLLATE NOCASE DEFAULT '',
+  "References" TEXT COLLATE NOCASE DEFAULT '',
+  Comments     TEXT COLLATE NOCASE DEFAULT '',
+  Popup        TEXT COLLATE NOCASE DEFAULT '',
   ParentID     INTEGER DEFAULT 0,
   PID          INTEGER DEFAULT 0,
   GID          INTEGER DEFAULT 0,
-  Keywords     TEXT DEFAULT ''
+  Keywords     TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO vForm (ID,FormType,Subject,FormName,Heading,ActualForm,LinkedRule,LinkedAct,BriefFacts,"References",Comments,Popup,ParentID,PID,GID,Keywords) VALUES
@@ -305,19 +306,19 @@ INSERT INTO vForm (ID,FormType,Subject,FormName,Heading,ActualForm,LinkedRule,Li
 -- ---------------------------------------------------------------- List (printable lists)
 CREATE TABLE List (
   ID           INTEGER PRIMARY KEY,
-  ShortNo      TEXT DEFAULT '',
-  Heading      TEXT DEFAULT '',
-  Description  TEXT DEFAULT '',
-  Description1 TEXT DEFAULT '',
-  Description2 TEXT DEFAULT '',
-  Description3 TEXT DEFAULT '',
-  Description4 TEXT DEFAULT '',
-  Description5 TEXT DEFAULT '',
-  Description6 TEXT DEFAULT '',
-  Popup        TEXT DEFAULT '',
+  ShortNo      TEXT COLLATE NOCASE DEFAULT '',
+  Heading      TEXT COLLATE NOCASE DEFAULT '',
+  Description  TEXT COLLATE NOCASE DEFAULT '',
+  Description1 TEXT COLLATE NOCASE DEFAULT '',
+  Description2 TEXT COLLATE NOCASE DEFAULT '',
+  Description3 TEXT COLLATE NOCASE DEFAULT '',
+  Description4 TEXT COLLATE NOCASE DEFAULT '',
+  Description5 TEXT COLLATE NOCASE DEFAULT '',
+  Description6 TEXT COLLATE NOCASE DEFAULT '',
+  Popup        TEXT COLLATE NOCASE DEFAULT '',
   PID          INTEGER DEFAULT 0,
   GID          INTEGER DEFAULT 0,
-  Keywords     TEXT DEFAULT ''
+  Keywords     TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO List (ID,ShortNo,Heading,Description,Description1,Description2,Description3,Description4,Description5,Description6,Popup,PID,GID,Keywords) VALUES
@@ -327,21 +328,21 @@ INSERT INTO List (ID,ShortNo,Heading,Description,Description1,Description2,Descr
 -- ---------------------------------------------------------------- Alphabetical
 CREATE TABLE Alphabetical (
   ID                INTEGER PRIMARY KEY,
-  Heading           TEXT DEFAULT '',      -- commodity; the index filters on its first letter
-  SubHeading        TEXT DEFAULT '',
-  CompositionRate   TEXT DEFAULT '',
-  RateofSalesTax    TEXT DEFAULT '',
-  RateOFPurchaseTax TEXT DEFAULT '',
+  Heading           TEXT COLLATE NOCASE DEFAULT '',      -- commodity; the index filters on its first letter
+  SubHeading        TEXT COLLATE NOCASE DEFAULT '',
+  CompositionRate   TEXT COLLATE NOCASE DEFAULT '',
+  RateofSalesTax    TEXT COLLATE NOCASE DEFAULT '',
+  RateOFPurchaseTax TEXT COLLATE NOCASE DEFAULT '',
   DateFrom          DATETIME,
   DateTo            DATETIME,             -- NULL means "Till Date"
-  "References"      TEXT DEFAULT '',
+  "References"      TEXT COLLATE NOCASE DEFAULT '',
   ScheduleID        INTEGER,              -- Schedule.ID
   NotificationID    INTEGER,              -- Notifications.ID
   NotificationID1   INTEGER,              -- Notifications.ID (second notification)
   ListID            INTEGER,              -- List.ID
   PID               INTEGER DEFAULT 0,
   GID               INTEGER DEFAULT 0,
-  Keywords          TEXT DEFAULT ''
+  Keywords          TEXT COLLATE NOCASE DEFAULT ''
 );
 
 INSERT INTO Alphabetical (ID,Heading,SubHeading,CompositionRate,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,"References",ScheduleID,NotificationID,NotificationID1,ListID,PID,GID,Keywords) VALUES
@@ -362,17 +363,17 @@ INSERT INTO Alphabetical (ID,Heading,SubHeading,CompositionRate,RateofSalesTax,R
 -- LicenseYES column whose default is 'YES': the statement then copies 'YES' into
 -- License for the registered row (the code itself is not changed).
 CREATE TABLE Registration (
-  License_Name   TEXT DEFAULT '',
-  Address1       TEXT DEFAULT '',
-  Address2       TEXT DEFAULT '',
-  Address3       TEXT DEFAULT '',
-  teleno         TEXT DEFAULT '',
-  EmailID        TEXT DEFAULT '',
-  Remark         TEXT DEFAULT '',
-  No_of_Licenses TEXT DEFAULT '',         -- text from a TextBox, later encrypted as text
-  login_id       TEXT DEFAULT '0',
-  License        TEXT DEFAULT 'NO',
-  LicenseYES     TEXT DEFAULT 'YES'
+  License_Name   TEXT COLLATE NOCASE DEFAULT '',
+  Address1       TEXT COLLATE NOCASE DEFAULT '',
+  Address2       TEXT COLLATE NOCASE DEFAULT '',
+  Address3       TEXT COLLATE NOCASE DEFAULT '',
+  teleno         TEXT COLLATE NOCASE DEFAULT '',
+  EmailID        TEXT COLLATE NOCASE DEFAULT '',
+  Remark         TEXT COLLATE NOCASE DEFAULT '',
+  No_of_Licenses TEXT COLLATE NOCASE DEFAULT '',         -- text from a TextBox, later encrypted as text
+  login_id       TEXT COLLATE NOCASE DEFAULT '0',
+  License        TEXT COLLATE NOCASE DEFAULT 'NO',
+  LicenseYES     TEXT COLLATE NOCASE DEFAULT 'YES'
 );
 
 -- End_Date is TEXT, not DATETIME: frmRegistration.vb writes it into the SQL as
@@ -381,21 +382,21 @@ CREATE TABLE Registration (
 -- would fail. As TEXT it reads back as written; frmRenewal's later update (a
 -- Date parameter) stores 'yyyy-MM-dd', which CDate also reads.
 CREATE TABLE User_Details (
-  User_Name     TEXT DEFAULT '',
-  User_Password TEXT DEFAULT '',
-  Lock_Status   TEXT DEFAULT '',
-  End_Date      TEXT,
-  clientMsg     TEXT DEFAULT '',
+  User_Name     TEXT COLLATE NOCASE DEFAULT '',
+  User_Password TEXT COLLATE NOCASE DEFAULT '',
+  Lock_Status   TEXT COLLATE NOCASE DEFAULT '',
+  End_Date      TEXT COLLATE NOCASE,
+  clientMsg     TEXT COLLATE NOCASE DEFAULT '',
   Login_User    INTEGER DEFAULT 0
 );
 
 -- Product_Installation_Date is TEXT: frmProductActivation.vb stores it as
 -- 'dd-MM-yyyy' text (Format(Date.Today, "dd-MM-yyyy")).
 CREATE TABLE Product_No (
-  Product_Sr_No             TEXT DEFAULT '',
-  Product_Installation_No   TEXT DEFAULT '',
-  Product_Activation_No     TEXT DEFAULT '',
-  Product_Installation_Date TEXT DEFAULT ''
+  Product_Sr_No             TEXT COLLATE NOCASE DEFAULT '',
+  Product_Installation_No   TEXT COLLATE NOCASE DEFAULT '',
+  Product_Activation_No     TEXT COLLATE NOCASE DEFAULT '',
+  Product_Installation_Date TEXT COLLATE NOCASE DEFAULT ''
 );
 
 -- ID is a plain column (no primary key): rows are inserted without it and it is
@@ -403,13 +404,13 @@ CREATE TABLE Product_No (
 -- ExpiryDate/RegDate are TEXT: License.vb writes them from .ToString values.
 CREATE TABLE LicenseTable (
   ID          INTEGER,
-  ClientName  TEXT DEFAULT '',
-  Node        TEXT DEFAULT '',
-  MachineCode TEXT DEFAULT '',
-  ProductNo   TEXT DEFAULT '',
-  LicenseKey  TEXT DEFAULT '',
-  ProductName TEXT DEFAULT '',
-  ExpiryDate  TEXT DEFAULT '',
-  RegDate     TEXT DEFAULT '',
-  Block       TEXT DEFAULT ''
+  ClientName  TEXT COLLATE NOCASE DEFAULT '',
+  Node        TEXT COLLATE NOCASE DEFAULT '',
+  MachineCode TEXT COLLATE NOCASE DEFAULT '',
+  ProductNo   TEXT COLLATE NOCASE DEFAULT '',
+  LicenseKey  TEXT COLLATE NOCASE DEFAULT '',
+  ProductName TEXT COLLATE NOCASE DEFAULT '',
+  ExpiryDate  TEXT COLLATE NOCASE DEFAULT '',
+  RegDate     TEXT COLLATE NOCASE DEFAULT '',
+  Block       TEXT COLLATE NOCASE DEFAULT ''
 );
