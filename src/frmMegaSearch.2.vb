@@ -125,7 +125,7 @@ Partial Public Class frmMegaSearch
             Next
         End If
     End Sub
-    Private Sub SearchField_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SearchField_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchField.SelectedIndexChanged
     End Sub
 
     ''' <summary>
@@ -179,12 +179,12 @@ Partial Public Class frmMegaSearch
         End If
     End Sub
 #End Region
-    Private Sub SearchIN_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SearchIN_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchIN.SelectedIndexChanged
         SearchField_FillCombo()
     End Sub
 
 
-    Private Sub SearchIN_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub SearchIN_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SearchIN.Validating
 
         ' This runs only when SearchIN loses focus, and does nothing while no category is
         ' selected.
@@ -204,7 +204,7 @@ Partial Public Class frmMegaSearch
     End Sub
 
 
-    Private Sub cmdKeyWordSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdKeyWordSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdKeyWordSearch.Click
         ' A keyword made only of spaces is rejected, though the untrimmed text is what gets passed
         ' on.
         If Len(Trim((strKeyWord.Text))) = 0 Then
@@ -212,5 +212,39 @@ Partial Public Class frmMegaSearch
             Exit Sub
         End If
         SearchList(1, "", strKeyWord.Text, True, 1)
+    End Sub
+
+    ' cboMatch lists "Any Part of Field" and "Exact Match": its index + 1 is MegaSearchList's
+    ' matchtype (1 contains, 2 exact); with nothing chosen the search matches any part.
+    Private Sub cmdSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSearch.Click
+        If Len(Trim((strQ.Text))) = 0 Then
+            MsgBox("Please Enter the search string")
+            Exit Sub
+        End If
+        MegaSearchList(1, SearchIN.Text, True, Math.Max(cboMatch.SelectedIndex, 0) + 1)
+    End Sub
+
+    Private Sub cmdAlphaSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAlphaSearch.Click
+        If Len(Trim(Heading.Text & ScheduleID.Text & RateofSalesTax.Text & RateofPurchaseTax.Text & NotificationID.Text)) = 0 Then
+            MsgBox("Please Enter the search string")
+            Exit Sub
+        End If
+        AlphaSearchList(1, True, Math.Max(cboMatch.SelectedIndex, 0) + 1)
+    End Sub
+
+    Private Sub cmdEntireView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEntireView.Click
+        frmEntireView.MdiParent = frmMainMDI
+        frmEntireView.WindowState = FormWindowState.Maximized
+        frmEntireView.Show()
+    End Sub
+
+    Private Sub cmdExplorer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExplorer.Click
+        frmExplorer.MdiParent = frmMainMDI
+        frmExplorer.WindowState = FormWindowState.Maximized
+        frmExplorer.Show()
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Me.Close()
     End Sub
 End Class

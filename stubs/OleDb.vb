@@ -41,7 +41,7 @@ Namespace Global.System.Data.OleDb
             Return cn
         End Function
 
-        ''' <summary>Rewrites what SQLite reads otherwise: text joined with +, #date# literals, delete *.</summary>
+        ''' <summary>Rewrites what SQLite reads otherwise: text joined with +, #date# literals, delete *, Table.References (a keyword in SQLite).</summary>
         Public Function Translate(ByVal sql As String) As String
             Dim sb As New StringBuilder()
             Dim i As Integer = 0
@@ -69,7 +69,8 @@ Namespace Global.System.Data.OleDb
                     i += 1
                 End If
             Loop
-            Return Regex.Replace(sb.ToString(), "\bdelete\s+\*\s+from\b", "delete from", RegexOptions.IgnoreCase)
+            Dim jet As String = Regex.Replace(sb.ToString(), "(?<=\.)References\b", """References""", RegexOptions.IgnoreCase)
+            Return Regex.Replace(jet, "\bdelete\s+\*\s+from\b", "delete from", RegexOptions.IgnoreCase)
         End Function
 
         ''' <summary>Dates are stored as text: a day alone, or with its time when it has one.</summary>

@@ -1,0 +1,128 @@
+''' <summary>
+''' The three searches of the mega search form, run from its buttons behind the licence check. The
+''' browser stand-in is not in this branch, so a page link is followed by calling what frmhtml's
+''' Navigated routing calls for it.
+''' </summary>
+Public Class MegaSearchTests
+    Implements IDisposable
+
+    Private ReadOnly main As frmMainMDI = OpenMain()
+    Private ReadOnly f As frmMegaSearch = My.MyProject.Forms.frmMegaSearch
+    Private ReadOnly pageSize As Integer = MdlMain.glPageSize
+
+    Public Sub New()
+        MdlMain.glPageSize = 1
+    End Sub
+
+    ''' <summary>Leaves the main window as it opened: the search form its only child.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MdlMain.glPageSize = pageSize
+        My.MyProject.Forms.frmhtml.Close()
+        If f.IsDisposed Then
+            My.MyProject.Forms.frmMegaSearch.MdiParent = main
+            My.MyProject.Forms.frmMegaSearch.Show()
+        End If
+    End Sub
+
+    Private Shared Function Page(ByVal name As String) As String
+        Return File.ReadAllText(Path.Combine(Folder, "HTML", name))
+    End Function
+
+    Private Sub SearchScheduleA(ByVal text As String, Optional ByVal field As String = Nothing)
+        f.SearchIN.SelectedIndex = -1 ' Mono keeps the index when a search clears the text (.NET sets -1)
+        f.SearchIN.SelectedIndex = f.SearchIN.FindStringExact("Schedule-A")
+        If field IsNot Nothing Then f.SearchField.SelectedIndex = f.SearchField.FindStringExact(field)
+        f.strQ.Text = text
+    End Sub
+
+    <Fact>
+    Public Sub SpecificSearchListsTheMatchingScheduleRowsAndPages()
+        SearchScheduleA("agricultural")
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdSearch.PerformClick()))
+        Assert.Equal(2, MdlMain.rsMegaSearch.RecordCount)
+        Assert.True(My.MyProject.Forms.frmhtml.Visible)
+        Dim first As String = Page("MegaList.html")
+        Assert.Contains("MegaList.html?pg=2&searchtype=schedulea", first)
+        Assert.DoesNotContain("hand or animal", first)
+        f.MegaSearchList(2, "schedulea", False, 1) ' frmhtml's route for that link
+        Assert.Contains("Agricultural implements worked by hand or animal", Page("MegaList.html"))
+    End Sub
+
+    <Fact>
+    Public Sub SmartSearchCountsEachSectionAndPagesASection()
+        f.strKeyWord.Text = "agricultural"
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdKeyWordSearch.PerformClick())) ' no error box
+        Assert.Equal(2, MdlMain.rsScheduleA.RecordCount)
+        Assert.Contains("searchlist.html?id=1&searchtype=ScheduleA> Schedule A - 2", Page("SearchList.html"))
+        f.SearchList(1, "ScheduleA", "", False, 1) ' the section link's route
+        Assert.Contains("Searchlist.html?pg=2&searchtype=schedulea", Page("SearchList.html"))
+        f.SearchList(2, "schedulea", "", False, 1)
+        Assert.Contains("hand or animal", Page("SearchList.html"))
+    End Sub
+
+    <Fact>
+    Public Sub AlphabeticalSearchListsTheMatchingIndexRowsAndPages()
+        f.Heading.Text = "agricultural"
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdAlphaSearch.PerformClick()))
+        Assert.Equal(2, MdlMain.rsAlphaSearch.RecordCount)
+        Dim first As String = Page("AlphaSearchList.html")
+        Assert.Contains("AlphaSearchList.html?pg=2&searchtype=alphabetical", first)
+        Assert.DoesNotContain("and parts", first)
+        f.AlphaSearchList(2, False, 1) ' frmhtml's route for that link
+        Assert.Contains("Agricultural implements and parts", Page("AlphaSearchList.html"))
+        f.Heading.Text = "no such commodity"
+        f.cmdAlphaSearch.PerformClick()
+        Assert.Contains("No MATCHING RECORDS FOUND", Page("AlphaSearchList.html"))
+    End Sub
+
+    <Fact>
+    Public Sub ExactAndStartsWithMatchFewerRowsThanContains()
+        Const text As String = "implements worked by hand"
+        For Each c In {(1, 2), (2, 0), (3, 0)}
+            SearchScheduleA(text, "Commodity")
+            f.MegaSearchList(1, "", True, c.Item1)
+            Assert.Equal(c.Item2, MdlMain.rsMegaSearch.RecordCount)
+        Next
+        SearchScheduleA("Agricultural implements worked by hand", "Commodity")
+        f.cboMatch.SelectedIndex = 1 ' Exact Match
+        f.cmdSearch.PerformClick()
+        Assert.Equal(1, MdlMain.rsMegaSearch.RecordCount)
+        f.Heading.Text = "Agricultural implements"
+        f.AlphaSearchList(1, True, 3)
+        Assert.Equal(2, MdlMain.rsAlphaSearch.RecordCount)
+        f.AlphaSearchList(1, True, 2)
+        Assert.Equal(1, MdlMain.rsAlphaSearch.RecordCount)
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptySearchTextIsRefused()
+        f.strKeyWord.Text = "  "
+        f.strQ.Text = ""
+        f.Heading.Text = ""
+        MdlMain.rsScheduleA = Nothing
+        MdlMain.rsMegaSearch = Nothing
+        MdlMain.rsAlphaSearch = Nothing
+        Dim texts As List(Of String) = Answering(DialogResult.OK, Sub()
+                                                                      f.cmdKeyWordSearch.PerformClick()
+                                                                      f.cmdSearch.PerformClick()
+                                                                      f.cmdAlphaSearch.PerformClick()
+                                                                  End Sub)
+        Assert.Equal(3, texts.Count) ' Mono draws a message box's text, so only the boxes are counted
+        Assert.Null(MdlMain.rsScheduleA)
+        Assert.Null(MdlMain.rsMegaSearch)
+        Assert.Null(MdlMain.rsAlphaSearch)
+    End Sub
+
+    <Fact>
+    Public Sub ButtonsOpenEntireViewAndExplorerAndCloseTheForm()
+        f.cmdEntireView.PerformClick()
+        Assert.True(My.MyProject.Forms.frmEntireView.Visible)
+        f.cmdExplorer.PerformClick()
+        Assert.True(My.MyProject.Forms.frmExplorer.Visible)
+        My.MyProject.Forms.frmEntireView.Close()
+        My.MyProject.Forms.frmExplorer.Close()
+        f.Button1.PerformClick() ' Dispose opens it again
+        Assert.True(f.IsDisposed)
+    End Sub
+
+End Class
