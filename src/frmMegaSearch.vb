@@ -291,7 +291,7 @@ Partial Public Class frmMegaSearch
 
                 End If
 
-                If UCase(SearchType) = "INTERNAL CIRCULAR" Then
+                If UCase(SearchType) = "INTERNAL CIRCULAR" Or UCase(SearchType) = "INTERNALCIRCULARS" Then
                     html = InternalCirculars.makeHTMLInternalCirculars(pg, 2)
 
                 End If

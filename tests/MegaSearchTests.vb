@@ -28,16 +28,16 @@ Public Class MegaSearchTests
         Return File.ReadAllText(Path.Combine(Folder, "HTML", name))
     End Function
 
-    Private Sub SearchScheduleA(ByVal text As String, Optional ByVal field As String = Nothing)
+    Private Sub Search(ByVal text As String, Optional ByVal field As String = Nothing, Optional ByVal section As String = "Schedule-A")
         f.SearchIN.SelectedIndex = -1 ' Mono keeps the index when a search clears the text (.NET sets -1)
-        f.SearchIN.SelectedIndex = f.SearchIN.FindStringExact("Schedule-A")
+        f.SearchIN.SelectedIndex = f.SearchIN.FindStringExact(section)
         If field IsNot Nothing Then f.SearchField.SelectedIndex = f.SearchField.FindStringExact(field)
         f.strQ.Text = text
     End Sub
 
     <Fact>
     Public Sub SpecificSearchListsTheMatchingScheduleRowsAndPages()
-        SearchScheduleA("agricultural")
+        Search("agricultural")
         Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdSearch.PerformClick()))
         Assert.Equal(2, MdlMain.rsMegaSearch.RecordCount)
         Assert.True(My.MyProject.Forms.frmhtml.Visible)
@@ -46,6 +46,15 @@ Public Class MegaSearchTests
         Assert.DoesNotContain("hand or animal", first)
         f.MegaSearchList(2, "schedulea", False, 1) ' frmhtml's route for that link
         Assert.Contains("Agricultural implements worked by hand or animal", Page("MegaList.html"))
+    End Sub
+
+    <Fact>
+    Public Sub InternalCircularPageLinksReachTheirRenderer()
+        Search("visits", section:="Internal Circular")
+        f.cmdSearch.PerformClick()
+        Assert.Contains("MegaList.html?pg=2&searchtype=InternalCirculars", Page("MegaList.html"))
+        f.MegaSearchList(2, "InternalCirculars", False, 1)
+        Assert.Contains("(revised)", Page("MegaList.html"))
     End Sub
 
     <Fact>
@@ -79,11 +88,11 @@ Public Class MegaSearchTests
     Public Sub ExactAndStartsWithMatchFewerRowsThanContains()
         Const text As String = "implements worked by hand"
         For Each c In {(1, 2), (2, 0), (3, 0)}
-            SearchScheduleA(text, "Commodity")
+            Search(text, "Commodity")
             f.MegaSearchList(1, "", True, c.Item1)
             Assert.Equal(c.Item2, MdlMain.rsMegaSearch.RecordCount)
         Next
-        SearchScheduleA("Agricultural implements worked by hand", "Commodity")
+        Search("Agricultural implements worked by hand", "Commodity")
         f.cboMatch.SelectedIndex = 1 ' Exact Match
         f.cmdSearch.PerformClick()
         Assert.Equal(1, MdlMain.rsMegaSearch.RecordCount)
