@@ -121,9 +121,10 @@ Public Class LicenceTests
     <Fact>
     Public Sub LicenceKeyFormFindsTheServerRefusedAndRefusesAWrongKey()
         FreshDatabase()
+        Dim main As frmMainMDI = OpenMain()
         Dim lic As License = My.MyProject.Forms.License
         Try
-            Dim texts = Answering(DialogResult.OK, Sub() lic.Show())
+            Dim texts = Answering(DialogResult.OK, Sub() My.MyProject.Forms.frmMegaSearch.cmdRegister.PerformClick())
             Assert.True(lic.Visible)
             Assert.NotEmpty(texts)
             Assert.NotEqual("", lic.lblmachineCode.Text)
@@ -133,6 +134,7 @@ Public Class LicenceTests
             Assert.Equal("Invalid License Key", texts.Last())
         Finally
             lic.Hide()
+            main.Hide()
         End Try
     End Sub
 
