@@ -1,0 +1,100 @@
+''' <summary>The page window's own buttons, the recorded pages preview, the entire view and the note images.</summary>
+Public Class PageWindowTests
+
+    <Fact>
+    Public Sub BackAndForwardMoveBetweenTheListAndAnEntryAndCloseEndsTheWindow()
+        Dim main As frmMainMDI = OpenMain()
+        Dim page As frmhtml = My.MyProject.Forms.frmhtml
+        Try
+            main.MvatScheduleA.PerformClick()
+            Pump()
+            Follow(page, "Books and periodicals")
+            Assert.EndsWith("/html/3Schedule-A.html", page.WebBrowser.Url.AbsoluteUri)
+
+            page.btnBack.PerformClick()
+            Pump()
+            Assert.EndsWith("/HTML/ScheduleAHome.html", page.WebBrowser.Url.AbsoluteUri)
+            Assert.False(page.btnBack.Enabled)
+            page.btnforword.PerformClick()
+            Pump()
+            Assert.EndsWith("/html/3Schedule-A.html", page.WebBrowser.Url.AbsoluteUri)
+            Assert.Contains("Printed books and periodicals.", Shown(page.WebBrowser))
+            Assert.True(page.btnBack.Enabled)
+            Assert.False(page.btnforword.Enabled)
+        Finally
+            page.btnclose.PerformClick()
+            main.Hide()
+        End Try
+        Assert.True(page.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub RecordedPagesArePreviewedAndCleared()
+        Dim main As frmMainMDI = OpenMain()
+        Dim page As frmhtml = My.MyProject.Forms.frmhtml
+        Try
+            main.MvatScheduleA.PerformClick()
+            Pump()
+            page.btnrecord.PerformClick()
+            Follow(page, "Books and periodicals")
+            page.btnshow.PerformClick()
+            Pump()
+            Dim preview As frmHTMLPreview = My.MyProject.Forms.frmHTMLPreview
+            Assert.EndsWith("/Stored/TempPrn$.html", preview.WebBrowser1.Url.AbsoluteUri)
+            Assert.Contains("Schedule Entry No : A-2", Shown(preview.WebBrowser1))
+            Assert.Contains("Printed books and periodicals.", Shown(preview.WebBrowser1))
+            Assert.DoesNotContain("Agricultural", Shown(preview.WebBrowser1))
+            preview.Close()
+
+            Assert.Equal({"Are you sure you want clear the Recorded Pages?"}, Answering(DialogResult.Yes, Sub() page.btnclear.PerformClick()))
+            Assert.Equal(0, ViewHistory.Count)
+            Assert.True(page.btnrecord.Enabled)
+        Finally
+            MdlMain.mbRecord = False
+            page.Close()
+            main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EntireViewWritesScheduleAAsOnePageAndShowsIt()
+        Dim main As frmMainMDI = OpenMain()
+        main.UtilitiesEntireView.PerformClick()
+        Dim view As frmEntireView = My.MyProject.Forms.frmEntireView
+        Try
+            view.btnSchA.PerformClick()
+            Pump()
+            Assert.EndsWith("/html/PrintScheduleA.html", view.WebBrowser.Url.AbsoluteUri)
+            Dim written As String = File.ReadAllText(Path.Combine(Folder, "html", "PrintScheduleA.html"))
+            Dim rows As DataTable = Query("select Heading from Schedule where individual=false and scheduleType='A'")
+            Assert.NotEmpty(rows.Rows)
+            For Each r As DataRow In rows.Rows
+                Assert.Contains(CStr(r("Heading")), written)
+            Next
+        Finally
+            view.Close()
+            main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceNoteNumbersTheNoteImagesOnFromTheCountAndKeepsQuotes()
+        MdlMain.notecnt = 2
+        Assert.Equal("a <IMG src='" & Folder & "/stored/3.jpg'> it's <IMG src='" & Folder & "/stored/4.jpg'>.",
+                     MdlMain.replaceNote("a <IMG src='note.jpg'> it's <IMG src='note.jpg'>."))
+        Assert.Equal(4, MdlMain.notecnt)
+        Assert.Equal("no note", MdlMain.replaceNote("no note"))
+    End Sub
+
+    ''' <summary>The page's text as the browser shows it.</summary>
+    Private Shared Function Shown(ByVal browser As Control) As String
+        Return browser.Controls.OfType(Of TextBox)().Single().Text
+    End Function
+
+    ''' <summary>Clicks the page's link with this text, as a user does, and lets the page load.</summary>
+    Private Shared Sub Follow(ByVal page As frmhtml, ByVal text As String)
+        page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
+        Pump()
+    End Sub
+
+End Class
