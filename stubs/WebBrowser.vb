@@ -157,6 +157,7 @@ Namespace Global.System.Windows.Forms
                 AddHandler doc.PrintPage, Sub(s As Object, e As PrintPageEventArgs)
                                               Dim chars, lines As Integer
                                               e.Graphics.MeasureString(rest, view.Font, e.MarginBounds.Size, StringFormat.GenericDefault, chars, lines)
+                                              If chars = 0 Then chars = rest.Length ' nothing fits: the rest goes on this page, clipped
                                               e.Graphics.DrawString(rest.Substring(0, chars), view.Font, Brushes.Black, e.MarginBounds, StringFormat.GenericDefault)
                                               rest = rest.Substring(chars)
                                               e.HasMorePages = rest <> ""
