@@ -86,15 +86,4 @@ Public Class PageWindowTests
         Assert.Equal("no note", MdlMain.replaceNote("no note"))
     End Sub
 
-    ''' <summary>The page's text as the browser shows it.</summary>
-    Private Shared Function Shown(ByVal browser As Control) As String
-        Return browser.Controls.OfType(Of TextBox)().Single().Text
-    End Function
-
-    ''' <summary>Clicks the page's link with this text, as a user does, and lets the page load.</summary>
-    Private Shared Sub Follow(ByVal page As frmhtml, ByVal text As String)
-        page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
-        Pump()
-    End Sub
-
 End Class

@@ -28,7 +28,7 @@ Public Class SectionATests
             Assert.Contains(CStr(last("Heading")), Shown(page))
             Assert.Contains("Other Details", Shown(page))
             Dim original As DataRow = Query("SELECT ID, Heading FROM Schedule WHERE PID=" & CStr(last("PID")) & " AND ID<>" & CStr(last("ID"))).Rows(0)
-            Follow(page, Links(page).Single(Function(t) Not t.StartsWith("Show ")))
+            Follow(page, Links(page).Select(Function(b) b.Text).Single(Function(t) Not t.StartsWith("Show ")))
             Assert.EndsWith("/html/" & CStr(original("ID")) & "Schedule-" & x & ".html", page.WebBrowser.Url.AbsoluteUri)
             Assert.Contains(CStr(original("Heading")), Shown(page))
 
@@ -55,7 +55,7 @@ Public Class SectionATests
             GoTo_(page, 0)
             Assert.EndsWith("/html/2Schedule-A.html", page.WebBrowser.Url.AbsoluteUri)
             Assert.Contains("Other Details", Shown(page))
-            Follow(page, Links(page).Single(Function(t) Not t.StartsWith("Show ")))
+            Follow(page, Links(page).Select(Function(b) b.Text).Single(Function(t) Not t.StartsWith("Show ")))
             Assert.EndsWith("/html/1Schedule-A.html", page.WebBrowser.Url.AbsoluteUri)
             Assert.Contains("Agricultural implements worked by hand or by animal.", Shown(page))
 
@@ -91,7 +91,7 @@ Public Class SectionATests
             GoTo_(page, 1)
             Assert.EndsWith("/html/3DDQs.html", page.WebBrowser.Url.AbsoluteUri)
             Assert.Contains("The earlier order is confirmed.", Shown(page))
-            Follow(page, Links(page).Single(Function(t) Not t.StartsWith("Show ") AndAlso Not t.StartsWith("C-1")))
+            Follow(page, Links(page).Select(Function(b) b.Text).Single(Function(t) Not t.StartsWith("Show ") AndAlso Not t.StartsWith("C-1")))
             Assert.EndsWith("/html/2DDQs.html", page.WebBrowser.Url.AbsoluteUri)
             Assert.Contains("Cotton fabrics fall in entry C-1 at 4 per cent.", Shown(page))
             Follow(page, "C-1-Cotton fabrics")
@@ -142,19 +142,6 @@ Public Class SectionATests
         page.cbo2.SelectedIndex = index
         Assert.Equal(index, page.cbo1.SelectedIndex)
         page.btnGo.PerformClick()
-        Pump()
-    End Sub
-
-    Private Shared Function Shown(ByVal page As frmhtml) As String
-        Return page.WebBrowser.Controls.OfType(Of TextBox)().Single().Text
-    End Function
-
-    Private Shared Function Links(ByVal page As frmhtml) As List(Of String)
-        Return page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().Select(Function(b) b.Text).ToList()
-    End Function
-
-    Private Shared Sub Follow(ByVal page As frmhtml, ByVal text As String)
-        page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
         Pump()
     End Sub
 

@@ -197,13 +197,4 @@ Public Class SectionBTests
         Return Query("select * from " & table & " where id in (select max(id) from " & table & If(table = "Notifications", "", " where individual=0") & " group by pid)")
     End Function
 
-    Private Shared Function Shown(ByVal page As frmhtml) As String
-        Return page.WebBrowser.Controls.OfType(Of TextBox)().Single().Text
-    End Function
-
-    Private Shared Sub Follow(ByVal page As frmhtml, ByVal text As String)
-        page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().First(Function(b) b.Text.Trim() = text).PerformClick()
-        Pump()
-    End Sub
-
 End Class

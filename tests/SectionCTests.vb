@@ -204,17 +204,4 @@ Public Class SectionCTests
         Return Links(page).Select(Function(b) CStr(b.Tag)).Where(Function(t) t.Contains("/" & detail & "?id=")).Select(Function(t) CLng(t.Substring(t.IndexOf("=") + 1))).Distinct().OrderBy(Function(i) i).ToList()
     End Function
 
-    Private Shared Function Shown(ByVal page As frmhtml) As String
-        Return page.WebBrowser.Controls.OfType(Of TextBox)().Single().Text
-    End Function
-
-    Private Shared Function Links(ByVal page As frmhtml) As IEnumerable(Of Button)
-        Return page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)()
-    End Function
-
-    Private Shared Sub Follow(ByVal page As frmhtml, ByVal text As String)
-        Links(page).First(Function(b) b.Text = text).PerformClick()
-        Pump()
-    End Sub
-
 End Class

@@ -37,6 +37,26 @@ Friend Module TestSupport
         Return main
     End Function
 
+    ''' <summary>The page's text as the page window shows it.</summary>
+    Public Function Shown(ByVal browser As Control) As String
+        Return browser.Controls.OfType(Of TextBox)().Single().Text
+    End Function
+
+    Public Function Shown(ByVal page As frmhtml) As String
+        Return Shown(page.WebBrowser)
+    End Function
+
+    ''' <summary>The page's links, as the page window lists them.</summary>
+    Public Function Links(ByVal page As frmhtml) As IEnumerable(Of Button)
+        Return page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)()
+    End Function
+
+    ''' <summary>Clicks the page's link with this text, as a user does, and lets the page load.</summary>
+    Public Sub Follow(ByVal page As frmhtml, ByVal text As String)
+        Links(page).First(Function(b) b.Text.Trim() = text).PerformClick()
+        Pump()
+    End Sub
+
     Public Sub Pump()
         For i As Integer = 1 To 5
             Application.DoEvents()

@@ -49,15 +49,4 @@ Public Class WebBrowserTests
         End Try
     End Sub
 
-    ''' <summary>The page's text as the page window shows it.</summary>
-    Private Shared Function Shown(ByVal page As frmhtml) As String
-        Return page.WebBrowser.Controls.OfType(Of TextBox)().Single().Text
-    End Function
-
-    ''' <summary>Clicks the page's link with this text, as a user does, and lets the page load.</summary>
-    Private Shared Sub Follow(ByVal page As frmhtml, ByVal text As String)
-        page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
-        Pump()
-    End Sub
-
 End Class
