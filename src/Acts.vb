@@ -436,7 +436,7 @@ End Try
                     If InStr(1, rsDetails.Fields("Acts").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Acts").Value, "*", "<font color=red><b>*</b></font>")
                     Else
-                        tempch = rsDetails.Fields("Act").Value
+                        tempch = rsDetails.Fields("Acts").Value
                     End If
 
                     strHTML = strHTML & " <tr>"

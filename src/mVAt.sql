@@ -66,7 +66,6 @@ CREATE TABLE Acts (
   Description   TEXT COLLATE NOCASE DEFAULT '',
   Rules         TEXT COLLATE NOCASE DEFAULT '',
   Acts          TEXT COLLATE NOCASE DEFAULT '',
-  Act           TEXT COLLATE NOCASE DEFAULT '',          -- Acts.vb ShowAct reads Fields("Act") when Acts has no '*'; kept equal to Acts
   Circulars     TEXT COLLATE NOCASE DEFAULT '',
   Schedules     TEXT COLLATE NOCASE DEFAULT '',
   Notifications TEXT COLLATE NOCASE DEFAULT '',
@@ -79,12 +78,12 @@ CREATE TABLE Acts (
   Keywords      TEXT COLLATE NOCASE DEFAULT ''
 );
 
-INSERT INTO Acts (ID,Chapter,Heading,ActID,SubSection,SubHeading,Description,Rules,Acts,Act,Circulars,Schedules,Notifications,Comments,Popup,Individual,ParentID,PID,GID,Keywords) VALUES
- (1,'I','Preliminary','1','','Short title, extent and commencement','<p>This Act may be called the Sample Value Added Tax Act.</p>','','','','','','','','',0,0,1,0,'tax act short title'),
- (2,'I','Preliminary','2','','Definitions','<p>In this Act a dealer means any person who buys or sells goods.</p>','Rule 2','Section 3','Section 3','Circular 1T of 2006','Schedule A','Notification 1','Original text of the section.','',0,0,2,0,'tax definitions dealer'),
- (3,'I','Preliminary','2','','Definitions (as amended)','<p>In this Act a dealer means any person who buys or sells goods, and includes an agent.</p>','Rule 2','Section 3','Section 3','Circular 2T of 2006','Schedule A','Notification 1','Amended from 1-4-2006.','Amended section',0,2,2,1,'tax definitions dealer agent amended'),
- (4,'II','Incidence of tax','3','','Incidence of tax','<p>Every dealer whose turnover exceeds the limit shall be liable to pay tax.</p>','Rule 3','','','','Schedule E','','','',0,0,3,0,'tax incidence turnover'),
- (5,'II','Incidence of tax','3','(2)','Explanation to section 3','<p>Explanation: turnover includes sales of exempt goods.</p>','','','','','','','','',1,4,3,0,'tax turnover explanation');
+INSERT INTO Acts (ID,Chapter,Heading,ActID,SubSection,SubHeading,Description,Rules,Acts,Circulars,Schedules,Notifications,Comments,Popup,Individual,ParentID,PID,GID,Keywords) VALUES
+ (1,'I','Preliminary','1','','Short title, extent and commencement','<p>This Act may be called the Sample Value Added Tax Act.</p>','','','','','','','',0,0,1,0,'tax act short title'),
+ (2,'I','Preliminary','2','','Definitions','<p>In this Act a dealer means any person who buys or sells goods.</p>','Rule 2','Section 3','Circular 1T of 2006','Schedule A','Notification 1','Original text of the section.','',0,0,2,0,'tax definitions dealer'),
+ (3,'I','Preliminary','2','','Definitions (as amended)','<p>In this Act a dealer means any person who buys or sells goods, and includes an agent.</p>','Rule 2','Section 3','Circular 2T of 2006','Schedule A','Notification 1','Amended from 1-4-2006.','Amended section',0,2,2,1,'tax definitions dealer agent amended'),
+ (4,'II','Incidence of tax','3','','Incidence of tax','<p>Every dealer whose turnover exceeds the limit shall be liable to pay tax.</p>','Rule 3','','','Schedule E','','','',0,0,3,0,'tax incidence turnover'),
+ (5,'II','Incidence of tax','3','(2)','Explanation to section 3','<p>Explanation: turnover includes sales of exempt goods.</p>','','','','','','','',1,4,3,0,'tax turnover explanation');
 
 -- ---------------------------------------------------------------- Rules
 CREATE TABLE Rules (
