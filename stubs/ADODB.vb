@@ -15,7 +15,6 @@ Namespace Global.ADODB
     Public Enum CursorTypeEnum
         adOpenUnspecified = -1
         adOpenForwardOnly = 0
-        adOpenKeyset = 1
         adOpenDynamic = 2
         adOpenStatic = 3
     End Enum
@@ -23,7 +22,6 @@ Namespace Global.ADODB
     Public Enum LockTypeEnum
         adLockUnspecified = -1
         adLockReadOnly = 1
-        adLockPessimistic = 2
         adLockOptimistic = 3
         adLockBatchOptimistic = 4
     End Enum
@@ -34,7 +32,6 @@ Namespace Global.ADODB
     End Enum
 
     Public Enum PositionEnum
-        adPosUnknown = -1
         adPosBOF = -2
         adPosEOF = -3
     End Enum
@@ -77,12 +74,6 @@ Namespace Global.ADODB
             Me.column = column
         End Sub
 
-        Public ReadOnly Property Name As String
-            Get
-                Return column.ColumnName
-            End Get
-        End Property
-
         ''' <summary>The current record's value; reading it at BOF or EOF is an error, as in ADO.</summary>
         Public ReadOnly Property Value As Object
             Get
@@ -99,12 +90,6 @@ Namespace Global.ADODB
             Me.rs = rs
             Me.table = table
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return table.Columns.Count
-            End Get
-        End Property
 
         ''' <summary>A field by its position or by its name, in any case.</summary>
         Default Public ReadOnly Property Item(ByVal index As Object) As Field
@@ -196,10 +181,6 @@ Namespace Global.ADODB
             position += 1
         End Sub
 
-        Public Sub MoveFirst()
-            position = 0
-        End Sub
-
         Public Property PageSize As Integer
             Get
                 Return mPageSize
@@ -228,16 +209,12 @@ Namespace Global.ADODB
             End Set
         End Property
 
-        Public Property AbsolutePosition As Integer
+        Public ReadOnly Property AbsolutePosition As Integer
             Get
                 If BOF Then Return PositionEnum.adPosBOF
                 If EOF Then Return PositionEnum.adPosEOF
                 Return position + 1
             End Get
-            Set(ByVal value As Integer)
-                If value < 1 OrElse value > RecordCount Then Throw New ArgumentException("Arguments are of the wrong type, are out of acceptable range, or are in conflict with one another.")
-                position = value - 1
-            End Set
         End Property
     End Class
 

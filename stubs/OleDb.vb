@@ -113,19 +113,13 @@ Namespace Global.System.Data.OleDb
             If table.Columns.Count = 0 Then
                 For c As Integer = 0 To names.Length - 1
                     Dim t As Type = reader.GetFieldType(c)
-                    table.Columns.Add(names(c), If(t Is GetType(Object) OrElse t Is Nothing, GetType(Object), t))
+                    table.Columns.Add(names(c), If(t, GetType(Object)))
                 Next
             End If
             Do While reader.Read()
                 Dim values(names.Length - 1) As Object
                 For c As Integer = 0 To names.Length - 1
-                    Try
-                        values(c) = reader.GetValue(c)
-                    Catch ex As FormatException
-                        ' A date Jet took as text in the machine's own format.
-                        Dim text As String = reader.GetString(c)
-                        values(c) = If(IsDate(text), CObj(CDate(text)), DBNull.Value)
-                    End Try
+                    values(c) = reader.GetValue(c)
                 Next
                 table.Rows.Add(values)
             Loop
