@@ -23,6 +23,7 @@ Partial Class frmExplorer
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.WebBrowser = New System.Windows.Forms.WebBrowser
+        Me.tvSections = New System.Windows.Forms.TreeView
         Me.SuspendLayout()
         '
         'WebBrowser
@@ -32,7 +33,16 @@ Partial Class frmExplorer
         Me.WebBrowser.MinimumSize = New System.Drawing.Size(20, 20)
         Me.WebBrowser.Name = "WebBrowser"
         Me.WebBrowser.Size = New System.Drawing.Size(909, 467)
-        Me.WebBrowser.TabIndex = 0
+        Me.WebBrowser.TabIndex = 1
+        '
+        'tvSections
+        '
+        Me.tvSections.Dock = System.Windows.Forms.DockStyle.Left
+        Me.tvSections.HideSelection = False
+        Me.tvSections.Location = New System.Drawing.Point(0, 0)
+        Me.tvSections.Name = "tvSections"
+        Me.tvSections.Size = New System.Drawing.Size(260, 467)
+        Me.tvSections.TabIndex = 0
         '
         'frmExplorer
         '
@@ -40,10 +50,12 @@ Partial Class frmExplorer
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(909, 467)
         Me.Controls.Add(Me.WebBrowser)
+        Me.Controls.Add(Me.tvSections)
         Me.Name = "frmExplorer"
         Me.Text = "Explorer"
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents WebBrowser As System.Windows.Forms.WebBrowser
+    Friend WithEvents tvSections As System.Windows.Forms.TreeView
 End Class

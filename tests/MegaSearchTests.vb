@@ -128,6 +128,7 @@ Public Class MegaSearchTests
         Assert.True(My.MyProject.Forms.frmEntireView.Visible)
         f.cmdExplorer.PerformClick()
         Assert.True(My.MyProject.Forms.frmExplorer.Visible)
+        Assert.NotEmpty(My.MyProject.Forms.frmExplorer.tvSections.Nodes)
         My.MyProject.Forms.frmEntireView.Close()
         My.MyProject.Forms.frmExplorer.Close()
         f.Button1.PerformClick() ' Dispose opens it again

@@ -47,8 +47,12 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>The page's links, as the page window lists them.</summary>
+    Public Function Links(ByVal browser As Control) As IEnumerable(Of Button)
+        Return browser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)()
+    End Function
+
     Public Function Links(ByVal page As frmhtml) As IEnumerable(Of Button)
-        Return page.WebBrowser.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)()
+        Return Links(page.WebBrowser)
     End Function
 
     ''' <summary>Clicks the page's link with this text, as a user does, and lets the page load.</summary>
