@@ -221,6 +221,10 @@ Partial Public Class frmMegaSearch
             MsgBox("Please Enter the search string")
             Exit Sub
         End If
+        If SearchIN.SelectedIndex = -1 Then
+            MsgBox("Please Select the search section")
+            Exit Sub
+        End If
         MegaSearchList(1, SearchIN.Text, True, Math.Max(cboMatch.SelectedIndex, 0) + 1)
     End Sub
 

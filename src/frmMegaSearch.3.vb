@@ -40,8 +40,8 @@ Partial Public Class frmMegaSearch
                         ' the machine's locale, so the date is always formatted MM/dd/yyyy. A date
                         ' input matches rows whose DateFrom or DateTo is exactly that day, not a
                         ' range.
-                        strSearch &= " DateFrom = #" & Format(keyWObj, "MM/dd/yyyy") & "# or "
-                        strSearch &= " DateTo = #" & Format(keyWObj, "MM/dd/yyyy") & "# "
+                        strSearch &= " DateFrom = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# or "
+                        strSearch &= " DateTo = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# "
                     End If
                     cnt += 1
                 End If
@@ -71,8 +71,8 @@ Partial Public Class frmMegaSearch
                     If Not IsDate(keyWObj) Then
                         strSearch &= " Keywords like '%" & Replace(keyWObj, "'", "''") & "%' "
                     Else
-                        strSearch &= " DateFrom = #" & Format(keyWObj, "MM/dd/yyyy") & "# or "
-                        strSearch &= " DateTo = #" & Format(keyWObj, "MM/dd/yyyy") & "# "
+                        strSearch &= " DateFrom = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# or "
+                        strSearch &= " DateTo = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# "
                     End If
                     cnt += 1
                 End If
@@ -97,8 +97,8 @@ Partial Public Class frmMegaSearch
                     If Not IsDate(keyWObj) Then
                         strSearch &= " Keywords like '%" & Replace(keyWObj, "'", "''") & "%' "
                     Else
-                        strSearch &= " DateFrom = #" & Format(keyWObj, "MM/dd/yyyy") & "# or "
-                        strSearch &= " DateTo = #" & Format(keyWObj, "MM/dd/yyyy") & "# "
+                        strSearch &= " DateFrom = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# or "
+                        strSearch &= " DateTo = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# "
                     End If
                     cnt += 1
                 End If
@@ -123,8 +123,8 @@ Partial Public Class frmMegaSearch
                     If Not IsDate(keyWObj) Then
                         strSearch &= " Keywords like '%" & Replace(keyWObj, "'", "''") & "%' "
                     Else
-                        strSearch &= " DateFrom = #" & Format(keyWObj, "MM/dd/yyyy") & "# or "
-                        strSearch &= " DateTo = #" & Format(keyWObj, "MM/dd/yyyy") & "# "
+                        strSearch &= " DateFrom = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# or "
+                        strSearch &= " DateTo = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# "
                     End If
                     cnt += 1
                 End If
@@ -149,8 +149,8 @@ Partial Public Class frmMegaSearch
                     If Not IsDate(keyWObj) Then
                         strSearch &= " Keywords like '%" & Replace(keyWObj, "'", "''") & "%' "
                     Else
-                        strSearch &= " DateFrom = #" & Format(keyWObj, "MM/dd/yyyy") & "# or "
-                        strSearch &= " DateTo = #" & Format(keyWObj, "MM/dd/yyyy") & "# "
+                        strSearch &= " DateFrom = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# or "
+                        strSearch &= " DateTo = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# "
                     End If
                     cnt += 1
                 End If
@@ -177,8 +177,8 @@ Partial Public Class frmMegaSearch
                         ' below exposes the same column names from several tables.
                         strSearch &= " alphabetical.Keywords like '%" & Replace(keyWObj, "'", "''") & "%' "
                     Else
-                        strSearch &= " alphabetical.DateFrom = #" & Format(keyWObj, "MM/dd/yyyy") & "# or "
-                        strSearch &= " alphabetical.DateTo = #" & Format(keyWObj, "MM/dd/yyyy") & "# "
+                        strSearch &= " alphabetical.DateFrom = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# or "
+                        strSearch &= " alphabetical.DateTo = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# "
                     End If
                     cnt += 1
                 End If
@@ -213,8 +213,8 @@ Partial Public Class frmMegaSearch
                     If Not IsDate(keyWObj) Then
                         strSearch &= " Keywords like '%" & Replace(keyWObj, "'", "''") & "%' "
                     Else
-                        strSearch &= " DateFrom = #" & Format(keyWObj, "MM/dd/yyyy") & "# or "
-                        strSearch &= " DateTo = #" & Format(keyWObj, "MM/dd/yyyy") & "# "
+                        strSearch &= " DateFrom = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# or "
+                        strSearch &= " DateTo = #" & Format(CDate(keyWObj), "MM/dd/yyyy") & "# "
                     End If
                     cnt += 1
                 End If
@@ -393,7 +393,7 @@ Partial Public Class frmMegaSearch
                 End If
                 ' The DDQ table is aliased M, so the keyword filter must use M.Keywords. These
                 ' results are ordered by ODate rather than the pid/gid/id order used elsewhere.
-                SQLStr = "SELECT M.ID, M.Heading, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,M.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID WHERE " & strSearch & " order by M.ODate"
+                SQLStr = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,M.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID WHERE " & strSearch & " order by M.ODate"
                 rsDDQs = New ADODB.Recordset
                 If cn.State = ObjectStateEnum.adStateClosed Then
                     cn.Open()
@@ -432,7 +432,7 @@ Partial Public Class frmMegaSearch
             html &= "<table width='100%' border='0' cellspacing='0' cellpadding='0' >"
             html &= "<tr>"
             html &= "<td class=listnos>"
-            html &= " <b>Total Records Found - <font>" & rsScheduleA.RecordCount + rsScheduleB.RecordCount + rsScheduleC.RecordCount + rsScheduleD.RecordCount + rsScheduleE.RecordCount + rsAlphabetical.RecordCount + rsActs.RecordCount + rsRules.RecordCount + rsNotifications.RecordCount + rsCirculars.RecordCount + rsForms.RecordCount + rsFormsNoti.RecordCount + rsDDQs.RecordCount & "</b><br>"
+            html &= " <b>Total Records Found - <font>" & rsScheduleA.RecordCount + rsScheduleB.RecordCount + rsScheduleC.RecordCount + rsScheduleD.RecordCount + rsScheduleE.RecordCount + rsAlphabetical.RecordCount + rsActs.RecordCount + rsRules.RecordCount + rsNotifications.RecordCount + rsCirculars.RecordCount + rsInternalCirculars.RecordCount + rsForms.RecordCount + rsFormsNoti.RecordCount + rsFormsPT.RecordCount + rsDDQs.RecordCount + rsPrintableList.RecordCount & "</b><br>"
             If rsScheduleA.RecordCount <> 0 Then
                 ' Each link's searchtype value is the token tested below to choose the detail
                 ' section. The test is case-insensitive, so ScheduleA matches SCHEDULEA and

@@ -198,8 +198,8 @@ Partial Public Class frmMegaSearch
                     Case "CIRCULARS"
                         sql = "SELECT id,CircularNO,CDate,Subject From Circular where (" & hl & ") order by val(pid),gid,id"
                     Case "DDQS"
-                        sql = "SELECT M.ID, M.Heading, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & hl & ") order by val(M.pid),M.gid,M.id"
-                        sql = "SELECT M.ID, M.Heading, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & hl & ") order by M.ODate"
+                        sql = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & hl & ") order by val(M.pid),M.gid,M.id"
+                        sql = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & hl & ") order by M.ODate"
                     Case "NOTIFICATIONS"
                         ' Only Notifications and the Schedule cases apply the year filter yh.
                         sql = "SELECT ID,NotificationID,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption,Authority From Notifications where (" & hl & " and " & yh & ") order by val(pid),gid,id"
@@ -372,10 +372,12 @@ Partial Public Class frmMegaSearch
             ' starts from empty controls. Page calls with fromMenu False do not read these
             ' controls.
             SearchIN.Text = ""
+            SearchIN.SelectedIndex = -1
             SearchField.Items.Clear()
             SearchField.Text = ""
             strQ.Text = ""
             cboMatch.Text = ""
+            cboMatch.SelectedIndex = -1
 
         End Try
     End Sub

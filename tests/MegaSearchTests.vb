@@ -1,7 +1,7 @@
 ''' <summary>
-''' The three searches of the mega search form, run from its buttons behind the licence check. The
-''' browser stand-in is not in this branch, so a page link is followed by calling what frmhtml's
-''' Navigated routing calls for it.
+''' The three searches of the mega search form, run from its buttons behind the licence check. A
+''' page link is followed as a user clicks it, or by calling what frmhtml's Navigated routing calls
+''' for it.
 ''' </summary>
 Public Class MegaSearchTests
     Implements IDisposable
@@ -29,7 +29,6 @@ Public Class MegaSearchTests
     End Function
 
     Private Sub Search(ByVal text As String, Optional ByVal field As String = Nothing, Optional ByVal section As String = "Schedule-A")
-        f.SearchIN.SelectedIndex = -1 ' Mono keeps the index when a search clears the text (.NET sets -1)
         f.SearchIN.SelectedIndex = f.SearchIN.FindStringExact(section)
         If field IsNot Nothing Then f.SearchField.SelectedIndex = f.SearchField.FindStringExact(field)
         f.strQ.Text = text
@@ -67,6 +66,46 @@ Public Class MegaSearchTests
         Assert.Contains("Searchlist.html?pg=2&searchtype=schedulea", Page("SearchList.html"))
         f.SearchList(2, "schedulea", "", False, 1)
         Assert.Contains("hand or animal", Page("SearchList.html"))
+    End Sub
+
+    <Fact>
+    Public Sub TwoSpecificSearchesInARowInTheSameSectionBothListTheirRows()
+        For Each word In {"agricultural", "books"}
+            Search(word)
+            Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdSearch.PerformClick()))
+            Assert.Contains(word, Page("MegaList.html"), StringComparison.OrdinalIgnoreCase)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DdqSearchesListTheMatchingDdqsAndTheirLinksOpenThem()
+        Search("Publishers", section:="DDQs")
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdSearch.PerformClick()))
+        Pump()
+        Follow(My.MyProject.Forms.frmhtml, "Sample Publishers Ltd")
+        Assert.Contains("Printed books fall in entry A-2", Shown(My.MyProject.Forms.frmhtml))
+        f.strKeyWord.Text = "ddq"
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdKeyWordSearch.PerformClick()))
+        Pump()
+        Follow(My.MyProject.Forms.frmhtml, "DDQs - 3")
+        Follow(My.MyProject.Forms.frmhtml, "Rate of tax on printed books")
+        Assert.Contains("Sample Publishers Ltd", Shown(My.MyProject.Forms.frmhtml))
+    End Sub
+
+    <Fact>
+    Public Sub SmartSearchTotalsEverySectionItLists()
+        f.strKeyWord.Text = "visits"
+        f.cmdKeyWordSearch.PerformClick()
+        Dim listed As Integer = Text.RegularExpressions.Regex.Matches(Page("SearchList.html"), " - (\d+)</a>").Cast(Of Text.RegularExpressions.Match)().Sum(Function(m) CInt(m.Groups(1).Value))
+        Assert.Contains("Internal Circulars - ", Page("SearchList.html"))
+        Assert.Contains("Total Records Found - <font>" & listed & "<", Page("SearchList.html"))
+    End Sub
+
+    <Fact>
+    Public Sub ADateKeywordListsTheRowsOfThatDate()
+        f.strKeyWord.Text = "04/01/2006"
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdKeyWordSearch.PerformClick()))
+        Assert.Equal(2, MdlMain.rsNotifications.RecordCount) ' N-1 as amended and N-4, both from 1-4-2006
     End Sub
 
     <Fact>
@@ -115,8 +154,11 @@ Public Class MegaSearchTests
                                                                       f.cmdKeyWordSearch.PerformClick()
                                                                       f.cmdSearch.PerformClick()
                                                                       f.cmdAlphaSearch.PerformClick()
+                                                                      f.strQ.Text = "agricultural" ' and no section chosen
+                                                                      f.cmdSearch.PerformClick()
                                                                   End Sub)
-        Assert.Equal(3, texts.Count) ' Mono draws a message box's text, so only the boxes are counted
+        Assert.Equal(4, texts.Count)
+        Assert.Equal("Please Select the search section", texts(3))
         Assert.Null(MdlMain.rsScheduleA)
         Assert.Null(MdlMain.rsMegaSearch)
         Assert.Null(MdlMain.rsAlphaSearch)
