@@ -338,8 +338,8 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
-        ' Exits without the Login_User decrement performed by ExitToolStrip_Click.
-        Application.Exit()
+        ' Closes the main window, so frmMainMDI_FormClosing asks, lowers Login_User and ends.
+        Me.Close()
     End Sub
 
     Private Sub CheckUpdatesToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckUpdatesToolStripMenuItem1.Click
@@ -381,8 +381,8 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub CloseMeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseMeToolStripMenuItem.Click
-        ' Same exit path as ToolStripButton3, so the login count is not decremented.
-        Application.Exit()
+        ' Same exit path as ToolStripButton3: FormClosing lowers the login count.
+        Me.Close()
     End Sub
 
     Private Sub MinimiseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MinimiseToolStripMenuItem.Click

@@ -65,28 +65,41 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Exit ends the process with End, so the click runs in a child process: this same test, run by
-    ''' the same runner with EXIT_CHILD set. The parent then reads the count the child left.
-    ''' </summary>
     <Fact>
     Public Sub ExitLowersLoginUserAndEndsTheProgram()
+        LowersLoginUserAndEnds(NameOf(ExitLowersLoginUserAndEndsTheProgram), Sub(main) main.ExitToolStrip.PerformClick())
+    End Sub
+
+    ''' <summary>The toolbar's Close closes the window, whose closing asks, lowers the count and ends.</summary>
+    <Fact>
+    Public Sub ToolbarCloseLowersLoginUserAndEndsTheProgram()
+        LowersLoginUserAndEnds(NameOf(ToolbarCloseLowersLoginUserAndEndsTheProgram), Sub(main) main.ToolStripButton3.PerformClick())
+    End Sub
+
+    ''' <summary>
+    ''' Exit and the window's closing end the process with End, so the click runs in a child process:
+    ''' the calling test, run by the same runner with EXIT_CHILD set. The parent then reads the count
+    ''' the child left.
+    ''' </summary>
+    Private Sub LowersLoginUserAndEnds(ByVal test As String, ByVal click As Action(Of frmMainMDI))
         If Environment.GetEnvironmentVariable("EXIT_CHILD") = "1" Then
             Dim main As frmMainMDI = OpenMain()
-            Answering(DialogResult.Yes, Sub() main.ExitToolStrip.PerformClick())
+            Answering(DialogResult.Yes, Sub() click(main))
             Return
         End If
         FreshDatabase()
         Execute("insert into User_Details (Login_User) values (3)")
         Try
-            Dim psi As New ProcessStartInfo("mono", "xunit.console.exe ViewerVAT.Tests.dll -noappdomain -method " & GetType(MainWindowTests).FullName & ".ExitLowersLoginUserAndEndsTheProgram") With {
+            Dim psi As New ProcessStartInfo("mono", "xunit.console.exe ViewerVAT.Tests.dll -noappdomain -method " & GetType(MainWindowTests).FullName & "." & test) With {
                 .UseShellExecute = False, .WorkingDirectory = Folder, .RedirectStandardOutput = True}
             psi.EnvironmentVariables("EXIT_CHILD") = "1"
             Dim output As New Text.StringBuilder()
             Using p As Process = Process.Start(psi)
                 AddHandler p.OutputDataReceived, Sub(s, e) output.AppendLine(e.Data)
                 p.BeginOutputReadLine()
-                Assert.True(p.WaitForExit(60000))
+                Dim ended As Boolean = p.WaitForExit(60000)
+                If Not ended Then p.Kill()
+                Assert.True(ended)
             End Using
             ' The runner prints its summary only if the test returned; End stops it first.
             Assert.DoesNotContain("Total:", output.ToString())
