@@ -42,6 +42,25 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub ToolbarAboutUsShowsTheAboutWindow()
+        Dim main As frmMainMDI = OpenMain()
+        Try
+            main.AboutUsToolStripMenuItem.PerformClick()
+            ' The About window opens on the tick of the timer the click enables.
+            For i As Integer = 1 To 20
+                Threading.Thread.Sleep(10)
+                Pump()
+            Next
+            Assert.Contains(main.OwnedForms, Function(f) TypeOf f Is frmAbout AndAlso f.Visible)
+        Finally
+            For Each f As Form In main.OwnedForms
+                f.Close()
+            Next
+            main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UpdateCheckWithoutAConnectionSaysSoInsteadOfOpeningTheWindow()
         Dim main As frmMainMDI = OpenMain()
         Try
