@@ -354,7 +354,7 @@ Public Class frmProductActivation
 
     Private Sub btnBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBack.Click
         frmRegistration.Show()
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>

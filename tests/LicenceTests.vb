@@ -61,6 +61,40 @@ Public Class LicenceTests
         Assert.True(CDate(user.Rows(0)("End_Date").ToString) > Date.Today.AddYears(1))
     End Sub
 
+    ''' <summary>
+    ''' Save opens activation modally; a timer answers the saved message and presses Back there. The
+    ''' activation form is a new one, as at a first start (one that ended a dialog before keeps its
+    ''' DialogResult, and under Mono that alone lets the forms its dialog disabled come back).
+    ''' </summary>
+    <Fact>
+    Public Sub BackFromActivationLeavesRegistrationVisibleAndEnabled()
+        FreshDatabase()
+        My.MyProject.Forms.frmProductActivation = Nothing
+        Dim reg As frmRegistration = My.MyProject.Forms.frmRegistration
+        Dim act As frmProductActivation = My.MyProject.Forms.frmProductActivation
+        reg.Show()
+        reg.username.Text = "Test Firm"
+        reg.No_of_Licenses.Text = "2"
+        Dim t As New Timer() With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.GetType().Name.Contains("MessageBox")).ToList()
+                                   box.DialogResult = DialogResult.OK
+                               Next
+                               If act.Visible Then act.btnBack.PerformClick()
+                           End Sub
+        t.Start()
+        Try
+            reg.btnSave.PerformClick()
+            Pump()
+            Assert.False(act.Visible)
+            Assert.True(reg.Visible)
+            Assert.True(reg.Enabled)
+        Finally
+            t.Stop()
+            reg.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub StartOpensActivationWhenRegisteredAndAWrongCodeIsRefused()
         FreshDatabase()
