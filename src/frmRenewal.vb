@@ -113,6 +113,9 @@ Public Class frmRenewal
             MessageBox.Show("Renewal Ok 118:" & ex.Message)
         End Try
     End Sub
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+        Application.Exit()
+    End Sub
     Private Sub txtAct1_Change()
     End Sub
     Private Sub txtAct1_KeyPress(ByVal KeyAscii As Integer)
