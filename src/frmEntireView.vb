@@ -275,10 +275,9 @@ Public Class frmEntireView
         ' The first filter entry lists both *.html and *.rtf. AddExtension is False in the
         ' designer, so the name is used as typed.
         SaveFileDialog1.Filter = "HTML (*.html) |*.html;*.rtf|(*.txt) |*.txt|(*.*) |*.*"
-        SaveFileDialog1.ShowDialog()
-        ' A copy is made only when a page has been chosen and the dialog holds a file name. Save
-        ' copies the HTML file on disk, not the page as rendered or zoomed.
-        If gsLogFile <> "" And SaveFileDialog1.FileName <> "" Then
+        ' A copy is made only when the dialog is answered OK, a page has been chosen and the dialog
+        ' holds a file name. Save copies the HTML file on disk, not the page as rendered or zoomed.
+        If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK And gsLogFile <> "" And SaveFileDialog1.FileName <> "" Then
             FileCopy(gsLogFile, SaveFileDialog1.FileName)
             ' Later saves copy from this saved file, not from the html folder.
             gsLogFile = SaveFileDialog1.FileName

@@ -77,6 +77,27 @@ Public Class PageWindowTests
         End Try
     End Sub
 
+    ''' <summary>The dialog keeps the name of the last save; Cancel after choosing another page must not copy it there.</summary>
+    <Fact>
+    Public Sub EntireViewSaveAnsweredCancelLeavesTheSavedFileUnchanged()
+        Dim main As frmMainMDI = OpenMain()
+        main.UtilitiesEntireView.PerformClick()
+        Dim view As frmEntireView = My.MyProject.Forms.frmEntireView
+        Dim saved As String = Path.Combine(Folder, "EntireViewB.html")
+        File.Delete(saved)
+        Try
+            view.btnSchB.PerformClick()
+            SavingAs(saved, Sub() view.toolsave.PerformClick())
+            Dim earlier As String = File.ReadAllText(saved)
+            view.btnSchC.PerformClick()
+            Answering(DialogResult.Cancel, Sub() view.toolsave.PerformClick())
+            Assert.Equal(earlier, File.ReadAllText(saved))
+        Finally
+            view.Close()
+            main.Hide()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ReplaceNoteNumbersTheNoteImagesOnFromTheCountAndKeepsQuotes()
         MdlMain.notecnt = 2
@@ -84,6 +105,24 @@ Public Class PageWindowTests
                      MdlMain.replaceNote("a <IMG src='note.jpg'> it's <IMG src='note.jpg'>."))
         Assert.Equal(4, MdlMain.notecnt)
         Assert.Equal("no note", MdlMain.replaceNote("no note"))
+    End Sub
+
+    ''' <summary>Runs the action while a timer answers its save dialog as a user does: types the name and presses Save.</summary>
+    Private Shared Sub SavingAs(ByVal name As String, ByVal action As Action)
+        Dim t As New Timer() With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                   dialog.Controls.OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+                                   dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
     End Sub
 
 End Class
