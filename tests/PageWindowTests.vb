@@ -57,6 +57,26 @@ Public Class PageWindowTests
     End Sub
 
     <Fact>
+    Public Sub PreviewSavesIntoTheOfferedStoredFolder()
+        Dim main As frmMainMDI = OpenMain()
+        Dim page As frmhtml = My.MyProject.Forms.frmhtml
+        Dim saved As String = Path.Combine(Folder, "stored", "Recorded.html")
+        File.Delete(saved)
+        Try
+            main.MvatScheduleA.PerformClick()
+            page.btnshow.PerformClick()
+            Pump()
+            SavingAs("Recorded.html", Sub() My.MyProject.Forms.frmHTMLPreview.btnSave.PerformClick())
+            Assert.Equal(File.ReadAllText(Path.Combine(Folder, "Stored", "TempPrn$.html")), File.ReadAllText(saved))
+        Finally
+            File.Delete(saved)
+            My.MyProject.Forms.frmHTMLPreview.Close()
+            page.Close()
+            main.Hide()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EntireViewWritesScheduleAAsOnePageAndShowsIt()
         Dim main As frmMainMDI = OpenMain()
         main.UtilitiesEntireView.PerformClick()
@@ -93,6 +113,7 @@ Public Class PageWindowTests
             Answering(DialogResult.Cancel, Sub() view.toolsave.PerformClick())
             Assert.Equal(earlier, File.ReadAllText(saved))
         Finally
+            File.Delete(saved)
             view.Close()
             main.Hide()
         End Try
