@@ -544,6 +544,7 @@ Partial Class frmMainMDI
         Me.RuleFormsStayOrder.BackColor = System.Drawing.SystemColors.ButtonFace
         Me.RuleFormsStayOrder.Name = "RuleFormsStayOrder"
         Me.RuleFormsStayOrder.Size = New System.Drawing.Size(220, 22)
+        Me.RuleFormsStayOrder.Tag = "Stay Order"
         Me.RuleFormsStayOrder.Text = "StayOrder"
         '
         'RuleFormsTaxClearance

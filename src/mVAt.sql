@@ -300,7 +300,8 @@ INSERT INTO vForm (ID,FormType,Subject,FormName,Heading,ActualForm,LinkedRule,Li
  (26,'R','Return/Composition','Form 234','Return for composition dealers','','','','','','','',0,42,0,''),
  (27,'R','TDS','Form 402','Certificate of tax deducted at source','','','','','','','',0,43,0,''),
  (28,'P','luxury Tax','Form LT-A','Application under the luxury tax','','','','','','','',0,44,0,''),
- (29,'P','Other misc. Form','Form M-1','Other miscellaneous form','','','','','','','',0,45,0,'');
+ (29,'P','Other misc. Form','Form M-1','Other miscellaneous form','','','','','','','',0,45,0,''),
+ (30,'R','Stay Order','Form 304','Order of stay of recovery','','','','','','','',0,46,0,'');
 
 -- ---------------------------------------------------------------- List (printable lists)
 CREATE TABLE List (

@@ -124,8 +124,11 @@ Public Class SectionCTests
                 Dim misc As Boolean = item.Name.StartsWith("Misc")
                 item.PerformClick()
                 Pump()
-                Dim subject As String = If(item.Tag Is Nothing OrElse CStr(item.Tag) = "all", "", " and subject like '" & CStr(item.Tag) & "'")
-                Assert.Equal(Latest("vForm", "FormType='" & If(misc, "P", "R") & "'" & subject), Ids(page, If(misc, "VFormsP.html", "vForms.html")))
+                ' Only All / Default lists every form; each subject item (StayOrder too) lists its own.
+                Dim subject As String = If(item.Name.EndsWith("AllDefault"), "", " and subject like '" & CStr(item.Tag) & "'")
+                Dim forms As List(Of Long) = Latest("vForm", "FormType='" & If(misc, "P", "R") & "'" & subject)
+                Assert.NotEmpty(forms)
+                Assert.Equal(forms, Ids(page, If(misc, "VFormsP.html", "vForms.html")))
             Next
         Finally
             page.Close()
