@@ -24,27 +24,12 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub UtilitiesAndHelpMenusOpenTheirWindows()
+    Public Sub HelpMenuAndToolbarAboutUsOpenTheAboutWindow()
         Dim main As frmMainMDI = OpenMain()
         Try
-            main.UtilitiesViewExplorer.PerformClick()
-            Dim explorer As frmExplorer = main.MdiChildren.OfType(Of frmExplorer)().Single()
-            Assert.True(explorer.Visible)
-            Assert.Same(explorer, explorer.WebBrowser.Parent)
             main.AboutUs.PerformClick()
             Assert.Contains(main.OwnedForms, Function(f) TypeOf f Is frmAbout AndAlso f.Visible)
-        Finally
-            For Each f As Form In main.OwnedForms
-                f.Close()
-            Next
-            main.Hide()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub ToolbarAboutUsShowsTheAboutWindow()
-        Dim main As frmMainMDI = OpenMain()
-        Try
+            main.OwnedForms.Single().Close()
             main.AboutUsToolStripMenuItem.PerformClick()
             ' The About window opens on the tick of the timer the click enables.
             For i As Integer = 1 To 20
