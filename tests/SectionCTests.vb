@@ -1,200 +1,135 @@
 ''' <summary>Circulars, internal circulars, rule, notification and misc forms, run from their menus.</summary>
 Public Class SectionCTests
+    Inherits PageWindowTest
 
     <Fact>
     Public Sub CircularsPageToAnAmendedCircularItsEarlierOneAndBack()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
         MdlMain.glPageSize = 1
-        Try
-            main.CircularAllDefault.PerformClick()
-            Pump()
-            Assert.EndsWith("/HTML/CircularHome.html", page.WebBrowser.Url.AbsoluteUri)
-            Assert.Contains("Page 1 of 3", Shown(page))
-            Assert.Contains("Circular 3T of 2006", Shown(page))
-            Follow(page, "3")
-            Follow(page, "Circular 1T of 2006 (Addendum)")
-            Assert.EndsWith("/html/2Circulars.html", page.WebBrowser.Url.AbsoluteUri)
-            Assert.Contains("Agents must register separately.", Shown(page))
-            Follow(page, "Circular 1T of 2006")
-            Assert.Contains("Guidelines on the registration of dealers.", Shown(page))
-            page.btnBack.PerformClick()
-            Pump()
-            Assert.EndsWith("/html/2Circulars.html", page.WebBrowser.Url.AbsoluteUri)
-        Finally
-            MdlMain.glPageSize = 0
-            page.Close()
-            main.Hide()
-        End Try
+        main.CircularAllDefault.PerformClick()
+        Pump()
+        Assert.EndsWith("/HTML/CircularHome.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Contains("Page 1 of 3", Shown(page))
+        Assert.Contains("Circular 3T of 2006", Shown(page))
+        Follow(page, "3")
+        Follow(page, "Circular 1T of 2006 (Addendum)")
+        Assert.EndsWith("/html/2Circulars.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Contains("Agents must register separately.", Shown(page))
+        Follow(page, "Circular 1T of 2006")
+        Assert.Contains("Guidelines on the registration of dealers.", Shown(page))
+        page.btnBack.PerformClick()
+        Pump()
+        Assert.EndsWith("/html/2Circulars.html", page.WebBrowser.Url.AbsoluteUri)
     End Sub
 
     <Fact>
     Public Sub EachCircularWiseItemListsTheCircularsOfItsFlag()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
-        Try
-            For Each w In {(main.CircularActWise, "Act"), (main.CircularRuleWise, "Rule"), (main.CircularNotificationWise, "Notification"), (main.CircularScheduleWise, "Schedule"),
-                           (main.CircularListWise, "List"), (main.CircularDDQWise, "DDQ"), (main.CircularFormWise, "Form")}
-                w.Item1.PerformClick()
-                Pump()
-                Assert.Contains(w.Item2 & " wise", Shown(page))
-                Assert.Equal(Latest("Circular", w.Item2 & "wise=1"), Ids(page, "Circulars.html"))
-            Next
-        Finally
-            page.Close()
-            main.Hide()
-        End Try
+        For Each w In {(main.CircularActWise, "Act"), (main.CircularRuleWise, "Rule"), (main.CircularNotificationWise, "Notification"), (main.CircularScheduleWise, "Schedule"),
+                       (main.CircularListWise, "List"), (main.CircularDDQWise, "DDQ"), (main.CircularFormWise, "Form")}
+            w.Item1.PerformClick()
+            Pump()
+            Assert.Contains(w.Item2 & " wise", Shown(page))
+            Assert.Equal(Latest("Circular", w.Item2 & "wise=1"), Ids(page, "Circulars.html"))
+        Next
     End Sub
 
     <Fact>
     Public Sub GoToListsInStepOpenTheChosenCircular()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
-        Try
-            main.CircularAllDefault.PerformClick()
-            Pump()
-            Assert.Equal(Latest("Circular", "1=1").Count, page.cbo2.Items.Count)
-            page.cbo2.SelectedIndex = 2
-            Assert.Equal(2, page.cbo1.SelectedIndex)
-            page.btnGo.PerformClick()
-            Pump()
-            Assert.EndsWith("/html/2Circulars.html", page.WebBrowser.Url.AbsoluteUri)
-        Finally
-            page.Close()
-            main.Hide()
-        End Try
+        main.CircularAllDefault.PerformClick()
+        Pump()
+        Assert.Equal(Latest("Circular", "1=1").Count, page.cbo2.Items.Count)
+        page.cbo2.SelectedIndex = 2
+        Assert.Equal(2, page.cbo1.SelectedIndex)
+        page.btnGo.PerformClick()
+        Pump()
+        Assert.EndsWith("/html/2Circulars.html", page.WebBrowser.Url.AbsoluteUri)
     End Sub
 
     <Fact>
     Public Sub InternalCircularsFromTheToolbarToARevisionThenGoFromThere()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
         MdlMain.glPageSize = 1
-        Try
-            main.toolIntCirculars.PerformClick()
-            Pump()
-            Assert.EndsWith("/HTML/InternalCircularHome.html", page.WebBrowser.Url.AbsoluteUri)
-            Assert.Contains("Page 1 of 2", Shown(page))
-            Follow(page, "Internal Circular 2 of 2006 (Revised)")
-            Assert.EndsWith("/html/3InternalCircularHome.html", page.WebBrowser.Url.AbsoluteUri)
-            Assert.Contains("Officers shall record every visit in the register.", Shown(page))
-            Assert.Contains("Internal Circular 2 of 2006", Links(page).Select(Function(b) b.Text))
-            ' The detail page's go-to lists still open the chosen circular.
-            page.cbo1.SelectedIndex = 0
-            page.btnGo.PerformClick()
-            Pump()
-            Assert.EndsWith("/html/1InternalCircularHome.html", page.WebBrowser.Url.AbsoluteUri)
-        Finally
-            MdlMain.glPageSize = 0
-            page.Close()
-            main.Hide()
-        End Try
+        main.toolIntCirculars.PerformClick()
+        Pump()
+        Assert.EndsWith("/HTML/InternalCircularHome.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Contains("Page 1 of 2", Shown(page))
+        Follow(page, "Internal Circular 2 of 2006 (Revised)")
+        Assert.EndsWith("/html/3InternalCircularHome.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Contains("Officers shall record every visit in the register.", Shown(page))
+        Assert.Contains("Internal Circular 2 of 2006", Links(page).Select(Function(b) b.Text))
+        ' The detail page's go-to lists still open the chosen circular.
+        page.cbo1.SelectedIndex = 0
+        page.btnGo.PerformClick()
+        Pump()
+        Assert.EndsWith("/html/1InternalCircularHome.html", page.WebBrowser.Url.AbsoluteUri)
     End Sub
 
     <Fact>
     Public Sub RuleFormsPageToARevisedFormWithItsEarlierOne()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
         MdlMain.glPageSize = 1
-        Try
-            main.RuleFormsAllDefault.PerformClick()
-            Pump()
-            Dim forms As Integer = Latest("vForm", "FormType='R'").Count
-            Assert.Contains("Page 1 of " & forms, Shown(page))
-            Assert.Equal(forms, page.cbo2.Items.Count)
-            Follow(page, "2")
-            Assert.Contains("Return of turnover", Shown(page))
-            Follow(page, "1")
-            Follow(page, "Application for registration (revised)")
-            Assert.EndsWith("/html/2vForms.html", page.WebBrowser.Url.AbsoluteUri)
-            Assert.Contains("Form 101 - Application for registration", Links(page).Select(Function(b) b.Text))
-        Finally
-            MdlMain.glPageSize = 0
-            page.Close()
-            main.Hide()
-        End Try
+        main.RuleFormsAllDefault.PerformClick()
+        Pump()
+        Dim forms As Integer = Latest("vForm", "FormType='R'").Count
+        Assert.Contains("Page 1 of " & forms, Shown(page))
+        Assert.Equal(forms, page.cbo2.Items.Count)
+        Follow(page, "2")
+        Assert.Contains("Return of turnover", Shown(page))
+        Follow(page, "1")
+        Follow(page, "Application for registration (revised)")
+        Assert.EndsWith("/html/2vForms.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Contains("Form 101 - Application for registration", Links(page).Select(Function(b) b.Text))
     End Sub
 
     <Fact>
     Public Sub EachRuleFormsAndMiscFormsItemListsItsSubjectsForms()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
-        Try
-            For Each item In main.RuleFormsToolStripMenuItem.DropDownItems.OfType(Of ToolStripMenuItem)().Concat(main.MiscFormsToolStripMenuItem.DropDownItems.OfType(Of ToolStripMenuItem)())
-                Dim misc As Boolean = item.Name.StartsWith("Misc")
-                item.PerformClick()
-                Pump()
-                ' Only All / Default lists every form; each subject item (StayOrder too) lists its own.
-                Dim subject As String = If(item.Name.EndsWith("AllDefault"), "", " and subject like '" & CStr(item.Tag) & "'")
-                Dim forms As List(Of Long) = Latest("vForm", "FormType='" & If(misc, "P", "R") & "'" & subject)
-                Assert.NotEmpty(forms)
-                Assert.Equal(forms, Ids(page, If(misc, "VFormsP.html", "vForms.html")))
-            Next
-        Finally
-            page.Close()
-            main.Hide()
-        End Try
+        For Each item In main.RuleFormsToolStripMenuItem.DropDownItems.OfType(Of ToolStripMenuItem)().Concat(main.MiscFormsToolStripMenuItem.DropDownItems.OfType(Of ToolStripMenuItem)())
+            Dim misc As Boolean = item.Name.StartsWith("Misc")
+            item.PerformClick()
+            Pump()
+            ' Only All / Default lists every form; each subject item (StayOrder too) lists its own.
+            Dim subject As String = If(item.Name.EndsWith("AllDefault"), "", " and subject like '" & CStr(item.Tag) & "'")
+            Dim forms As List(Of Long) = Latest("vForm", "FormType='" & If(misc, "P", "R") & "'" & subject)
+            Assert.NotEmpty(forms)
+            Assert.Equal(forms, Ids(page, If(misc, "VFormsP.html", "vForms.html")))
+        Next
     End Sub
 
     <Fact>
     Public Sub EditableFormLinkOpensTheFormFileAndStaysOnTheList()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
-        Try
-            main.RuleFormsTaxClearance.PerformClick()
-            Pump()
-            ' No Reports folder ships here, so the start of the form's program fails and says so.
-            Dim boxes As List(Of String) = Answering(DialogResult.OK, Sub() Follow(page, "Form 401"))
-            Assert.Equal({"Error:Cannot find the specified file"}, boxes)
-            Pump()
-            Assert.EndsWith("/HTML/vFormsHome.html", page.WebBrowser.Url.AbsoluteUri)
-        Finally
-            page.Close()
-            main.Hide()
-        End Try
+        main.RuleFormsTaxClearance.PerformClick()
+        Pump()
+        ' No Reports folder ships here, so the start of the form's program fails and says so.
+        Dim boxes As List(Of String) = Answering(DialogResult.OK, Sub() Follow(page, "Form 401"))
+        Assert.Equal({"Error:Cannot find the specified file"}, boxes)
+        Pump()
+        Assert.EndsWith("/HTML/vFormsHome.html", page.WebBrowser.Url.AbsoluteUri)
     End Sub
 
     <Fact>
     Public Sub NotificationFormsToARevisedFormThenGo()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
-        Try
-            main.ToolNotiForms.PerformClick()
-            Pump()
-            Assert.EndsWith("/HTML/vFormsNHome.html", page.WebBrowser.Url.AbsoluteUri)
-            Assert.Equal(Latest("vForm", "FormType='N'"), Ids(page, "vFormsN.html"))
-            Follow(page, "Certificate under Notification 1 (revised)")
-            Assert.Contains("Revised certificate for the exemption in Notification 1.", Shown(page))
-            Assert.Contains("Form N-1 - Certificate under Notification 1", Links(page).Select(Function(b) b.Text))
-            page.cbo1.SelectedIndex = 1
-            Assert.Equal(1, page.cbo2.SelectedIndex)
-            page.btnGo.PerformClick()
-            Pump()
-            Assert.EndsWith("/html/11vFormsN.html", page.WebBrowser.Url.AbsoluteUri)
-        Finally
-            page.Close()
-            main.Hide()
-        End Try
+        main.ToolNotiForms.PerformClick()
+        Pump()
+        Assert.EndsWith("/HTML/vFormsNHome.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Equal(Latest("vForm", "FormType='N'"), Ids(page, "vFormsN.html"))
+        Follow(page, "Certificate under Notification 1 (revised)")
+        Assert.Contains("Revised certificate for the exemption in Notification 1.", Shown(page))
+        Assert.Contains("Form N-1 - Certificate under Notification 1", Links(page).Select(Function(b) b.Text))
+        page.cbo1.SelectedIndex = 1
+        Assert.Equal(1, page.cbo2.SelectedIndex)
+        page.btnGo.PerformClick()
+        Pump()
+        Assert.EndsWith("/html/11vFormsN.html", page.WebBrowser.Url.AbsoluteUri)
     End Sub
 
     <Fact>
     Public Sub MiscFormsToARevisedFormAndBackToTheList()
-        Dim main As frmMainMDI = OpenMain()
-        Dim page As frmhtml = My.MyProject.Forms.frmhtml
-        Try
-            main.MiscFormsCSTForms.PerformClick()
-            Pump()
-            Assert.Contains("CST Forms wise", Shown(page))
-            Follow(page, "Declaration for inter-State purchase (revised)")
-            Assert.EndsWith("/html/13VFormsP.html", page.WebBrowser.Url.AbsoluteUri)
-            Assert.Contains("Form C - Declaration for inter-State purchase", Links(page).Select(Function(b) b.Text))
-            page.btnBack.PerformClick()
-            Pump()
-            Assert.EndsWith("/HTML/VFormsPHome.html", page.WebBrowser.Url.AbsoluteUri)
-        Finally
-            page.Close()
-            main.Hide()
-        End Try
+        main.MiscFormsCSTForms.PerformClick()
+        Pump()
+        Assert.Contains("CST Forms wise", Shown(page))
+        Follow(page, "Declaration for inter-State purchase (revised)")
+        Assert.EndsWith("/html/13VFormsP.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Contains("Form C - Declaration for inter-State purchase", Links(page).Select(Function(b) b.Text))
+        page.btnBack.PerformClick()
+        Pump()
+        Assert.EndsWith("/HTML/VFormsPHome.html", page.WebBrowser.Url.AbsoluteUri)
     End Sub
 
     ''' <summary>The ids of a table's rows that no later row of the same pid replaces, in id order.</summary>

@@ -96,3 +96,21 @@ Friend Module TestSupport
     End Function
 
 End Module
+
+''' <summary>
+''' A test run in the page window: the main window opened as the start opens it, and afterwards the
+''' page window closed, the main window hidden and the lists back on one page.
+''' </summary>
+Public MustInherit Class PageWindowTest
+    Implements IDisposable
+
+    Protected ReadOnly main As frmMainMDI = OpenMain()
+    Protected ReadOnly page As frmhtml = My.MyProject.Forms.frmhtml
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MdlMain.glPageSize = 0
+        page.Close()
+        main.Hide()
+    End Sub
+
+End Class
