@@ -9,20 +9,23 @@ Public Class frmExplorer
 
     Private Sub frmExplorer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         tvSections.Nodes.Clear()
+        ' Schedules and forms share a table each; a parameter picks the section's rows.
+        Const schedules As String = "select ID, ScheduleID + ' - ' + Heading from Schedule where individual=false and scheduleType=? order by val(pid),gid,id"
+        Const forms As String = "select ID, FormName + ' - ' + Heading from vForm where FormType=? order by val(pid),gid,id"
         Try
-            AddSection("Schedule A", AddressOf ShowScheduleA, "select ID, ScheduleID + ' - ' + Heading from Schedule where individual=false and scheduleType=? order by val(pid),gid,id", "A")
-            AddSection("Schedule B", AddressOf ShowScheduleB, "select ID, ScheduleID + ' - ' + Heading from Schedule where individual=false and scheduleType=? order by val(pid),gid,id", "B")
-            AddSection("Schedule C", AddressOf ShowScheduleC, "select ID, ScheduleID + ' - ' + Heading from Schedule where individual=false and scheduleType=? order by val(pid),gid,id", "C")
-            AddSection("Schedule D", AddressOf ShowScheduleD, "select ID, ScheduleID + ' - ' + Heading from Schedule where individual=false and scheduleType=? order by val(pid),gid,id", "D")
-            AddSection("Schedule E", AddressOf ShowScheduleE, "select ID, ScheduleID + ' - ' + Heading from Schedule where individual=false and scheduleType=? order by val(pid),gid,id", "E")
+            AddSection("Schedule A", AddressOf ShowScheduleA, schedules, "A")
+            AddSection("Schedule B", AddressOf ShowScheduleB, schedules, "B")
+            AddSection("Schedule C", AddressOf ShowScheduleC, schedules, "C")
+            AddSection("Schedule D", AddressOf ShowScheduleD, schedules, "D")
+            AddSection("Schedule E", AddressOf ShowScheduleE, schedules, "E")
             AddSection("Acts", AddressOf ShowAct, "select ID, ActID + ' - ' + Heading from Acts where individual=false order by val(pid),gid,id")
             AddSection("Rules", AddressOf ShowRule, "select ID, RuleID + ' - ' + Heading from Rules where individual=false order by val(pid),gid,id")
             AddSection("Notifications", AddressOf ShowNotification, "select ID, NotificationID + ' - ' + Heading from Notifications order by val(pid),gid,id")
             AddSection("Circulars", AddressOf ShowCirculars, "select ID, CircularNo + ' - ' + Subject from Circular order by val(pid),gid,id")
             AddSection("Internal Circulars", AddressOf ShowInternalCircular, "select ID, CircularNo + ' - ' + Subject from InternalCircular order by val(pid),gid,id")
-            AddSection("Rule Forms", AddressOf ShowVForm, "select ID, FormName + ' - ' + Heading from vForm where FormType=? order by val(pid),gid,id", "R")
-            AddSection("Notification Forms", AddressOf ShowVFormsN, "select ID, FormName + ' - ' + Heading from vForm where FormType=? order by val(pid),gid,id", "N")
-            AddSection("Misc Forms", AddressOf ShowVFormP, "select ID, FormName + ' - ' + Heading from vForm where FormType=? order by val(pid),gid,id", "P")
+            AddSection("Rule Forms", AddressOf ShowVForm, forms, "R")
+            AddSection("Notification Forms", AddressOf ShowVFormsN, forms, "N")
+            AddSection("Misc Forms", AddressOf ShowVFormP, forms, "P")
             AddSection("DDQs", AddressOf ShowDDQs, "select ID, DDQRefNo + ' - ' + Heading from DDQ order by val(pid),gid,id")
             AddSection("Lists", AddressOf ShowPrintableList, "select ID, ShortNo + ' - ' + Heading from List order by val(pid),gid,id")
         Catch ex As Exception
