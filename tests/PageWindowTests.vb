@@ -130,20 +130,12 @@ Public Class PageWindowTests
 
     ''' <summary>Runs the action while a timer answers its save dialog as a user does: types the name and presses Save.</summary>
     Private Shared Sub SavingAs(ByVal name As String, ByVal action As Action)
-        Dim t As New Timer() With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
-                                   dialog.Controls.OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
-                                   dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
+        WhileTicking(Sub()
+                         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                             dialog.Controls.OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+                             dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+                         Next
+                     End Sub, action)
     End Sub
 
 End Class

@@ -73,18 +73,24 @@ Friend Module TestSupport
     ''' </summary>
     Public Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
         Dim texts As New List(Of String)
+        WhileTicking(Sub()
+                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                             If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
+                                 texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                 f.DialogResult = answer
+                             ElseIf f.Modal Then
+                                 texts.Add(f.GetType().Name)
+                                 f.DialogResult = DialogResult.Cancel
+                             End If
+                         Next
+                     End Sub, action)
+        Return texts
+    End Function
+
+    ''' <summary>Runs the action while a timer on the same thread calls tick: the dialogs the action opens are modal.</summary>
+    Public Sub WhileTicking(ByVal tick As Action, ByVal action As Action)
         Dim t As New Timer() With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
-                                       texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                                       f.DialogResult = answer
-                                   ElseIf f.Modal Then
-                                       texts.Add(f.GetType().Name)
-                                       f.DialogResult = DialogResult.Cancel
-                                   End If
-                               Next
-                           End Sub
+        AddHandler t.Tick, Sub() tick()
         t.Start()
         Try
             action()
@@ -92,8 +98,7 @@ Friend Module TestSupport
             t.Stop()
             t.Dispose()
         End Try
-        Return texts
-    End Function
+    End Sub
 
 End Module
 
