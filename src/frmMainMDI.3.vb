@@ -263,7 +263,7 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Help.Click
-
+        System.Diagnostics.Process.Start("VATViewerHelp.chm")
 
     End Sub
 

@@ -45,6 +45,18 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ''' <summary>Help (F1) asks the shell for the help file as the toolbar's Help does: both fail alike where no viewer is.</summary>
+    <Fact>
+    Public Sub HelpAsksForTheHelpFileAsTheToolbarsHelpDoes()
+        Dim main As frmMainMDI = OpenMain()
+        Try
+            Dim opened = Function(item As ToolStripItem) Record.Exception(Sub() item.PerformClick())?.Message
+            Assert.Equal(opened(main.HelpToolStripMenuItem1), opened(main.Help))
+        Finally
+            main.Hide()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub UpdateCheckWithoutAConnectionSaysSoInsteadOfOpeningTheWindow()
         Dim main As frmMainMDI = OpenMain()

@@ -94,11 +94,14 @@ Public Class SectionCTests
 
     <Fact>
     Public Sub EditableFormLinkOpensTheFormFileAndStaysOnTheList()
+        For Each row As DataRow In Query("select distinct ActualForm from vForm where ActualForm <> ''").Rows
+            Assert.True(File.Exists(Path.Combine(Folder, "Reports", CStr(row(0)))), CStr(row(0)))
+        Next
         main.RuleFormsTaxClearance.PerformClick()
         Pump()
-        ' No Reports folder ships here, so the start of the form's program fails and says so.
+        ' The file is found; with no program registered for it Mono then refuses ("Access denied").
         Dim boxes As List(Of String) = Answering(DialogResult.OK, Sub() Follow(page, "Form 401"))
-        Assert.Equal({"Error:Cannot find the specified file"}, boxes)
+        Assert.DoesNotContain("Error:Cannot find the specified file", boxes)
         Pump()
         Assert.EndsWith("/HTML/vFormsHome.html", page.WebBrowser.Url.AbsoluteUri)
     End Sub
