@@ -1,6 +1,6 @@
 ' Stand-in for ADODB (a COM library that no registry serves and that has no Jet engine here).
-' Compiled into the program's assembly. Connection and Recordset run their SQL on SQLite through
-' the OleDb stand-in (stubs/OleDb.vb); a recordset reads every row at Open, as ADO's client
+' Compiled into the program's assembly. Connection, Command and Recordset run their SQL on SQLite
+' through the OleDb stand-in (stubs/OleDb.vb); a recordset reads every row at Open, as ADO's client
 ' cursor does, and pages them as ADO defines PageSize, PageCount, AbsolutePage and AbsolutePosition.
 Imports System.Data.OleDb
 Imports Mono.Data.Sqlite
@@ -36,6 +36,15 @@ Namespace Global.ADODB
         adPosEOF = -3
     End Enum
 
+    Public Enum DataTypeEnum
+        adDate = 7
+        adVarWChar = 202
+    End Enum
+
+    Public Enum ParameterDirectionEnum
+        adParamInput = 1
+    End Enum
+
     Public Class Connection
         Private sqlite As SqliteConnection
         Public Property ConnectionString As String
@@ -57,12 +66,31 @@ Namespace Global.ADODB
             sqlite = Nothing
         End Sub
 
-        Friend Function Query(ByVal sql As String) As DataTable
+        Friend Function Query(ByVal sql As String, ByVal parameters As OleDbParameterCollection) As DataTable
             If sqlite Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
-            Using cmd As SqliteCommand = JetSqlite.Command(sql, sqlite, Nothing), r As SqliteDataReader = cmd.ExecuteReader()
+            Using cmd As SqliteCommand = JetSqlite.Command(sql, sqlite, parameters), r As SqliteDataReader = cmd.ExecuteReader()
                 Return JetSqlite.Load(r, New DataTable(), cmd.CommandText)
             End Using
         End Function
+    End Class
+
+    ''' <summary>SQL with ? parameters, taken in order; their values go to the OleDb stand-in's parameters.</summary>
+    Public Class Command
+        Public Property CommandText As String
+        Public Property ActiveConnection As Connection
+        Public ReadOnly Property Parameters As New Parameters()
+
+        Public Function CreateParameter(ByVal name As String, ByVal type As DataTypeEnum, ByVal direction As ParameterDirectionEnum, ByVal size As Integer, ByVal value As Object) As OleDbParameter
+            Return New OleDbParameter() With {.ParameterName = name, .Value = value}
+        End Function
+    End Class
+
+    Public Class Parameters
+        Inherits OleDbParameterCollection
+
+        Public Sub Append(ByVal parameter As OleDbParameter)
+            Add(parameter)
+        End Sub
     End Class
 
     Public Class Field
@@ -113,12 +141,14 @@ Namespace Global.ADODB
         Public Property LockType As LockTypeEnum = LockTypeEnum.adLockReadOnly
         Public Property ActiveConnection As Connection
 
-        Public Sub Open(ByVal source As String, ByVal activeConnection As Connection, Optional ByVal cursorType As CursorTypeEnum = CursorTypeEnum.adOpenUnspecified, Optional ByVal lockType As LockTypeEnum = LockTypeEnum.adLockUnspecified)
+        ''' <summary>Source is SQL run on activeConnection, or a Command run on its own ActiveConnection.</summary>
+        Public Sub Open(ByVal source As Object, Optional ByVal activeConnection As Connection = Nothing, Optional ByVal cursorType As CursorTypeEnum = CursorTypeEnum.adOpenUnspecified, Optional ByVal lockType As LockTypeEnum = LockTypeEnum.adLockUnspecified)
             If table IsNot Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is open.")
             If cursorType <> CursorTypeEnum.adOpenUnspecified Then Me.CursorType = cursorType
             If lockType <> LockTypeEnum.adLockUnspecified Then Me.LockType = lockType
-            table = activeConnection.Query(source)
-            Me.ActiveConnection = activeConnection
+            Dim cmd As Command = If(TryCast(source, Command), New Command() With {.CommandText = source, .ActiveConnection = activeConnection})
+            table = cmd.ActiveConnection.Query(cmd.CommandText, cmd.Parameters)
+            Me.ActiveConnection = cmd.ActiveConnection
             position = 0
         End Sub
 
