@@ -229,7 +229,7 @@ Partial Public Class frmMegaSearch
     End Sub
 
     Private Sub cmdAlphaSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAlphaSearch.Click
-        If Len(Trim(Heading.Text & ScheduleID.Text & RateofSalesTax.Text & RateofPurchaseTax.Text & NotificationID.Text)) = 0 Then
+        If Len(Trim(Heading.Text & ScheduleID.Text & RateofSalesTax.Text & RateofPurchaseTax.Text & NotificationID.Text & YearID.Text)) = 0 Then
             MsgBox("Please Enter the search string")
             Exit Sub
         End If

@@ -14,15 +14,23 @@ Partial Public Class frmMegaSearch
         Dim html As String
         Try
             If fromMenu Then
-                ' The text goes into the SQL the way MegaSearchList puts it: quotes doubled, the
-                ' wildcards set by the match type.
-                Dim pattern As String = Choose(matchtype, "'%{0}%'", "'{0}'", "'{0}%'")
+                ' Each text goes in as a parameter, its wildcards set by the match type.
+                Dim pattern As String = Choose(matchtype, "%{0}%", "{0}", "{0}%")
+                Dim cmd As New ADODB.Command
                 Dim boxes As New Dictionary(Of String, TextBox) From {{"Alphabetical.Heading", Heading}, {"Schedule.ScheduleID", ScheduleID}, {"Alphabetical.RateofSalesTax", RateofSalesTax}, {"Alphabetical.RateOFPurchaseTax", RateofPurchaseTax}, {"Notifications.ShortNo", NotificationID}}
                 For Each b As KeyValuePair(Of String, TextBox) In boxes
                     If Len(Trim(b.Value.Text)) <> 0 Then
-                        hl = hl & IIf(hl = "", "", " and ") & b.Key & " like " & String.Format(pattern, Replace(b.Value.Text, "'", "''"))
+                        hl = hl & IIf(hl = "", "", " and ") & b.Key & " like ?"
+                        cmd.Parameters.Append(cmd.CreateParameter(b.Key, DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, String.Format(pattern, b.Value.Text)))
                     End If
                 Next
+                ' A Search Year ("01/04/2005 - 31/03/2006") keeps the entries in force in it: from
+                ' on or before its 31 March, to on or after its 1 April or till date (empty).
+                If Len(Trim(YearID.Text)) <> 0 Then
+                    hl = hl & IIf(hl = "", "", " and ") & "Alphabetical.DateFrom <= ? and (Alphabetical.DateTo >= ? or Alphabetical.DateTo is null)"
+                    cmd.Parameters.Append(cmd.CreateParameter("YearTo", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput, 0, Date.ParseExact(Split(YearID.Text, " - ")(1), "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)))
+                    cmd.Parameters.Append(cmd.CreateParameter("YearFrom", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput, 0, Date.ParseExact(Split(YearID.Text, " - ")(0), "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)))
+                End If
                 ' The columns and joins makeHTMLalphabetical reads; Sort By picks commodity or
                 ' schedule entry order.
                 sql = "SELECT Schedule.ID, Schedule.ScheduleID, Alphabetical.CompositionRate, Alphabetical.ID, Alphabetical.Heading, Alphabetical.SubHeading, Alphabetical.RateofSalesTax, Alphabetical.RateOFPurchaseTax, Alphabetical.PID, Alphabetical.GID, Alphabetical.References, Alphabetical.DateFrom, Alphabetical.DateTo, Schedule.ScheduleType, Notifications.ID,Notifications.ShortNo, Notifications_1.ID,Notifications_1.ShortNo as ShortNo1,List.Id as ListID"
@@ -33,7 +41,9 @@ Partial Public Class frmMegaSearch
                 rsAlphaSearch.CursorLocation = CursorLocationEnum.adUseClient
                 rsAlphaSearch.CursorType = CursorTypeEnum.adOpenStatic
                 rsAlphaSearch.LockType = LockTypeEnum.adLockBatchOptimistic
-                rsAlphaSearch.Open(sql, cn)
+                cmd.CommandText = sql
+                cmd.ActiveConnection = cn
+                rsAlphaSearch.Open(cmd)
                 rsAlphaSearch.ActiveConnection = Nothing
                 cn.Close()
             End If

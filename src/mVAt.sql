@@ -351,7 +351,7 @@ INSERT INTO Alphabetical (ID,Heading,SubHeading,CompositionRate,RateofSalesTax,R
  (3,'Bicycles','Including parts','','0','0','2005-04-01',NULL,'',4,NULL,NULL,2,3,0,'tax free bicycle'),
  (4,'Books','Printed books','','0','0','2005-04-01',NULL,'DDQ-11-2006/1',3,4,NULL,1,4,0,'tax books'),
  (5,'Cotton fabrics','All kinds','1','4','2','2005-04-01',NULL,'DDQ-11-2006/2',8,3,5,NULL,5,0,'tax cotton fabrics'),
- (6,'Gold ornaments','','1','1','1','2005-04-01',NULL,'',6,NULL,NULL,NULL,6,0,'tax gold ornaments'),
+ (6,'Gold ornaments (goldsmith''s)','','1','1','1','2005-04-01',NULL,'',6,NULL,NULL,NULL,6,0,'tax gold ornaments'),
  (7,'Liquor','Country and foreign','','20','20','2005-04-01',NULL,'',10,NULL,NULL,NULL,7,0,'tax liquor'),
  (8,'Tractors','And trailers','','4','4','2005-04-01','2006-03-31','',9,NULL,NULL,NULL,8,0,'tax tractors');
 

@@ -165,6 +165,28 @@ Public Class MegaSearchTests
     End Sub
 
     <Fact>
+    Public Sub ASearchYearKeepsTheEntriesInForceInThatYear()
+        f.Heading.Text = "Agricultural implements"
+        For Each c In {(0, False), (1, True)}
+            f.YearID.SelectedIndex = c.Item1
+            Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdAlphaSearch.PerformClick()))
+            Assert.Equal(1, MdlMain.rsAlphaSearch.RecordCount)
+            Assert.Equal(c.Item2, Page("AlphaSearchList.html").Contains("and parts"))
+        Next
+        f.Heading.Text = ""
+        f.cmdAlphaSearch.PerformClick() ' the year alone: all but the two ended 31/03/2006
+        Assert.Equal(6, MdlMain.rsAlphaSearch.RecordCount)
+        f.YearID.SelectedIndex = -1
+    End Sub
+
+    <Fact>
+    Public Sub AQuoteInTheTypedTextIsAPlainValue()
+        f.Heading.Text = "goldsmith's"
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdAlphaSearch.PerformClick()))
+        Assert.Equal(1, MdlMain.rsAlphaSearch.RecordCount)
+    End Sub
+
+    <Fact>
     Public Sub ButtonsOpenEntireViewAndExplorerAndCloseTheForm()
         f.cmdEntireView.PerformClick()
         Assert.True(My.MyProject.Forms.frmEntireView.Visible)
