@@ -236,6 +236,16 @@ Partial Public Class frmMegaSearch
         AlphaSearchList(1, True, Math.Max(cboMatch.SelectedIndex, 0) + 1)
     End Sub
 
+    ' Entries Displayed Per Page shows the page size in use and sets it as User Information does.
+    Private Sub frmMegaSearch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Paging.Text = glPageSize
+    End Sub
+
+    Private Sub Paging_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Paging.TextChanged
+        glPageSize = CInt(Val(Paging.Text))
+        SaveToReg("PageSize", glPageSize)
+    End Sub
+
     Private Sub cmdEntireView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEntireView.Click
         frmEntireView.MdiParent = frmMainMDI
         frmEntireView.WindowState = FormWindowState.Maximized

@@ -9,6 +9,7 @@ Public Class MegaSearchTests
     Private ReadOnly main As frmMainMDI = OpenMain()
     Private ReadOnly f As frmMegaSearch = My.MyProject.Forms.frmMegaSearch
     Private ReadOnly pageSize As Integer = MdlMain.glPageSize
+    Private ReadOnly saved As String = GetFromReg("PageSize")
 
     Public Sub New()
         MdlMain.glPageSize = 1
@@ -22,6 +23,7 @@ Public Class MegaSearchTests
             My.MyProject.Forms.frmMegaSearch.MdiParent = main
             My.MyProject.Forms.frmMegaSearch.Show()
         End If
+        SaveToReg("PageSize", saved)
     End Sub
 
     Private Shared Function Page(ByVal name As String) As String
@@ -162,6 +164,21 @@ Public Class MegaSearchTests
         Assert.Null(MdlMain.rsScheduleA)
         Assert.Null(MdlMain.rsMegaSearch)
         Assert.Null(MdlMain.rsAlphaSearch)
+    End Sub
+
+    <Fact>
+    Public Sub APageSizeTypedInTheBoxPagesTheSearchAndIsUserInformations()
+        For Each c In {("2", False), ("1", True)}
+            f.Paging.Text = c.Item1
+            Search("agricultural")
+            f.cmdSearch.PerformClick()
+            Pump()
+            Assert.Equal(c.Item2, Shown(My.MyProject.Forms.frmhtml).Contains("Page 1 of 2"))
+        Next
+        main.UtilitiesUserInformation.PerformClick()
+        Dim param As frmParam = main.MdiChildren.OfType(Of frmParam)().Single()
+        Assert.Equal("1", param.txtPageSize.Text)
+        param.Close()
     End Sub
 
     <Fact>
