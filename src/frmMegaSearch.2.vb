@@ -229,11 +229,21 @@ Partial Public Class frmMegaSearch
     End Sub
 
     Private Sub cmdAlphaSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAlphaSearch.Click
-        If Len(Trim(Heading.Text & ScheduleID.Text & RateofSalesTax.Text & RateofPurchaseTax.Text & NotificationID.Text)) = 0 Then
+        If Len(Trim(Heading.Text & ScheduleID.Text & RateofSalesTax.Text & RateofPurchaseTax.Text & NotificationID.Text & YearID.Text)) = 0 Then
             MsgBox("Please Enter the search string")
             Exit Sub
         End If
         AlphaSearchList(1, True, Math.Max(cboMatch.SelectedIndex, 0) + 1)
+    End Sub
+
+    ' Entries Displayed Per Page shows the page size in use and sets it as User Information does.
+    Private Sub frmMegaSearch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Paging.Text = glPageSize
+    End Sub
+
+    Private Sub Paging_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Paging.TextChanged
+        glPageSize = CInt(Val(Paging.Text))
+        SaveToReg("PageSize", glPageSize)
     End Sub
 
     Private Sub cmdEntireView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEntireView.Click

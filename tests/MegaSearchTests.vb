@@ -9,6 +9,7 @@ Public Class MegaSearchTests
     Private ReadOnly main As frmMainMDI = OpenMain()
     Private ReadOnly f As frmMegaSearch = My.MyProject.Forms.frmMegaSearch
     Private ReadOnly pageSize As Integer = MdlMain.glPageSize
+    Private ReadOnly saved As String = GetFromReg("PageSize")
 
     Public Sub New()
         MdlMain.glPageSize = 1
@@ -22,6 +23,7 @@ Public Class MegaSearchTests
             My.MyProject.Forms.frmMegaSearch.MdiParent = main
             My.MyProject.Forms.frmMegaSearch.Show()
         End If
+        SaveToReg("PageSize", saved)
     End Sub
 
     Private Shared Function Page(ByVal name As String) As String
@@ -162,6 +164,43 @@ Public Class MegaSearchTests
         Assert.Null(MdlMain.rsScheduleA)
         Assert.Null(MdlMain.rsMegaSearch)
         Assert.Null(MdlMain.rsAlphaSearch)
+    End Sub
+
+    <Fact>
+    Public Sub APageSizeTypedInTheBoxPagesTheSearchAndIsUserInformations()
+        For Each c In {("2", False), ("1", True)}
+            f.Paging.Text = c.Item1
+            Search("agricultural")
+            f.cmdSearch.PerformClick()
+            Pump()
+            Assert.Equal(c.Item2, Shown(My.MyProject.Forms.frmhtml).Contains("Page 1 of 2"))
+        Next
+        main.UtilitiesUserInformation.PerformClick()
+        Dim param As frmParam = main.MdiChildren.OfType(Of frmParam)().Single()
+        Assert.Equal("1", param.txtPageSize.Text)
+        param.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ASearchYearKeepsTheEntriesInForceInThatYear()
+        f.Heading.Text = "Agricultural implements"
+        For Each c In {(0, False), (1, True)}
+            f.YearID.SelectedIndex = c.Item1
+            Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdAlphaSearch.PerformClick()))
+            Assert.Equal(1, MdlMain.rsAlphaSearch.RecordCount)
+            Assert.Equal(c.Item2, Page("AlphaSearchList.html").Contains("and parts"))
+        Next
+        f.Heading.Text = ""
+        f.cmdAlphaSearch.PerformClick() ' the year alone: all but the two ended 31/03/2006
+        Assert.Equal(6, MdlMain.rsAlphaSearch.RecordCount)
+        f.YearID.SelectedIndex = -1
+    End Sub
+
+    <Fact>
+    Public Sub AQuoteInTheTypedTextIsAPlainValue()
+        f.Heading.Text = "goldsmith's"
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdAlphaSearch.PerformClick()))
+        Assert.Equal(1, MdlMain.rsAlphaSearch.RecordCount)
     End Sub
 
     <Fact>
