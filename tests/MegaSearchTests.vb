@@ -123,6 +123,9 @@ Public Class MegaSearchTests
         f.Heading.Text = "no such commodity"
         f.cmdAlphaSearch.PerformClick()
         Assert.Contains("No MATCHING RECORDS FOUND", Page("AlphaSearchList.html"))
+        f.Heading.Text = "goldsmith's" ' a quote typed is a plain value, not SQL
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdAlphaSearch.PerformClick()))
+        Assert.Equal(1, MdlMain.rsAlphaSearch.RecordCount)
     End Sub
 
     <Fact>
@@ -194,13 +197,6 @@ Public Class MegaSearchTests
         f.cmdAlphaSearch.PerformClick() ' the year alone: all but the two ended 31/03/2006
         Assert.Equal(6, MdlMain.rsAlphaSearch.RecordCount)
         f.YearID.SelectedIndex = -1
-    End Sub
-
-    <Fact>
-    Public Sub AQuoteInTheTypedTextIsAPlainValue()
-        f.Heading.Text = "goldsmith's"
-        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdAlphaSearch.PerformClick()))
-        Assert.Equal(1, MdlMain.rsAlphaSearch.RecordCount)
     End Sub
 
     <Fact>
