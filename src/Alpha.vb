@@ -141,6 +141,7 @@ Module Alpha
                 Data = Data & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10'>"
             End If
 
+            If rs.RecordCount > 0 Then
             If glPageSize <> 0 Then
                 rs.PageSize = glPageSize
             Else
@@ -160,6 +161,9 @@ Module Alpha
                 PG1 = rs.RecordCount - rs.AbsolutePosition + 1
             Else
                 PG1 = glPageSize
+            End If
+            Else
+                PG1 = 0
             End If
 
             Data = Data & " <table width='100%' border='0' cellspacing='5' cellpadding='0'>"
@@ -369,6 +373,9 @@ Module Alpha
         Catch ex As Exception
             ' After a failure the message is shown and the function returns Nothing, so the caller
             ' writes an empty or blank page file.
+            If cn.State = 1 Then
+                cn.Close()
+            End If
             MessageBox.Show("Error:" & ex.Message(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
