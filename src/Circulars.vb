@@ -42,6 +42,7 @@ Module Circulars
         Try
             Dim fs As Object
             Dim s As StreamWriter
+            Dim html As String = makeHTMLCirculars(1)
             'Creating HTML Page
             If Application.StartupPath.Length = 3 Then
                 fs = New FileStream(Application.StartupPath + "HTML\CircularHome.html", FileMode.Create, FileAccess.Write)
@@ -50,7 +51,7 @@ Module Circulars
             End If
             ' Encoding.Default is the system ANSI code page.
             s = New StreamWriter(fs, System.Text.Encoding.Default)
-            s.Write(makeHTMLCirculars(1))
+            s.Write(html)
             ' The writer is closed before Navigate so the browser reads a complete, flushed file.
             s.Close()
             If Application.StartupPath.Length = 3 Then
@@ -416,6 +417,7 @@ Module Circulars
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -429,13 +431,14 @@ Module Circulars
         Dim s As StreamWriter
         'Creating HTML Page
         Try
+            Dim html As String = makeHTMLCirculars(idname)
             If Application.StartupPath.Length = 3 Then
                 stream = New FileStream(Application.StartupPath + "HTML\CircularHome.html", FileMode.Create, FileAccess.Write)
             Else
                 stream = New FileStream(Application.StartupPath + "\HTML\CircularHome.html", FileMode.Create, FileAccess.Write)
             End If
             s = New StreamWriter(stream, System.Text.Encoding.Default)
-            s.WriteLine(makeHTMLCirculars(idname))
+            s.WriteLine(html)
             s.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath + "HTML\CircularHome.html")
@@ -527,7 +530,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
 
-            If Len(Trim(rsCirculars.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(Convert.ToString(rsCirculars.Fields("Reference").Value))) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -541,7 +544,7 @@ Module Circulars
                 ' Description, MoreDescription, MoreDescription1, MoreDescription2.
                 strCircular = strCircular + "<br>" & rsCirculars.Fields("Description").Value & rsCirculars.Fields("MoreDescription").Value & rsCirculars.Fields("MoreDescription1").Value & rsCirculars.Fields("MoreDescription2").Value
             End If
-            If Len(Trim(rsCirculars.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(Convert.ToString(rsCirculars.Fields("Comments").Value))) <> 0 Then
                 strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' class=midtable>"
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
