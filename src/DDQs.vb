@@ -29,10 +29,13 @@ Module DDQs
             ' Encoding.Default writes in the system ANSI code page, which the windows-1252 meta
             ' tag in the page assumes.
             Dim MyStreamWriter1 As New IO.StreamWriter(myFile1, System.Text.Encoding.Default)
-            MyStreamWriter1.Write(makeHTMLDDQs(1))
-            ' Closing the writer flushes and releases the file before the browser is pointed at
-            ' it. Navigating first could load a partial or locked page.
-            MyStreamWriter1.Close()
+            Try
+                MyStreamWriter1.Write(makeHTMLDDQs(1))
+            Finally
+                ' Closing the writer flushes and releases the file before the browser is pointed at
+                ' it. Navigating first could load a partial or locked page.
+                MyStreamWriter1.Close()
+            End Try
 
             ' The same root-drive check as above keeps the navigated path identical to the written
             ' file.
@@ -117,16 +120,18 @@ Module DDQs
             Else
                 ' With no page size configured, one page holds every record and the requested page
                 ' is ignored.
-                rs.PageSize = rs.RecordCount
+                If rs.RecordCount > 0 Then rs.PageSize = rs.RecordCount
                 pg = 1
             End If
             ' pg must lie between 1 and PageCount, or ADO raises an error here.
-            rs.AbsolutePage = pg
+            If rs.RecordCount > 0 Then rs.AbsolutePage = pg
             Dim numRecords As Long
             ' The last page holds only what is left after the earlier pages. Example: 23 records,
             ' page size 10, page 3 starts at position 21, so 23 - 21 + 1 = 3 rows. With glPageSize
             ' 0, pg is 1 and equals PageCount, so every record is shown.
-            If pg = rs.PageCount Then
+            If rs.RecordCount = 0 Then
+                numRecords = 0
+            ElseIf pg = rs.PageCount Then
                 numRecords = rs.RecordCount - rs.AbsolutePosition + 1
             Else
                 numRecords = glPageSize
@@ -345,16 +350,17 @@ Module DDQs
             cn.Close()
 
             ' The period reads "DateFrom - DateTo", or "DateFrom - Till Date" when TillDate is
-            ' null. If DateFrom is null, POO keeps whatever it held before.
+            ' true. If DateFrom is null, the period starts empty.
+            POO = ""
             If Not IsDBNull(rs.Fields("DateFrom").Value) Then
                 POO = rs.Fields("DateFrom").Value
             End If
 
-            ' A null TillDate means the ruling is still in operation.
-            If Not IsDBNull(rs.Fields("TillDate").Value) Then
+            ' A true TillDate means the ruling is still in operation.
+            If IsDBNull(rs.Fields("TillDate").Value) OrElse rs.Fields("TillDate").Value = False Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
             Else
-                If IsDBNull(rs.Fields("TillDate").Value) Then
+                If rs.Fields("TillDate").Value = True Then
                     POO = POO & " - Till Date"
                 End If
             End If
@@ -387,7 +393,7 @@ Module DDQs
             strHTMLString = strHTMLString & "<table width='100%' border='0' cellspacing='0' class=midtable>"
 
             ' Empty or blank fields are left out rather than shown as empty rows.
-            If Not Len(Trim(rs.Fields("DDQRefNo").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("DDQRefNo").Value & "")) = 0 Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>DDQ Reference No</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -403,7 +409,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
             End If
-            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr class=highlight>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -411,7 +417,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
 
-            If Not (Len(Trim(rs.Fields("Commodity").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Commodity").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -429,7 +435,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " <td width='69%' valign='top'><a href=schedule-" & rs.Fields("ScheduleType").Value & ".html?id=" & rs.Fields("Schedule.ID").Value & ">" & rs.Fields("ScheduleID").Value & "-" & rs.Fields("Schedule.Heading").Value & "</a></td>"
                 strHTMLString = strHTMLString & " </tr>"
             Else
-                If Not (Len(Trim(rs.Fields("OtherLink").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("OtherLink").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>ST Entry</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -438,7 +444,7 @@ Module DDQs
                 End If
             End If
 
-            If Not (Len(Trim(rs.Fields("Applicants").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Applicants").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Name of Company ( Applicants)</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -446,7 +452,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
 
-            If Not (Len(Trim(rs.Fields("BriefFacts").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top' ><p><b><br>Brief Facts </b>"
                 ' The four brief-facts columns are joined in this order with no separator, as one
@@ -454,7 +460,7 @@ Module DDQs
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("BriefFacts").Value & rs.Fields("MoreBriefFacts").Value & rs.Fields("BriefFacts1").Value & rs.Fields("BriefFacts2").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("OrderText").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("OrderText").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top'><p><b><br>Order </b>"
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("OrderText").Value & "</td>"
@@ -466,13 +472,13 @@ Module DDQs
             strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & POO & "</td>"
             strHTMLString = strHTMLString & " </tr>"
 
-            If Not (Len(Trim(rs.Fields("References").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("References").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top' ><p ><b><br>References </b>"
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("References").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Comments").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Comments").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top'><p><b><br>Comments</b>"
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("Comments").Value & "</td>"
@@ -505,11 +511,13 @@ Module DDQs
 
             End If
             Dim i As Long
-            ' This runs once per related ruling. POO carries over between rows when DateFrom is
+            ' This runs once per related ruling. POO starts empty for a row whose DateFrom is
             ' empty.
             For i = 0 To rsSchedule.RecordCount - 1
-                If rsSchedule.Fields("DateFrom").Value <> "" Then
+                If rsSchedule.Fields("DateFrom").Value.ToString <> "" Then
                     POO = rsSchedule.Fields("DateFrom").Value
+                Else
+                    POO = ""
                 End If
                 ' TillDate is read as a Boolean here. False appends DateTo, and True appends "Till
                 ' Date".
@@ -651,7 +659,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
                 ' A blank ScheduleID skips the schedule row.
-                If Not (Len(Trim(rs.Fields("ScheduleID").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("ScheduleID").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>ST Entry</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -803,7 +811,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Commodity").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("ScheduleID").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("ScheduleID").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>ST Entry</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -836,6 +844,8 @@ Module DDQs
             ' "Till Date" depending on TillDate.
             If Not (rs.Fields("DateFrom").Value.ToString = "") Then
                 POO = rs.Fields("DateFrom").Value
+            Else
+                POO = ""
             End If
             If (rs.Fields("TillDate").Value = False) Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
