@@ -15,6 +15,7 @@ Module InternalCirculars
     Sub CircularInternalLoad()
         Try
             Dim fs As System.IO.FileStream
+            Dim htmlText As String = makeHTMLInternalCirculars(1)
 
             ' A length of 3 means the program runs from a drive root such as "C:\". That path
             ' already ends in a backslash, so no second separator is added.
@@ -27,7 +28,7 @@ Module InternalCirculars
             Dim sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Default)
 
             ' This always renders page 1 of the full list in mode 0.
-            sw.Write(makeHTMLInternalCirculars(1))
+            sw.Write(htmlText)
             sw.Close()
 
             ' Navigation comes after sw.Close so the file is flushed and released before the
@@ -280,6 +281,7 @@ Module InternalCirculars
             tmpStrHTML = tmpStrHTML & " </html>"
             Return tmpStrHTML
         Catch ex As Exception
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
     End Function
@@ -460,6 +462,7 @@ Module InternalCirculars
 
         Try
             Dim fs As System.IO.FileStream
+            Dim htmlText As String = makeHTMLInternalCirculars(CLng(idname), 0)
 
             If Len(Application.StartupPath) = 3 Then
                 fs = New IO.FileStream(Application.StartupPath & "HTML\InternalCircularHome.html", System.IO.FileMode.Create, System.IO.FileAccess.Write)
@@ -469,7 +472,7 @@ Module InternalCirculars
 
 
             Dim sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Default)
-            sw.WriteLine(makeHTMLInternalCirculars(CLng(idname), 0))
+            sw.WriteLine(htmlText)
             sw.Close()
             If Len(Application.StartupPath) = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\InternalCircularHome.html")
