@@ -207,6 +207,9 @@ Module List
         Catch ex As Exception
             Throw (ex)
         Finally
+            If cn.State = 1 Then
+                cn.Close()
+            End If
         End Try
     End Function
 
@@ -235,6 +238,12 @@ Module List
             End If
         Catch ex As Exception
             Throw (ex)
+        Finally
+            If f IsNot Nothing Then
+                f.Close()
+            ElseIf fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
     End Sub
     Public Sub ShowPrintableList(ByVal idName As Long, Optional ByVal fromExplorer As Boolean = False)
@@ -413,6 +422,12 @@ Module List
             End If
         Catch ex As Exception
             Throw (ex)
+        Finally
+            If f IsNot Nothing Then
+                f.Close()
+            ElseIf fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
     End Sub
     Public Function PrintableListHistory(ByVal idName As String) As String
