@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Splash that rebuilds the printable page named by glpagename as soon as it loads, then closes
-''' with an OK result.
+''' with an OK result, or Abort when building the page failed.
 ''' </summary>
 Public Class loadanimated
 
@@ -14,7 +14,11 @@ Public Class loadanimated
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' This handler runs on the UI thread, so the splash stays up one extra second.
         System.Threading.Thread.Sleep(1000)
-        DialogResult = Windows.Forms.DialogResult.OK
+        If e.Error IsNot Nothing Then
+            DialogResult = Windows.Forms.DialogResult.Abort
+        Else
+            DialogResult = Windows.Forms.DialogResult.OK
+        End If
         Me.Close()
     End Sub
 
@@ -36,6 +40,7 @@ Public Class loadanimated
                 Dim sw As New IO.StreamWriter(fs, System.Text.Encoding.Default)
 
 
+                Try
                 ' A name matching no case still leaves the file emptied.
                 Select Case glpagename
 
@@ -91,9 +96,11 @@ Public Class loadanimated
 
                 End Select
 
+                Finally
                 ' Closing the writer flushes its buffered text into the file.
                 sw.Close()
                 fs.Close()
+                End Try
 
             End If
         Catch ex As Exception
