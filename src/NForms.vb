@@ -46,6 +46,8 @@ Module NForms
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub
 
@@ -393,7 +395,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Heading").Value)) Then
+            If Not IsDBNull(rs.Fields.Item("Heading").Value) AndAlso Len(Trim(rs.Fields.Item("Heading").Value)) Then
                 s &= " <tr >"
                 s &= " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -545,6 +547,8 @@ Module NForms
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
     End Sub
@@ -579,6 +583,8 @@ Module NForms
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
     End Sub
