@@ -9,8 +9,8 @@ Module Notifications
 
     Private strSQL As String
     ''' <summary>
-    ''' Period-of-operation text is held at module level and is not cleared between rows. When a
-    ''' row's DateFrom is empty, the text left from the previous row is kept and extended.
+    ''' Period-of-operation text is held at module level and is cleared before each row is built.
+    ''' When a row's DateFrom is empty, only the end of the range is shown.
     ''' </summary>
     Private POO As String
     ''' <summary>
@@ -46,6 +46,8 @@ Module Notifications
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If fl IsNot Nothing Then fl.Close()
         End Try
 
     End Sub
@@ -403,6 +405,7 @@ Module Notifications
                     list += " <td class=left width='32%' valign=top><a class=pgnolnk href=Notifications.html?id=" & rsList.Fields("ID").Value & ">" & rsList.Fields("Authority").Value & "</a></td>"
                     list += " <td class=left width='40%' valign=top>" & rsList.Fields("Heading").Value & "</td>"
                     'POO
+                    POO = ""
                     If rsList.Fields("DateFrom").Value.ToString <> "" Then
                         POO = rsList.Fields("DateFrom").Value
                     End If
@@ -483,6 +486,7 @@ Module Notifications
             list += " </html>"
             Return list
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         Finally
         End Try
@@ -671,8 +675,8 @@ Module Notifications
         rsOtherNotifications.ActiveConnection = Nothing
         cn.Close()
 
-        ' Cleared once before the loop, not once per row, so a row with an empty DateFrom starts
-        ' from the previous row's text.
+        ' Cleared before the loop and again for each row, so a row with an empty DateFrom starts
+        ' from empty text.
         strPeriodOfOperation = ""
 
         ' The "Other" heading table is opened only when at least one other version exists.
@@ -690,6 +694,7 @@ Module Notifications
         For r = 0 To rsOtherNotifications.RecordCount - 1
             strContent += " <tr>"
             'POO
+            strPeriodOfOperation = ""
             If rsOtherNotifications.Fields("DateFrom").Value.ToString <> "" Then
                 ' Only the first 10 characters of the date text are kept, which drops a time part.
                 ' For example, "01/04/2005 00:00:00" becomes "01/04/2005".
@@ -869,6 +874,7 @@ Module Notifications
                 End If
 
                 'POO
+                POO = ""
                 If rsData.Fields("DateFrom").Value.ToString <> "" Then
                     POO = rsData.Fields("DateFrom").Value
                 End If
@@ -1025,6 +1031,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
             'POO
+            POO = ""
             If rsData.Fields("DateFrom").Value.ToString <> "" Then
                 POO = rsData.Fields("DateFrom").Value
             End If
