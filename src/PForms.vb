@@ -7,6 +7,7 @@ Module PForms
     Public Sub PFormsLoad()
         Try
             Dim fs As Object
+            Dim strPage As String = makeHTMLVFormsP(1)
             ' A StartupPath of length 3 is a drive root such as "C:\" that already ends in a
             ' backslash. Any deeper folder, such as "C:\App", needs the separator added before
             ' "HTML".
@@ -21,7 +22,7 @@ Module PForms
             ' Encoding.Default writes in the machine's ANSI code page. The page's meta tags
             ' declare windows-1252.
             Dim m_streamWriter As New IO.StreamWriter(fs, System.Text.Encoding.Default)
-            m_streamWriter.Write(makeHTMLVFormsP(1))
+            m_streamWriter.Write(strPage)
             m_streamWriter.Close()
 
             ' The writer is closed before navigating, so the browser reads the fully written file.
@@ -41,6 +42,7 @@ Module PForms
     Public Sub PFormsNavigation(ByVal idname As String)
         Try
             Dim fs As Object
+            Dim strPage As String = makeHTMLVFormsP(idname)
             If Application.StartupPath.Length = 3 Then
                 fs = New IO.FileStream(Application.StartupPath & "HTML\VFormsPHome.html", IO.FileMode.Create, IO.FileAccess.Write)
             Else
@@ -48,7 +50,7 @@ Module PForms
 
             End If
             Dim m_streamWriter As New IO.StreamWriter(fs, System.Text.Encoding.Default)
-            m_streamWriter.WriteLine(makeHTMLVFormsP(idname))
+            m_streamWriter.WriteLine(strPage)
             m_streamWriter.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\VFormsPHome.html")
@@ -168,16 +170,6 @@ Module PForms
                 endRec = glPageSize
             End If
 
-
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <html> "
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <Head>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <title> Forms List </title>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " </Head>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " <tr>"
             If pg = 1 Then
@@ -371,35 +363,35 @@ Module PForms
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("Heading").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("LinkedRule").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("LinkedRule").Value) AndAlso Len(Trim(rsV.Fields("LinkedRule").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("LinkedRule").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("LinkedAct").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("LinkedAct").Value) AndAlso Len(Trim(rsV.Fields("LinkedAct").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("LinkedAct").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("BriefFacts").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("BriefFacts").Value) AndAlso Len(Trim(rsV.Fields("BriefFacts").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("BriefFacts").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("References").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("References").Value) AndAlso Len(Trim(rsV.Fields("References").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("References").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("Comments").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("Comments").Value) AndAlso Len(Trim(rsV.Fields("Comments").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -648,56 +640,56 @@ Module PForms
             sid = sid & " <tr>"
             sid = sid & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
             sid = sid & " </tr>"
-            If Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("FormName").Value) AndAlso Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("FormName").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("Heading").Value) AndAlso Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
                 sid = sid & " <tr >"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Heading").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("LinkedRule").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedRule").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("LinkedAct").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedAct").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("BriefFacts").Value) AndAlso Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("BriefFacts").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("References").Value) AndAlso Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("References").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("Comments").Value) AndAlso Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Comments").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("Popup").Value) AndAlso Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
