@@ -13,6 +13,7 @@ Module Rules
         Try
 
             Dim fs As Object
+            Dim strPage As String = makeHTMLRules(1)
             ' StartupPath ends in a backslash only when it is a drive root such as "C:\", which
             ' has length 3. In that case no separator is added. Otherwise "\HTML" supplies it.
             If Application.StartupPath.Length = 3 Then
@@ -24,7 +25,7 @@ Module Rules
             ' Encoding.Default writes in the system ANSI code page. That is the code page the
             ' windows-1252 meta tag in the page declares.
             Dim sw2 As New StreamWriter(fs, System.Text.Encoding.Default)
-            sw2.Write(makeHTMLRules(1))
+            sw2.Write(strPage)
             sw2.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML" & "\RulesHome.html")
@@ -84,6 +85,7 @@ Module Rules
 
 
         cn.Open()
+        Try
         ' A client-side static cursor is needed here. A server-side forward-only cursor would
         ' leave RecordCount at -1 and would break the disconnect below.
         rsTmp.CursorLocation = CursorLocationEnum.adUseClient
@@ -94,8 +96,9 @@ Module Rules
         ' because the cursor is client-side and static. The same cursor settings are what make
         ' RecordCount, PageSize and PageCount valid, and the paging below depends on them.
         rsTmp.ActiveConnection = Nothing
-
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
 
         If fromSearch = 1 Then
@@ -158,16 +161,6 @@ Module Rules
             ' Every page before the last is full, so x is glPageSize.
             x = glPageSize
         End If
-
-        s = s & " <html> "
-        s = s & " <Head>"
-        s = s & " <title> Rules List </title>"
-        s = s + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-        s = s & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-        s = s & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-        s = s & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-        s = s & " </Head>"
-        s = s & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
 
         s = s & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
         s = s & " <tr>"
@@ -357,7 +350,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & UCase(rstmp2.Fields("Chapter").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
+            If Not IsDBNull(rstmp2.Fields("Heading").Value) AndAlso Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
                 strAttach = strAttach & " <tr class=highlight>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -555,6 +548,7 @@ Module Rules
     Public Sub RulesNavigation(ByVal idname As String)
 
         Dim fs As Object
+        Dim strPage As String = makeHTMLRules(idname)
         If Application.StartupPath.Length = 3 Then
             fs = New FileStream(Application.StartupPath & "HTML" & "\RulesHome.html", FileMode.Create, FileAccess.Write)
         Else
@@ -563,7 +557,7 @@ Module Rules
         Dim sw2 As New StreamWriter(fs, System.Text.Encoding.Default)
         ' This writes the requested page over RulesHome.html, which is the file the list's back
         ' link and RulesLoad use.
-        sw2.WriteLine(makeHTMLRules(idname))
+        sw2.WriteLine(strPage)
         sw2.Close()
         If Application.StartupPath.Length = 3 Then
             frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML" & "\RulesHome.html")
