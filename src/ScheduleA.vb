@@ -18,6 +18,7 @@ Module ScheduleA
     Public Sub ScheduleALoad()
         Try
             Dim fs As Object
+            Dim page As String = makeHTMLScheduleA(1)
             ' A StartupPath of length 3 is a drive root such as "C:\", which already ends in a
             ' backslash. Any longer path needs the separator added.
             If Len(Application.StartupPath) = 3 Then
@@ -27,7 +28,7 @@ Module ScheduleA
             End If
             ' Encoding.Default writes in the system's ANSI code page, not UTF-8.
             Dim sw As New StreamWriter(fs, System.Text.Encoding.Default)
-            sw.Write(makeHTMLScheduleA(1))
+            sw.Write(page)
             sw.Close()
 
             If Len(Application.StartupPath) = 3 Then
@@ -330,8 +331,9 @@ Module ScheduleA
             End With
             cn.Close()
 
-            ' Unlike the list loop, POO is not cleared here first, so an empty DateFrom keeps
-            ' whatever text POO already held.
+            ' As in the list loop, POO is cleared here first, so an empty DateFrom leaves only
+            ' the part after the dash.
+            POO = ""
             If xRs.Fields("DateFrom").Value.ToString <> "" Then
                 POO = xRs.Fields("DateFrom").Value
             End If
@@ -569,6 +571,7 @@ Module ScheduleA
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Conditions").Value) & "</td>"
                     html = html & " </tr>"
                 End If
+                POO = ""
                 If Rs.Fields("DateFrom").Value.ToString <> "" Then
                     POO = Rs.Fields("DateFrom").Value
                 End If
@@ -678,6 +681,7 @@ Module ScheduleA
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Conditions").Value) & "</td>"
                 html = html & " </tr>"
             End If
+            POO = ""
             If Rs.Fields("DateFrom").Value.ToString <> "" Then
                 POO = Rs.Fields("DateFrom").Value
             End If
