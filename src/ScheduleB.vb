@@ -50,6 +50,8 @@ Module ScheduleB
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub
 
@@ -83,13 +85,15 @@ Module ScheduleB
         rs.CursorType = 3 'adOpenStatic
         rs.LockType = 4 'adLockBatchOptimistic
 
-        rs.Open(strSQL, cn)
+        Try
+            rs.Open(strSQL, cn)
 
-        ' Detaching the connection works only because the client cursor was set above. The
-        ' recordset keeps its rows after cn.Close, and the paging below relies on that.
-        rs.ActiveConnection = Nothing
-
-        cn.Close()
+            ' Detaching the connection works only because the client cursor was set above. The
+            ' recordset keeps its rows after cn.Close, and the paging below relies on that.
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         'resetting the recordset object because of paging
         'seperate recordset object for normal page and search page
@@ -386,7 +390,7 @@ Module ScheduleB
                 HtmlDESC &= " <td width='73%' valign='top'>" & rs1.Fields("Heading").Value & "</td>"
                 HtmlDESC &= " </tr>"
             End If
-            If Len(Trim(rs1.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Description").Value.ToString)) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -426,7 +430,7 @@ Module ScheduleB
                 HtmlDESC &= " </tr>"
             End If
 
-            If Len(Trim(rs1.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Comments").Value.ToString)) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -566,6 +570,8 @@ Module ScheduleB
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub
 
