@@ -33,8 +33,11 @@ Module ScheduleC
             sw = New StreamWriter(fhandle, System.Text.Encoding.Default)
             ' The page is written in full and the writer closed before Navigate, so the browser
             ' reads the complete file.
-            sw.Write(makeHTMLScheduleC(1))
-            sw.Close()
+            Try
+                sw.Write(makeHTMLScheduleC(1))
+            Finally
+                sw.Close()
+            End Try
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleCHome.html")
             Else
@@ -103,7 +106,12 @@ Module ScheduleC
         rsList.CursorLocation = CursorLocationEnum.adUseClient
         rsList.CursorType = CursorTypeEnum.adOpenDynamic
         rsList.LockType = LockTypeEnum.adLockOptimistic
-        rsList.Open(strSQL, cn)
+        Try
+            rsList.Open(strSQL, cn)
+        Catch
+            cn.Close()
+            Throw
+        End Try
 
         ' Detaching before cn.Close keeps the rows readable after the shared connection is closed.
         rsList.ActiveConnection = Nothing
@@ -365,7 +373,12 @@ Module ScheduleC
         RsParent.CursorLocation = CursorLocationEnum.adUseClient
         RsParent.CursorType = CursorTypeEnum.adOpenDynamic
         RsParent.LockType = LockTypeEnum.adLockOptimistic
-        RsParent.Open(strSQL, cn)
+        Try
+            RsParent.Open(strSQL, cn)
+        Catch
+            cn.Close()
+            Throw
+        End Try
         RsParent.ActiveConnection = Nothing
         cn.Close()
 
@@ -532,11 +545,13 @@ Module ScheduleC
             RsOther.MoveNext()
             strQuestions = strQuestions & " </tr>"
         Next
-        strQuestions = strQuestions & " <tr>"
-        strQuestions = strQuestions & " <td><img src='transparent.gif' width='1' height='5'></td>"
-        strQuestions = strQuestions & " </tr>"
+        If RsOther.RecordCount > 0 Then
+            strQuestions = strQuestions & " <tr>"
+            strQuestions = strQuestions & " <td><img src='transparent.gif' width='1' height='5'></td>"
+            strQuestions = strQuestions & " </tr>"
 
-        strQuestions = strQuestions & " </table>"
+            strQuestions = strQuestions & " </table>"
+        End If
 
         'Print out nav bar on bottom if needed
         strQuestions = strQuestions & "<img src='transparent.gif' width='1' height='10'>"
