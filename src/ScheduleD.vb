@@ -15,6 +15,7 @@ Module ScheduleD
     Public Sub ScheduleDLoad()
         Try
             Dim strstyle1 As Object
+            Dim pageHTML As String = makeHTMLScheduleD(1, 0)
             ' A startup path of length 3 is a drive root such as "C:\", which already ends in a
             ' backslash. Every other path needs the separator added.
             If Application.StartupPath.Length = 3 Then
@@ -28,7 +29,7 @@ Module ScheduleD
             ' Encoding.Default writes in the system ANSI code page. The page head declares
             ' windows-1252.
             Dim sw5 As New StreamWriter(strstyle1, System.Text.Encoding.Default)
-            sw5.Write(makeHTMLScheduleD(1, 0))
+            sw5.Write(pageHTML)
             sw5.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleDHome.html")
@@ -46,6 +47,7 @@ Module ScheduleD
     Public Sub ScheduleDNavigation(ByVal idName As Integer)
         Try
             Dim strstyle1 As Object
+            Dim pageHTML As String = makeHTMLScheduleD(idName, 0)
             If Application.StartupPath.Length = 3 Then
                 strstyle1 = New FileStream(Application.StartupPath & "HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
             Else
@@ -54,7 +56,7 @@ Module ScheduleD
 
             Dim sw5 As New StreamWriter(strstyle1, System.Text.Encoding.Default)
             ' Writes page idName of the list to the same file that ScheduleDLoad uses.
-            sw5.Write(makeHTMLScheduleD(idName, 0))
+            sw5.Write(pageHTML)
             sw5.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleDHome.html")
@@ -373,6 +375,7 @@ Module ScheduleD
 
         ' If no Schedule D row has this ID, the recordset is at EOF and reading Fields raises an
         ' error.
+        POO = ""
         If rs1.Fields("DateFrom").Value.ToString <> "" Then POO = rs1.Fields("DateFrom").Value
         If rs1.Fields("TillDate").Value = False Then
             POO = POO & " - " & rs1.Fields("DateTo").Value
@@ -505,6 +508,7 @@ Module ScheduleD
 
         For i = 0 To rs.RecordCount - 1
             tempHTML = tempHTML & " <tr>"
+            POO = ""
             If (rs.Fields("DateFrom").Value).ToString <> "" Then POO = rs.Fields("DateFrom").Value
             If rs.Fields("TillDate").Value = False Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
@@ -653,6 +657,7 @@ Module ScheduleD
                 End If
 
                 ' Same period format as the list: "DateFrom - DateTo" or "DateFrom - Till Date".
+                POO = ""
                 If (rs.Fields("DateFrom").Value).ToString <> "" Then POO = rs.Fields("DateFrom").Value
                 If rs.Fields("TillDate").Value = False Then
                     POO = POO & " - " & rs.Fields("DateTo").Value
@@ -787,6 +792,7 @@ Module ScheduleD
             End If
 
             ' The period is built the same way as on the list and detail pages.
+            POO = ""
             If (rs.Fields("DateFrom").Value).ToString <> "" Then POO = rs.Fields("DateFrom").Value
             If rs.Fields("TillDate").Value = False Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
