@@ -414,6 +414,7 @@ Module ScheduleE
         cn.Close()
 
         'Prepare Period of Operation String
+        POO = ""
         If Not rsMain.Fields("DateFrom").Value.ToString = "" Then
             POO = rsMain.Fields("DateFrom").Value
         End If
@@ -558,6 +559,7 @@ Module ScheduleE
             strHtml = strHtml & " <tr>"
 
 
+            POO = ""
             If Not rsLoop.Fields("DateFrom").Value.ToString = "" Then
                 POO = rsLoop.Fields("DateFrom").Value
             End If
@@ -724,6 +726,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
+                POO = ""
                 If Not rsTempList.Fields("DateFrom").Value.ToString = "" Then
                     POO = rsTempList.Fields("DateFrom").Value
                 End If
@@ -877,6 +880,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
+            POO = ""
             If Not rsTempList.Fields("DateFrom").Value.ToString = "" Then
                 POO = rsTempList.Fields("DateFrom").Value
             End If
