@@ -37,7 +37,9 @@ Public Class frmHTMLPreview
         If SaveFileDialog1.FileName <> "" Then
             ' This copies whatever page is currently shown, the generated temp page after load,
             ' and then treats the new copy as the current page for later saves.
-            FileCopy(gsLogFile, SaveFileDialog1.FileName)
+            If String.Compare(System.IO.Path.GetFullPath(gsLogFile), System.IO.Path.GetFullPath(SaveFileDialog1.FileName), True) <> 0 Then
+                FileCopy(gsLogFile, SaveFileDialog1.FileName)
+            End If
             gsLogFile = SaveFileDialog1.FileName
         End If
     End Sub
@@ -76,7 +78,7 @@ Public Class frmHTMLPreview
             lsHistory = lsHistory & "<Head>"
             ' The script is referenced by a relative path, so it resolves against the Stored
             ' folder the page is written to.
-            lsHistory = lsHistory & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+            lsHistory = lsHistory & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                                    "<script language='JavaScript' src='overlib.js'></script>"
 
             lsHistory = lsHistory & "<style type='text/css'> " & _
