@@ -56,10 +56,10 @@ Partial Public Class frmMainMDI
                     con.Open()
                     Dim da1 As New OleDbDataAdapter("select * from User_Details", con)
                     Dim dt1 As New DataSet
-                    da1.Fill(dt, "U")
+                    da1.Fill(dt1, "U")
                     If dt1.Tables("U").Rows.Count > 0 Then
                         LoginUser = dt1.Tables("U").Rows(0).Item("Login_User").ToString
-                        LoginUser = Val(LoginUser) - 1
+                        LoginUser = Val(LoginUser)
                         If con.State = ConnectionState.Open Then
                             con.Close()
                         End If
