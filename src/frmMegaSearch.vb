@@ -60,13 +60,17 @@ Partial Public Class frmMegaSearch
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.Dtdate Then
                             ' Both sides are formatted as MM/dd/yyyy before comparing. This drops
                             ' any time part, so only the calendar day has to match.
-                            hl = hl & "cdate(format(" & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                            If IsDate(strQ.Text) Then
+                                hl = hl & "cdate(format(" & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                            Else
+                                hl = hl & "1=2"
+                            End If
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.DtNumeric Then
                             If IsNumeric(strQ.Text) Then
                                 ' Str always uses a dot as the decimal point and adds a leading
-                                ' space for positive values, e.g. Val("12.5") becomes " 12.5". The
+                                ' space for positive values, e.g. Str(CDbl("12.5")) is " 12.5". The
                                 ' space does no harm in SQL.
-                                hl = hl & obj.CFieldName(SearchField.Text) & "=" & Str(Val(strQ.Text))
+                                hl = hl & obj.CFieldName(SearchField.Text) & "=" & Str(CDbl(strQ.Text))
                             Else
                                 ' 1=2 keeps the WHERE clause valid but matches nothing when a
                                 ' numeric field is given text that is not a number.
@@ -107,7 +111,7 @@ Partial Public Class frmMegaSearch
 
                             ElseIf obj.mcFieldType(x + 1) = CCollection.FDataType.DtNumeric Then
                                 If IsNumeric(strQ.Text) Then
-                                    hl = hl & obj.mcFname(x + 1) & " = " & Str(Val(strQ.Text))
+                                    hl = hl & obj.mcFname(x + 1) & " = " & Str(CDbl(strQ.Text))
                                 Else
                                     hl = hl & "1=2"
                                 End If
@@ -126,10 +130,14 @@ Partial Public Class frmMegaSearch
                                 hl = hl & "M." & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "%'"
                             End If
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.Dtdate Then
-                            hl = hl & "cdate(format(M." & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                            If IsDate(strQ.Text) Then
+                                hl = hl & "cdate(format(M." & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                            Else
+                                hl = hl & "1=2"
+                            End If
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.DtNumeric Then
                             If IsNumeric(strQ.Text) Then
-                                hl = hl & "M." & obj.CFieldName(SearchField.Text) & "=" & Str(Val(strQ.Text))
+                                hl = hl & "M." & obj.CFieldName(SearchField.Text) & "=" & Str(CDbl(strQ.Text))
                             Else
                                 hl = hl & "1=2"
                             End If
@@ -158,7 +166,7 @@ Partial Public Class frmMegaSearch
                                 End If
                             ElseIf obj.mcFieldType(x + 1) = CCollection.FDataType.DtNumeric Then
                                 If IsNumeric(strQ.Text) Then
-                                    hl = hl & "M." & obj.mcFname(x + 1) & " = " & Str(Val(strQ.Text))
+                                    hl = hl & "M." & obj.mcFname(x + 1) & " = " & Str(CDbl(strQ.Text))
                                 Else
                                     hl = hl & "1=2"
                                 End If
@@ -202,7 +210,7 @@ Partial Public Class frmMegaSearch
                         sql = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & hl & ") order by M.ODate"
                     Case "NOTIFICATIONS"
                         ' Only Notifications and the Schedule cases apply the year filter yh.
-                        sql = "SELECT ID,NotificationID,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption,Authority From Notifications where (" & hl & " and " & yh & ") order by val(pid),gid,id"
+                        sql = "SELECT ID,NotificationID,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption,Authority From Notifications where (" & hl & ") and " & yh & " order by val(pid),gid,id"
                     Case "NOTIFICATION FORMS"
                         ' The form cases share the vForm table, are split by FormType, and are
                         ' renamed so each goes to its own renderer.
@@ -242,12 +250,15 @@ Partial Public Class frmMegaSearch
                 ' which the page calls with fromMenu False depend on.
                 rsMegaSearch = New ADODB.Recordset
                 cn.Open()
-                rsMegaSearch.CursorLocation = CursorLocationEnum.adUseClient
-                rsMegaSearch.CursorType = CursorTypeEnum.adOpenStatic
-                rsMegaSearch.LockType = LockTypeEnum.adLockBatchOptimistic
-                rsMegaSearch.Open(sql, cn)
-                rsMegaSearch.ActiveConnection = Nothing
-                cn.Close()
+                Try
+                    rsMegaSearch.CursorLocation = CursorLocationEnum.adUseClient
+                    rsMegaSearch.CursorType = CursorTypeEnum.adOpenStatic
+                    rsMegaSearch.LockType = LockTypeEnum.adLockBatchOptimistic
+                    rsMegaSearch.Open(sql, cn)
+                    rsMegaSearch.ActiveConnection = Nothing
+                Finally
+                    cn.Close()
+                End Try
             End If
             ' The renderers below are chosen by SearchType and take only the page and mode, not
             ' the recordset. At most one branch matches, so html is set once.
@@ -366,7 +377,7 @@ Partial Public Class frmMegaSearch
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             ' Runs after every call, whether it succeeded or failed, so the next menu search
             ' starts from empty controls. Page calls with fromMenu False do not read these
