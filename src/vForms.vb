@@ -23,6 +23,7 @@ Module vForms
     Public Sub RFormsLoad()
         Try
             Dim MyStreamFile As Object
+            Dim strPage As String = makeHTMLVForms(1, 0)
             ' A path of length 3 is a drive root such as "C:\", which already ends in a separator.
             ' Any other startup path needs one added before "HTML".
             If Application.StartupPath.Length = 3 Then
@@ -33,7 +34,7 @@ Module vForms
             ' Encoding.Default writes with the system ANSI code page, while the page itself
             ' declares windows-1252.
             Dim MyStreamWriter As New StreamWriter(MyStreamFile, System.Text.Encoding.Default)
-            MyStreamWriter.Write(makeHTMLVForms(1, 0))
+            MyStreamWriter.Write(strPage)
             ' The writer is closed before Navigate so the file is completely flushed when the
             ' browser reads it.
             MyStreamWriter.Close()
@@ -163,16 +164,6 @@ Module vForms
             Else
                 pageSize = glPageSize
             End If
-
-            strHTML &= " <html> "
-            strHTML &= " <Head>"
-            strHTML &= " <title> Forms List </title>"
-            strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            strHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            strHTML &= " </Head>"
-            strHTML &= " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
 
             strHTML &= " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
             strHTML &= " <tr>"
@@ -344,7 +335,7 @@ Module vForms
 
     ''' <summary>
     ''' Builds and shows the detail page for one form, plus links to the other forms sharing its
-    ''' PID. Any exception is caught and ignored. In that case no file may be written and nothing is
+    ''' PID. Any exception is passed on to the caller. In that case no file may be written and nothing is
     ''' navigated.
     ''' </summary>
     Public Sub ShowVForm(ByVal idName As Long, Optional ByVal fromExplorer As Boolean = False)
@@ -548,6 +539,7 @@ Module vForms
             End If
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
@@ -741,36 +733,36 @@ Module vForms
             strHTML = strHTML & " <tr>"
             strHTML = strHTML & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
             strHTML = strHTML & " </tr>"
-            ' Unlike vFormsHistoryTemp, fields are trimmed here without a DBNull check.
-            If Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
+            ' As in vFormsHistoryTemp, IsDBNull is tested before Trim, so Null and blank fields are skipped.
+            If Not IsDBNull(rs.Fields("FormName").Value) AndAlso Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("FormName").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("Heading").Value) AndAlso Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
                 strHTML = strHTML & " <tr >"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("Heading").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("LinkedRule").Value) AndAlso Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("LinkedRule").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("LinkedAct").Value) AndAlso Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("LinkedAct").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("BriefFacts").Value) AndAlso Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -778,7 +770,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("References").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("References").Value) AndAlso Not Len(Trim(rs.Fields("References").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -786,7 +778,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("Comments").Value) AndAlso Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -794,7 +786,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("Popup").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("Popup").Value) AndAlso Not Len(Trim(rs.Fields("Popup").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
