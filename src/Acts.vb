@@ -104,7 +104,7 @@ End Try
                 strHTML = strHTML & " <html> "
                 strHTML = strHTML & " <Head>"
                 strHTML = strHTML & " <title> Mega Search List </title>"
-                strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -116,7 +116,7 @@ End Try
                 strHTML = strHTML & " <html> "
                 strHTML = strHTML & " <Head>"
                 strHTML = strHTML & " <title> Acts List </title>"
-                strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -358,7 +358,7 @@ End Try
                 strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
                 strHTML = strHTML & " </Head>"
                 strHTML = strHTML & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
-                strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
                 strHTML = strHTML & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
                 strHTML = strHTML & " <tr>"
@@ -629,7 +629,7 @@ End Try
 
             strHTML = strHTML & "<html>"
             strHTML = strHTML & "<Head>"
-            strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ' The style rules are written inline and ss.css is not linked, so the page keeps its
             ' fonts wherever it is saved or printed.
             strHTML = strHTML & "<style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"

@@ -121,7 +121,7 @@ Module Alpha
                 Data = Data & " <html>"
                 Data = Data & " <Head>"
                 Data = Data & " <title> Search Alphabetical Index </title>"
-                Data = Data & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                Data = Data & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 Data = Data & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 Data = Data & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 Data = Data & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -133,7 +133,7 @@ Module Alpha
                 Data = Data & " <html>"
                 Data = Data & " <Head>"
                 Data = Data & " <title> Alphabetical Index </title>"
-                Data = Data & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                Data = Data & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 Data = Data & " <link rel='stylesheet' href='ss.css' type='text/css;'>"
                 Data = Data & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 Data = Data & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -421,7 +421,7 @@ Module Alpha
 
             Data = Data & "<html>"
             Data = Data & "<Head>"
-            Data = Data & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            Data = Data & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             ' The printable page carries its own font rules and does not link ss.css.
             Data = Data & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"

@@ -178,7 +178,7 @@ Module Circulars
                 HTMLstring = HTMLstring & " <html> "
                 HTMLstring = HTMLstring & " <Head>"
                 HTMLstring = HTMLstring & " <title> Mega Search List </title>"
-                HTMLstring = HTMLstring + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+                HTMLstring = HTMLstring + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                     "<script language='JavaScript' src='overlib.js'></script>"
                 HTMLstring += " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 HTMLstring = HTMLstring & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -193,7 +193,7 @@ Module Circulars
                 HTMLstring = HTMLstring & " <html> "
                 HTMLstring = HTMLstring & " <Head>"
                 HTMLstring = HTMLstring & " <title> Circular List </title>"
-                HTMLstring = HTMLstring + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+                HTMLstring = HTMLstring + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                     "<script language='JavaScript' src='overlib.js'></script>"
                 HTMLstring += " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 HTMLstring = HTMLstring & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -490,7 +490,7 @@ Module Circulars
             ' The fields are read without an EOF check, so idName must be an existing ID.
             ' Otherwise reading Fields raises an error, which is rethrown.
             strCircular = strCircular & " <title> " & rsCirculars.Fields("CircularNo").Value & "</title>"
-            strCircular = strCircular + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+            strCircular = strCircular + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                     "<script language='JavaScript' src='overlib.js'></script>"
             strCircular = strCircular & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             strCircular = strCircular & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -666,7 +666,7 @@ Module Circulars
             cn.Close()
             strCircular = strCircular & "<html>"
             strCircular = strCircular & "<Head>"
-            strCircular = strCircular + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+            strCircular = strCircular + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                 "<script language='JavaScript' src='overlib.js'></script>"
             strCircular = strCircular & " <style type='text/css'><!-- p { text-align: justify}" & _
                 " td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small}" & _

@@ -92,7 +92,7 @@ Module DDQs
                 strHtml = strHtml & " <title> Mega Search List </title>"
                 '*overlib
 
-                strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHtml = strHtml & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHtml = strHtml & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHtml = strHtml & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -107,7 +107,7 @@ Module DDQs
                 strHtml = strHtml & " <Head>"
                 strHtml = strHtml & " <title> DDQs List </title>"
                 '*overlib
-                strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHtml = strHtml & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHtml = strHtml & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHtml = strHtml & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -376,7 +376,7 @@ Module DDQs
             strHTMLString = strHTMLString & " <title> " & rs.Fields("DDq.Heading").Value & " " & rs.Fields("DDQRefNo").Value & "</title>"
             strHTMLString = strHTMLString & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             '*overlib
-            strHTMLString = strHTMLString & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTMLString = strHTMLString & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             strHTMLString = strHTMLString & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strHTMLString = strHTMLString & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             strHTMLString = strHTMLString & " </Head>"
@@ -612,7 +612,7 @@ Module DDQs
             strHTMLString = strHTMLString & "<Head>"
             strHTMLString = strHTMLString & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             '*overlib
-            strHTMLString = strHTMLString & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTMLString = strHTMLString & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             strHTMLString = strHTMLString & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strHTMLString = strHTMLString & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             strHTMLString = strHTMLString & "</Head>"

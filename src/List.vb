@@ -47,7 +47,7 @@ Module List
                 POO = POO & " <html> "
                 POO = POO & " <Head>"
                 POO = POO & " <title> Mega Search List </title>"
-                POO = POO & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                POO = POO & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 POO = POO & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 POO = POO & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 POO = POO & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -58,7 +58,7 @@ Module List
                 POO = POO & " <html> "
                 POO = POO & " <Head>"
                 POO = POO & " <title> List List </title>"
-                POO = POO & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                POO = POO & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 POO = POO & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 POO = POO & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 POO = POO & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -278,7 +278,7 @@ Module List
 
         strHTML = strHTML & " <Head>"
         strHTML = strHTML & " <title> " & html("Heading").Value & "</title>"
-        strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
         strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -350,7 +350,7 @@ Module List
 
             St = St & "<html>"
             St = St & "<Head>"
-            St = St & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            St = St & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ' Styles are inline, so this compilation does not depend on ss.css.
             St = St & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             St = St & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"

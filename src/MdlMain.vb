@@ -6,7 +6,7 @@ Module MdlMain
     Public glPageSize As Integer
     Public conn As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\mVAt.mdb;Persist Security Info=False;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;Jet OLEDB:Compact Without Replica Repair=True")
     Public cn As New ADODB.Connection()
-    Public Const NOteCode As String = "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+    Public Const NOteCode As String = "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
     Public Const gcAppName As String = "RenbeVan MVAT Viewer"
     Public glpagename As String
     Public CommFlag As Boolean

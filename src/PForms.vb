@@ -132,7 +132,7 @@ Module PForms
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <html> "
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <Head>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <title> Mega Search List </title>"
-                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -143,7 +143,7 @@ Module PForms
                 makeHTMLVFormsPs = " <html> "
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <Head>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <title> Forms List </title>"
-                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -333,7 +333,7 @@ Module PForms
             ' Heading is checked for DBNull only here, for the title. The field rows below go
             ' through Trim directly.
             sid = sid & " <title> " & rsV.Fields("FormName").Value & " " & IIf(IsDBNull(rsV.Fields("Heading").Value), "", rsV.Fields("Heading").Value) & "</title>"
-            sid = sid & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            sid = sid & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             sid = sid & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             sid = sid & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             sid = sid & " <link rel='stylesheet' href='ss.css' type='text/css'>"
@@ -512,7 +512,7 @@ Module PForms
         cn.Close()
         sid = sid & "<html>"
         sid = sid & "<Head>"
-        sid = sid & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        sid = sid & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         sid = sid & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
         sid = sid & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         sid = sid & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"

@@ -136,7 +136,7 @@ Module ScheduleE
             res = res & " <html> "
             res = res & " <Head>"
             res = res & " <title> Mega Search List </title>"
-            res = res & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            res = res & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             res = res & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             res = res & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             res = res & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -148,7 +148,7 @@ Module ScheduleE
             res = res & " <Head>"
             res = res & " <title> Schedule E List </title>"
 
-            res = res & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            res = res & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             res = res & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             res = res & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -432,7 +432,7 @@ Module ScheduleE
         strHtml = strHtml & " <Title>" & rsMain.Fields("ScheduleID").Value & " " & rsMain.Fields("Heading").Value & " " & POO & "</title>"
         strHtml = strHtml & " <link rel='stylesheet' href='ss.css' type='text/css'>"
 
-        strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
         strHtml = strHtml & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         strHtml = strHtml & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -667,7 +667,7 @@ Module ScheduleE
             strHtml = strHtml & "<html>"
             strHtml = strHtml & "<Head>"
 
-            strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             ' Styles are written inline, and this page links no ss.css.
             strHtml = strHtml & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"

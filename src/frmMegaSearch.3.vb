@@ -423,7 +423,7 @@ Partial Public Class frmMegaSearch
             html &= "<title> Search Results</title>"
             ' overlib.js and ss.css are relative links, so they are looked up in the same HTML
             ' folder the page is written to.
-            html &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            html &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             html &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
             html &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             html &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"

@@ -331,7 +331,7 @@ Partial Public Class frmMegaSearch
                 html = html & " <html>"
                 html = html & " <Head>"
                 html = html & " <title> Mega Search List </title>"
-                html = html & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                html = html & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 html = html & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 html = html & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 html = html & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"

@@ -124,7 +124,7 @@ Module vForms
                 strHTML &= " <html> "
                 strHTML &= " <Head>"
                 strHTML &= " <title> Mega Search List </title>"
-                strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -136,7 +136,7 @@ Module vForms
                 strHTML &= " <html> "
                 strHTML &= " <Head>"
                 strHTML &= " <title> Forms List </title>"
-                strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -374,7 +374,7 @@ Module vForms
             strHTML &= " <Head>"
             strHTML &= " <title> " & rs.Fields("FormName").Value & " " & rs.Fields("Heading").Value & "</title>"
 
-            strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -576,7 +576,7 @@ Module vForms
             strHTML = strHTML + "<Head>"
 
 
-            strHTML = strHTML + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML = strHTML + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
 
             ' Styles are written inline rather than linked from ss.css, so the printable summary
