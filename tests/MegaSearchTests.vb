@@ -80,6 +80,16 @@ Public Class MegaSearchTests
     End Sub
 
     <Fact>
+    Public Sub TextThatIsNoDateInADateFieldMatchesNothingAndTheNextSearchRuns()
+        Search("sample", "Dated", "Circulars")
+        Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdSearch.PerformClick()))
+        Assert.Contains("No MATCHING RECORDS FOUND", Page("MegaList.html"))
+        Search("agricultural")
+        f.cmdSearch.PerformClick()
+        Assert.Equal(2, MdlMain.rsMegaSearch.RecordCount)
+    End Sub
+
+    <Fact>
     Public Sub DdqSearchesListTheMatchingDdqsAndTheirLinksOpenThem()
         Search("Publishers", section:="DDQs")
         Assert.Empty(Answering(DialogResult.OK, Sub() f.cmdSearch.PerformClick()))
@@ -197,6 +207,11 @@ Public Class MegaSearchTests
         f.cmdAlphaSearch.PerformClick() ' the year alone: all but the two ended 31/03/2006
         Assert.Equal(6, MdlMain.rsAlphaSearch.RecordCount)
         f.YearID.SelectedIndex = -1
+
+        Search("agricultural", section:="Notifications") ' Specific Search, every field, 2005-06
+        f.YID.SelectedIndex = 0
+        f.cmdSearch.PerformClick()
+        Assert.Equal(1, MdlMain.rsMegaSearch.RecordCount)
     End Sub
 
     <Fact>

@@ -67,6 +67,8 @@ Public Class PageWindowTests
             page.btnshow.PerformClick()
             Pump()
             SavingAs("Recorded.html", Sub() My.MyProject.Forms.frmHTMLPreview.btnSave.PerformClick())
+            My.MyProject.Forms.frmHTMLPreview.SaveFileDialog1.OverwritePrompt = False ' as if answered Yes
+            SavingAs("Recorded.html", Sub() My.MyProject.Forms.frmHTMLPreview.btnSave.PerformClick()) ' onto the page it saved
             Assert.Equal(File.ReadAllText(Path.Combine(Folder, "Stored", "TempPrn$.html")), File.ReadAllText(saved))
         Finally
             File.Delete(saved)

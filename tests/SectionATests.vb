@@ -74,6 +74,7 @@ Public Class SectionATests
         GoTo_(page, 1)
         Assert.EndsWith("/html/3DDQs.html", page.WebBrowser.Url.AbsoluteUri)
         Assert.Contains("The earlier order is confirmed.", Shown(page))
+        Assert.Contains(" - Till Date", Shown(page))
         Follow(page, Links(page).Select(Function(b) b.Text).Single(Function(t) Not t.StartsWith("Show ") AndAlso Not t.StartsWith("C-1")))
         Assert.EndsWith("/html/2DDQs.html", page.WebBrowser.Url.AbsoluteUri)
         Assert.Contains("Cotton fabrics fall in entry C-1 at 4 per cent.", Shown(page))

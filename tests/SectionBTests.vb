@@ -92,6 +92,9 @@ Public Class SectionBTests
         Assert.Contains("Books", Shown(page))
         Assert.DoesNotContain("Agricultural", Shown(page))
         Assert.Contains("This function is not available in alphabetical index", page.cbo1.Items(0).ToString())
+        Assert.Empty(Answering(DialogResult.OK, Sub() Follow(page, "Z"))) ' a letter with no headings
+        Assert.DoesNotContain("Bicycles", Shown(page))
+        Follow(page, "B")
 
         Follow(page, "N-3")
         Assert.EndsWith("/html/4Notifications.html", page.WebBrowser.Url.AbsoluteUri)
