@@ -370,14 +370,14 @@ End Try
                 strHTML = strHTML & " </table><img src='transparent.gif' width='1' height='10'>"
 
                 strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' class=midtable>"
-                If Len(Trim(rsDetails.Fields("Chapter").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Chapter").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td class=left width='25%' valign='top'><b>Chapter No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & rsDetails.Fields("Chapter").Value & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Heading").Value & "")) <> 0 Then
                     ' Every asterisk in the heading is wrapped in red. The heading cell is already
                     ' bold, so the marker is not bolded again.
                     If InStr(1, rsDetails.Fields("Heading").Value, "*") Then
@@ -391,7 +391,7 @@ End Try
                     strHTML = strHTML & " <td width='69%' valign='top'><b>" & tempch & "</b></td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("ActID").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("ActID").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr >"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Section No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -401,7 +401,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsDetails.Fields("SubHeading").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("SubHeading").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr >"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Section Heading</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -409,14 +409,14 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsDetails.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Description").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Description</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & rsDetails.Fields("Description").Value & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Rules").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Rules").Value & "")) <> 0 Then
                     tempch = ""
                     ' Asterisks in the reference fields are wrapped in bold red.
                     If InStr(1, rsDetails.Fields("Rules").Value, "*") Then
@@ -431,7 +431,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Acts").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Acts").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Acts").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Acts").Value, "*", "<font color=red><b>*</b></font>")
@@ -445,7 +445,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Circulars").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Circulars").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Circulars").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Circulars").Value, "*", "<font color=red><b>*</b></font>")
@@ -458,7 +458,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Schedules").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Schedules").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Schedules").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Schedules").Value, "*", "<font color=red><b>*</b></font>")
@@ -473,7 +473,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsDetails.Fields("Notifications").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Notifications").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Notifications").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Notifications").Value, "*", "<font color=red><b>*</b></font>")
@@ -486,7 +486,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Comments").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Comments</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -646,7 +646,7 @@ End Try
                 ' notecnt is reset to 0 before each record's replaceNote calls.
                 notecnt = 0
 
-                If Len(Trim(rsTemp.Fields("Chapter").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Chapter").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -654,14 +654,14 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Heading").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("ActID").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("ActID").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr class=highlight>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -669,7 +669,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsTemp.Fields("SubHeading").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("SubHeading").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -677,49 +677,49 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsTemp.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Description").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Description").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Rules").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Rules").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Rules").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Acts").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Acts").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Acts").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Notifications").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Notifications").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Notifications").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Circulars").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Circulars").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Circulars").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Schedules").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Schedules").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Schedules").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -727,7 +727,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
                 ' Popup text is written as stored, without passing through replaceNote.
-                If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -788,7 +788,7 @@ End Try
             strHTML = strHTML & " </tr>"
             ' If no row matches, reading Fields at end of file raises an error, which the Catch
             ' rethrows.
-            If Len(Trim(rsTemp.Fields("Chapter").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Chapter").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -796,14 +796,14 @@ End Try
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Heading").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("ActID").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("ActID").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr class=highlight>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -811,7 +811,7 @@ End Try
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Len(Trim(rsTemp.Fields("SubHeading").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("SubHeading").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -819,56 +819,56 @@ End Try
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Len(Trim(rsTemp.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Description").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Description").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Rules").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Rules").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Rules").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Acts").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Acts").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Acts").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Notifications").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Notifications").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Notifications").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Circulars").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Circulars").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Circulars").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Schedules").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Schedules").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Schedules").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Comments").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"

@@ -508,21 +508,21 @@ Module Circulars
 
             strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each detail row is written only when its field has non-blank text.
-            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CIRCULARNO").Value & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CDate").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr >"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CDate").Value & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Subject").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr class=highlight>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -538,7 +538,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
             strCircular = strCircular & " </table>"
-            If Len(Trim(rsCirculars.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Description").Value & "")) <> 0 Then
                 strCircular = strCircular & " <br>Description </b>"
                 ' The body text is stored across four columns and joined in this order:
                 ' Description, MoreDescription, MoreDescription1, MoreDescription2.
@@ -688,21 +688,21 @@ Module Circulars
 
                 ' notecnt is reset for each circular before replaceNote runs on its fields.
                 notecnt = 0
-                If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                     strCircular = strCircular & " <td width='73%' valign='top'>" & replaceNote(rsCirculars.Fields("CIRCULARNO").Value) & "</td>"
                     strCircular = strCircular & " </tr>"
                 End If
-                If Len(Trim(rsCirculars.Fields("CDate").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("CDate").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr class=highlight>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                     strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CDate").Value & "</td>"
                     strCircular = strCircular & " </tr>"
                 End If
-                If Len(Trim(rsCirculars.Fields("Subject").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Subject").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -710,7 +710,7 @@ Module Circulars
                     strCircular = strCircular & " </tr>"
                 End If
 
-                If Len(Trim(rsCirculars.Fields("Reference").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Reference").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -718,7 +718,7 @@ Module Circulars
                     strCircular = strCircular & " </tr>"
                 End If
                 strCircular = strCircular & " </table>"
-                If Len(Trim(rsCirculars.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Description").Value & "")) <> 0 Then
                     strCircular = strCircular & " <br>Description </b>"
                     ' The four description columns are joined before replaceNote, so text split
                     ' across the columns is handled as one string.
@@ -728,7 +728,7 @@ Module Circulars
                 ' A fresh table is opened for each circular's comments and note rows. It is closed
                 ' at the start of the next circular, or after the loop for the last one.
                 strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' >"
-                If Len(Trim(rsCirculars.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Comments").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -736,7 +736,7 @@ Module Circulars
                     strCircular = strCircular & " </tr>"
                 End If
                 ' new popup
-                If Len(Trim(rsCirculars.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Popup").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -804,21 +804,21 @@ Module Circulars
 
             ' The fields are read without an EOF check, so the ID must exist. Otherwise reading
             ' Fields raises an error, which is rethrown.
-            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & replaceNote(rsCirculars.Fields("CIRCULARNO").Value) & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CDate").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr class=highlight>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CDate").Value & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Subject").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -826,7 +826,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
 
-            If Len(Trim(rsCirculars.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Reference").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -834,13 +834,13 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
             strCircular = strCircular & " </table>"
-            If Len(Trim(rsCirculars.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Description").Value & "")) <> 0 Then
                 strCircular = strCircular & " <br>Description </b>"
                 strCircular = strCircular + "<br>" & replaceNote(rsCirculars.Fields("Description").Value & rsCirculars.Fields("MoreDescription").Value & rsCirculars.Fields("MoreDescription1").Value & rsCirculars.Fields("MoreDescription2").Value)
             End If
 
             strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' >"
-            If Len(Trim(rsCirculars.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Comments").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -848,7 +848,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
             ' new popup
-            If Len(Trim(rsCirculars.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Popup").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"

@@ -237,7 +237,7 @@ Module DDQs
                 If Not IsDBNull(rs.Fields("Applicants").Value) Then
                     strHtml = strHtml & " <td width='30%' valign=top><a class=pgnolnk href=DDQs.html?id=" & rs.Fields("ID").Value & ">" & rs.Fields("Heading").Value & "</a></td>"
                 Else
-                    If Not Len(rs.Fields("OtherLink").Value) = 0 Then
+                    If Not Len(rs.Fields("OtherLink").Value & "") = 0 Then
                         strHtml = strHtml & " <td width='30%' valign=top>" & rs.Fields("OtherLink").Value & "</td>"
                     Else
                         strHtml = strHtml & " <td width='30%' valign=top>-</td>"
@@ -401,7 +401,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
             If Not IsDBNull(rs.Fields("ODate").Value) Then
-                If Not (Len(Trim(rs.Fields("ODate").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("ODate").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr >"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order Date</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -628,21 +628,21 @@ Module DDQs
             For i = 0 To rs.RecordCount - 1
                 ' notecnt is reset for each record, so its count covers only one ruling's fields.
                 notecnt = 0
-                If Not (Len(Trim(rs.Fields("DDQRefNo").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("DDQRefNo").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>DDQ Reference No</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("DDQRefNo").Value & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("ODate").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("ODate").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr class=highlight>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order Date</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("oDate").Value & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("DDQ.Heading").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("DDQ.Heading").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -651,7 +651,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("DDQ.Heading").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("Commodity").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Commodity").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -667,21 +667,21 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
 
-                If Not (Len(Trim(rs.Fields("Applicants").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Applicants").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Name of Company ( Applicants)</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Applicants").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("BriefFacts").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Brief Facts </b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("BriefFacts").Value & rs.Fields("MoreBriefFacts").Value & rs.Fields("BriefFacts1").Value & rs.Fields("BriefFacts2").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("OrderText").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("OrderText").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -708,14 +708,14 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
 
 
-                If Not (Len(Trim(rs.Fields("References").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("References").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("References").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("Comments").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Comments").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -723,7 +723,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
                 ' The Popup text becomes a separate "Note" row after Comments.
-                If Not (Len(Trim(rs.Fields("Popup").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Popup").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -782,21 +782,21 @@ Module DDQs
             strHTMLString = strHTMLString & " <td colspan=3><b><u>DDQs</b></u></td>"
             strHTMLString = strHTMLString & " </tr>"
 
-            If Not (Len(Trim(rs.Fields("DDQRefNo").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("DDQRefNo").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>DDQ Reference No</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("DDQRefNo").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("ODate").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("ODate").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr class=highlight>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order Date</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("oDate").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 ' The rows match those in DDQHistoryTemp, so both printouts read the same way.
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
@@ -804,7 +804,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("DDQ.Heading").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Commodity").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Commodity").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -819,21 +819,21 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
 
-            If Not (Len(Trim(rs.Fields("Applicants").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Applicants").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Name of Company ( Applicants)</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Applicants").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("BriefFacts").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Brief Facts </b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("BriefFacts").Value & rs.Fields("MoreBriefFacts").Value & rs.Fields("BriefFacts1").Value & rs.Fields("BriefFacts2").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("OrderText").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("OrderText").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -860,21 +860,21 @@ Module DDQs
             strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & POO & "</td>"
             strHTMLString = strHTMLString & " </tr>"
 
-            If Not (Len(Trim(rs.Fields("References").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("References").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("References").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Comments").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Comments").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Comments").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Popup").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Popup").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"

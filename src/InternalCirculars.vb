@@ -332,7 +332,7 @@ Module InternalCirculars
             ht = ht & " </tr>"
             ht = ht & " </table><img src='transparent.gif' width='1' height='10'>"
             ht = ht & "<table width='100%' border='0' cellspacing='0' class=midtable>"
-            If Len(Trim(rs.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 ht = ht & " <tr>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -340,7 +340,7 @@ Module InternalCirculars
                 ht = ht & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CDate").Value & "")) <> 0 Then
                 ht = ht & " <tr >"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -348,7 +348,7 @@ Module InternalCirculars
                 ht = ht & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Subject").Value & "")) <> 0 Then
                 ht = ht & " <tr class=highlight>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -356,7 +356,7 @@ Module InternalCirculars
                 ht = ht & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Reference").Value & "")) <> 0 Then
                 ht = ht & " <tr>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -367,11 +367,11 @@ Module InternalCirculars
 
             ' The description is stored across four columns and joined in this order. It is shown
             ' only when the first column is not blank.
-            If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                 ht = ht & " <br>Description </b>"
                 ht = ht & "<br>" & rs.Fields("Description").Value & rs.Fields("MoreDescription").Value & rs.Fields("MoreDescription1").Value & rs.Fields("MoreDescription2").Value
             End If
-            If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                 ht = ht & "<table width='100%' border='0' cellspacing='0' class=midtable>"
                 ht = ht & " <tr>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
@@ -519,7 +519,7 @@ Module InternalCirculars
 
             ' replaceNote is applied to the number, subject, reference, description and comments.
             ' It is not applied to the date or the Popup note.
-            If Len(Trim(rs.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -527,7 +527,7 @@ Module InternalCirculars
                 ht &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CDate").Value & "")) <> 0 Then
                 ht &= " <tr class=highlight>"
                 ht &= " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -535,7 +535,7 @@ Module InternalCirculars
                 ht &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Subject").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -543,7 +543,7 @@ Module InternalCirculars
                 ht &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Reference").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -552,19 +552,19 @@ Module InternalCirculars
             End If
             ht &= " </table>"
 
-            If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                 ht &= " <br>Description </b>"
                 ht = ht & "<br>" & replaceNote(rs.Fields("Description").Value & rs.Fields("MoreDescription").Value & rs.Fields("MoreDescription1").Value & rs.Fields("MoreDescription2").Value)
             End If
             ht = ht & "<table width='100%' border='0' cellspacing='0' >"
-            If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
                 ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Comments").Value) & "</td>"
                 ht &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -628,28 +628,28 @@ Module InternalCirculars
                 ' notecnt is reset for each record, so the numbering from replaceNote starts again
                 ' per circular.
                 notecnt = 0
-                If Len(Trim(rs.Fields("CIRCULARNO").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("CIRCULARNO").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("CIRCULARNO").Value) & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("CDate").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("CDate").Value & "")) <> 0 Then
                     ht &= " <tr class=highlight>"
                     ht &= " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht &= " <td width='73%' valign='top'>" & rs.Fields("CDate").Value & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Subject").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Subject").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Subject").Value) & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Reference").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Reference").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -661,19 +661,19 @@ Module InternalCirculars
                 ' record.
                 ht &= " </table>"
 
-                If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                     ht &= " <br>Description </b>"
                     ht = ht & "<br>" & replaceNote(rs.Fields("Description").Value & rs.Fields("MoreDescription").Value & rs.Fields("MoreDescription1").Value & rs.Fields("MoreDescription2").Value)
                 End If
                 ht = ht & "<table width='100%' border='0' cellspacing='0' >"
-                If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Comments").Value) & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"

@@ -372,7 +372,7 @@ Module List
 
                 St = St & "<table width='100%' border='0' cellspacing='0' >"
                 ' The Note row is added only when Popup holds more than blanks.
-                If Len(Trim(rs("Popup").Value)) <> 0 Then
+                If Len(Trim(rs("Popup").Value & "")) <> 0 Then
                     St = St & " <tr>"
                     St = St & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     St = St & " <td width='2%' valign='top'><b>:</b></td>"
@@ -457,7 +457,7 @@ Module List
             St = St & rs("Description").Value & rs("Description1").Value & rs("Description2").Value & rs("Description3").Value & rs("Description4").Value & rs("Description5").Value & rs("Description6").Value
             St = St & "<table width='100%' border='0' cellspacing='0' >"
 
-            If Len(Trim(rs("Popup").Value)) <> 0 Then
+            If Len(Trim(rs("Popup").Value & "")) <> 0 Then
                 St = St & " <tr>"
                 St = St & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 St = St & " <td width='2%' valign='top'><b>:</b></td>"

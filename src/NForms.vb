@@ -387,7 +387,7 @@ Module NForms
 
             s &= "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' The length acts as a Boolean, so a value that is empty or only spaces skips its row.
-            If Len(Trim(rs.Fields.Item("FormName").Value)) Then
+            If Len(Trim(rs.Fields.Item("FormName").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left class=left valign='top'><b>Form No</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -403,7 +403,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("LinkedRule").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedRule").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -412,7 +412,7 @@ Module NForms
             End If
 
 
-            If Len(Trim(rs.Fields.Item("LinkedAct").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedAct").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -420,7 +420,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("BriefFacts").Value)) Then
+            If Len(Trim(rs.Fields.Item("BriefFacts").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -429,7 +429,7 @@ Module NForms
             End If
 
 
-            If Len(Trim(rs.Fields.Item("References").Value)) Then
+            If Len(Trim(rs.Fields.Item("References").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -437,7 +437,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Comments").Value)) Then
+            If Len(Trim(rs.Fields.Item("Comments").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -645,14 +645,14 @@ Module NForms
                 'Variable to track notecount
                 notecnt = 0
 
-                If Len(Trim(rs.Fields.Item("FormName").Value)) Then
+                If Len(Trim(rs.Fields.Item("FormName").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Form Name</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
                     res = res & " <td width='73%' valign='top'>" & rs.Fields.Item("FormName").Value & "</td>"
                     res = res & " </tr>"
                 End If
-                If Len(Trim(rs.Fields.Item("Heading").Value)) Then
+                If Len(Trim(rs.Fields.Item("Heading").Value & "")) Then
                     res = res & " <tr >"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Description</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -660,7 +660,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("LinkedRule").Value)) Then
+                If Len(Trim(rs.Fields.Item("LinkedRule").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Related Rule</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -687,7 +687,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("References").Value)) Then
+                If Len(Trim(rs.Fields.Item("References").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>References</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -695,7 +695,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("Comments").Value)) Then
+                If Len(Trim(rs.Fields.Item("Comments").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Comments</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -703,7 +703,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("Popup").Value)) Then
+                If Len(Trim(rs.Fields.Item("Popup").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Note</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -778,14 +778,14 @@ Module NForms
 
 
             ' No loop is used here, so only the first row of the query is rendered.
-            If Len(Trim(rs.Fields.Item("FormName").Value)) Then
+            If Len(Trim(rs.Fields.Item("FormName").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Form Name</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
                 res = res & " <td width='73%' valign='top'>" & rs.Fields.Item("FormName").Value & "</td>"
                 res = res & " </tr>"
             End If
-            If Len(Trim(rs.Fields.Item("Heading").Value)) Then
+            If Len(Trim(rs.Fields.Item("Heading").Value & "")) Then
                 res = res & " <tr >"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Description</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -793,7 +793,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("LinkedRule").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedRule").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Related Rule</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -801,7 +801,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("LinkedAct").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedAct").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Related Act</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -810,7 +810,7 @@ Module NForms
             End If
 
 
-            If Len(Trim(rs.Fields.Item("BriefFacts").Value)) Then
+            If Len(Trim(rs.Fields.Item("BriefFacts").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Brief Facts</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -818,7 +818,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("References").Value)) Then
+            If Len(Trim(rs.Fields.Item("References").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>References</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -826,7 +826,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Comments").Value)) Then
+            If Len(Trim(rs.Fields.Item("Comments").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Comments</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -834,7 +834,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Popup").Value)) Then
+            If Len(Trim(rs.Fields.Item("Popup").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Note</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"

@@ -569,7 +569,7 @@ Module Notifications
         strContent += "<table width='100%' border='0' cellspacing='0' class=midtable>"
 
         'Display All Record Data
-        If Len(Trim(rsCurrentNotification.Fields("NotificationID").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("NotificationID").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Serial No</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -577,7 +577,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Heading").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Heading").Value & "")) <> 0 Then
             strContent += " <tr class=highlight>"
             strContent += " <td width='25%' class=left valign='top'><b>Subject</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -585,7 +585,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Description").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Description").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Description</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -595,7 +595,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("ExtentofExemption").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("ExtentofExemption").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Extent of Exemption</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -603,7 +603,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("PTRate").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("PTRate").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (RD)</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -611,7 +611,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("PTRateURD").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("PTRateURD").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (URD) </b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -619,7 +619,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("STRate").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("STRate").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Schedule Rate</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -627,7 +627,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Conditions").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Conditions").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Conditions of exemption</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -635,7 +635,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Authority").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Authority").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Authority of exemption</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -650,7 +650,7 @@ Module Notifications
         strContent += " <td width='73%' valign='top'>" & strPeriodOfOperation & "</td>"
         strContent += " </tr>"
 
-        If Len(Trim(rsCurrentNotification.Fields("Comments").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Comments").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -799,7 +799,7 @@ Module Notifications
                 ' notecnt is reset for each record before that record's fields are passed to
                 ' replaceNote.
                 notecnt = 0
-                If Len(Trim(rsData.Fields("NotificationID").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("NotificationID").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Serial No</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -807,7 +807,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Heading").Value & "")) <> 0 Then
                     strContent += " <tr class=highlight>"
                     strContent += " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -815,7 +815,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Description").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Class of Sale / Purchase </b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -825,7 +825,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("ExtentofExemption").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("ExtentofExemption").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Extent of Exemption</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -833,7 +833,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("PTRate").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("PTRate").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (RD)</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -841,7 +841,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("PTRateURD").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("PTRateURD").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (URD)</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -849,7 +849,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("STRate").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("STRate").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Schedule Rate</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -857,7 +857,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Conditions").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Conditions").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Conditions of exemption</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -865,7 +865,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Authority").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Authority").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Authority of exemption</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -890,7 +890,7 @@ Module Notifications
                 strContent += " <td width='73%' valign='top'>" & POO & "</td>"
                 strContent += " </tr>"
 
-                If Len(Trim(rsData.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Comments").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -899,7 +899,7 @@ Module Notifications
                 End If
 
                 ' The Popup text is written without being passed through replaceNote.
-                If Len(Trim(rsData.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Popup").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -959,7 +959,7 @@ Module Notifications
             strContent += " <td colspan=3><b><u> Notification</u> </b></td>"
             strContent += " </tr>"
 
-            If Len(Trim(rsData.Fields("NotificationID").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("NotificationID").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Serial No</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -967,7 +967,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Heading").Value & "")) <> 0 Then
                 strContent += " <tr class=highlight>"
                 strContent += " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -975,7 +975,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Description").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Class of Sale / Purchase </b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -983,7 +983,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("ExtentofExemption").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("ExtentofExemption").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Extent of Exemption</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -991,7 +991,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("PTRate").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("PTRate").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Notification Rate(RD)</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -999,7 +999,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("PTRateURD").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("PTRateURD").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Notification Rate(URD)</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1007,7 +1007,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("STRate").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("STRate").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Schedule Rate</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1015,7 +1015,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Conditions").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Conditions").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Conditions of exemption</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1023,7 +1023,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Authority").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Authority").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Authority of exemption</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1047,7 +1047,7 @@ Module Notifications
             strContent += " <td width='73%' valign='top'>" & POO & "</td>"
             strContent += " </tr>"
 
-            If Len(Trim(rsData.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Comments").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1055,7 +1055,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Popup").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"

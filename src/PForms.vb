@@ -349,14 +349,14 @@ Module PForms
             sid = sid & " </table><img src='transparent.gif' width='1' height='10'>"
             sid = sid & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each detail row is written only when its field has text that is not blank.
-            If Len(Trim(rsV.Fields("FormName").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("FormName").Value & "")) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Form No</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("FormName").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("Heading").Value & "")) <> 0 Then
                 sid = sid & " <tr >"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -527,7 +527,7 @@ Module PForms
             ' DBNull is checked before Trim here, so empty database fields are skipped rather than
             ' converted.
             If Not IsDBNull(rsTemp.Fields("FormName").Value) Then
-                If Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("FormName").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -536,7 +536,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Heading").Value) Then
-                If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
                     sid = sid & " <tr >"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -545,7 +545,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedRule").Value) Then
-                If Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("LinkedRule").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -554,7 +554,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedAct").Value) Then
-                If Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("LinkedAct").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -563,7 +563,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("BriefFacts").Value) Then
-                If Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("BriefFacts").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -572,7 +572,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("References").Value) Then
-                If Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("References").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -581,7 +581,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Comments").Value) Then
-                If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -590,7 +590,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Popup").Value) Then
-                If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"

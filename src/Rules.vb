@@ -343,7 +343,7 @@ Module Rules
             strAttach = strAttach & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each field row is written only when its text is not blank after trimming, so empty
             ' fields leave no label behind.
-            If Len(Trim(rstmp2.Fields("Chapter").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Chapter").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -357,28 +357,28 @@ Module Rules
                 strAttach = strAttach & " <td width='69%' valign='top'><b>" & rstmp2.Fields("Heading").Value & "</b></td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("RuleID").Value)) <> 0 Or Len(Trim(rstmp2.Fields("SubSection").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("RuleID").Value & "")) <> 0 Or Len(Trim(rstmp2.Fields("SubSection").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr >"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Rule</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("RuleID").Value & rstmp2.Fields("SubSection").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("SubHeading").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("SubHeading").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Sub Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Subheading").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Description").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Description").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Rules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Rules").Value & "")) <> 0 Then
                 strRem = ""
                 ' Every "*" in a reference field is shown as a bold red asterisk. The same markup
                 ' is applied to Acts, Circulars, Schedules and Notifications, but not to
@@ -395,7 +395,7 @@ Module Rules
                 strAttach = strAttach & " </tr>"
             End If
 
-            If Len(Trim(rstmp2.Fields("Acts").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Acts").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Acts").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Acts").Value, "*", "<font color=red><b>*</b></font>")
@@ -408,7 +408,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Circulars").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Circulars").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Circulars").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Circulars").Value, "*", "<font color=red><b>*</b></font>")
@@ -421,7 +421,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Schedules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Schedules").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Schedules").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Schedules").Value, "*", "<font color=red><b>*</b></font>")
@@ -434,7 +434,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Notifications").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Notifications").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Notifications").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Notifications").Value, "*", "<font color=red><b>*</b></font>")
@@ -447,7 +447,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Comments").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -617,14 +617,14 @@ Module Rules
                 ' notecnt is reset before each record, so every rule's text goes through
                 ' replaceNote starting from 0.
                 notecnt = 0
-                If Len(Trim(rstmp2.Fields("Chapter").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Chapter").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Chapter").Value & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Heading").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -633,70 +633,70 @@ Module Rules
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Heading").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("RuleID").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("RuleID").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr class=highlight>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("RuleID").Value & rstmp2.Fields("SubSection").Value & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("SubHeading").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("SubHeading").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("SubHeading").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Description").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Description").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Rules").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Rules").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Rules").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Acts").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Acts").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Acts").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Notifications").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Notifications").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Notifications").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Circulars").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Circulars").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Circulars").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Schedules").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Schedules").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Schedules").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Comments").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Comments").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Popup").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -749,84 +749,84 @@ Module Rules
             strAttach = strAttach & " <tr>"
             strAttach = strAttach & " <td colspan=3><b><u> Rules</u> </b></td>"
             strAttach = strAttach & " </tr>"
-            If Len(Trim(rstmp2.Fields("Chapter").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Chapter").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Chapter").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Heading").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Heading").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("RuleID").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("RuleID").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr class=highlight>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("RuleID").Value & rstmp2.Fields("SubSection").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("SubHeading").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("SubHeading").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("SubHeading").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Description").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Description").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Rules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Rules").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Rules").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Acts").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Acts").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Acts").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Notifications").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Notifications").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Notifications").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Circulars").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Circulars").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Circulars").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Schedules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Schedules").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Schedules").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Comments").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Comments").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Popup").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"

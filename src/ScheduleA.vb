@@ -364,28 +364,28 @@ Module ScheduleA
             msg = msg & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each field row appears only when its trimmed text is non-empty. Period of operation
             ' is always shown.
-            If Len(Trim(xRs.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("ScheduleID").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("ScheduleID").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Heading").Value & "")) <> 0 Then
                 msg = msg & " <tr class=highlight>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Heading").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Description").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Description").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Conditions").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Conditions").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
@@ -397,14 +397,14 @@ Module ScheduleA
             msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
             msg = msg & " <td width='73%' valign='top'>" & POO & "</td>"
             msg = msg & " </tr>"
-            If Len(Trim(xRs.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Notification").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Notification").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Comments").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
@@ -543,28 +543,28 @@ Module ScheduleA
             For i = 0 To Rs.RecordCount - 1
                 ' notecnt is reset before each entry's fields go through replaceNote.
                 notecnt = 0
-                If Len(Trim(Rs.Fields("ScheduleID").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("ScheduleID").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Heading").Value & "")) <> 0 Then
                     html = html & " <tr >"
                     html = html & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Description").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Description").Value) & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Conditions").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Conditions").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
@@ -585,14 +585,14 @@ Module ScheduleA
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & POO & "</td>"
                 html = html & " </tr>"
-                If Len(Trim(Rs.Fields("Notification").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Notification").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Notification").Value) & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Comments").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
@@ -601,7 +601,7 @@ Module ScheduleA
                 End If
                 ' The Popup text is inserted as stored, without replaceNote, and uses its own
                 ' column widths.
-                If Len(Trim(Rs.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Popup").Value & "")) <> 0 Then
                     html = html & " <tr > "
                     html = html & " <td width='30%' valign='top' ><b>Note</b></td>"
                     html = html & " <td width='1%' valign='top' ><b>:</b></td>"
@@ -653,28 +653,28 @@ Module ScheduleA
             html = html & " <tr>"
             html = html & " <td colspan=3><b><u>  SCHEDULE - A </u> </b></td>"
             html = html & " </tr>"
-            If Len(Trim(Rs.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("ScheduleID").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Heading").Value & "")) <> 0 Then
                 html = html & " <tr >"
                 html = html & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Description").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Description").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Conditions").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Conditions").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
@@ -695,21 +695,21 @@ Module ScheduleA
             html = html & " <td width='2%' valign='top'><b>:</b></td>"
             html = html & " <td width='73%' valign='top'>" & POO & "</td>"
             html = html & " </tr>"
-            If Len(Trim(Rs.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Notification").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Notification").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Comments").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Comments").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Popup").Value & "")) <> 0 Then
                 html = html & " <tr > "
                 html = html & " <td width='30%' valign='top' ><b>Note</b></td>"
                 html = html & " <td width='1%' valign='top' ><b>:</b></td>"

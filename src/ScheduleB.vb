@@ -376,14 +376,14 @@ Module ScheduleB
             HtmlDESC &= " </table><img src='transparent.gif' width='1' height='10'>"
             'Title information starts here
             HtmlDESC &= "<table width='100%' border='0' cellspacing='0' class=midtable>"
-            If Len(Trim(rs1.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("ScheduleID").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
                 HtmlDESC &= " <td width='73%' valign='top'>" & rs1.Fields("ScheduleID").Value & "</td>"
                 HtmlDESC &= " </tr>"
             End If
-            If Len(Trim(rs1.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Heading").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr class=highlight>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -399,14 +399,14 @@ Module ScheduleB
             End If
 
 
-            If Len(Trim(rs1.Fields("RateOFSalesTAx").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("RateOFSalesTAx").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
                 HtmlDESC &= " <td width='73%' valign='top'>" & rs1.Fields("RateOFSalesTAx").Value & "</td>"
                 HtmlDESC &= " </tr>"
             End If
-            If Len(Trim(rs1.Fields("RateOFPurchaseTAx").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("RateOFPurchaseTAx").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -422,7 +422,7 @@ Module ScheduleB
             HtmlDESC &= " </tr>"
 
 
-            If Len(Trim(rs1.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Notification").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -616,21 +616,21 @@ Module ScheduleB
             For i = 0 To rs.RecordCount - 1
                 ' notecnt is set to 0 before each entry's text passes through replaceNote.
                 notecnt = 0
-                If Len(Trim(rs.Fields("ScheduleID").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("ScheduleID").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
                     hist &= " <td width='73%' valign='top'>" & rs.Fields("ScheduleID").Value & "</td>"
                     hist &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Heading").Value & "")) <> 0 Then
                     hist &= " <tr class=highlight>"
                     hist &= " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
                     hist &= " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Heading").Value) & "</td>"
                     hist &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -638,14 +638,14 @@ Module ScheduleB
                     hist &= " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields("RateOFSalesTAx").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("RateOFSalesTAx").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
                     hist &= " <td width='73%' valign='top'>" & rs.Fields("RateOFSalesTAx").Value & "</td>"
                     hist &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -669,7 +669,7 @@ Module ScheduleB
                 hist = hist + " <td width='73%' valign='top'>" & POO & "</td>"
                 hist &= " </tr>"
 
-                If Len(Trim(rs.Fields("Notification").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Notification").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -677,7 +677,7 @@ Module ScheduleB
                     hist &= " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -685,7 +685,7 @@ Module ScheduleB
                     hist &= " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Notes</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -743,21 +743,21 @@ Module ScheduleB
             hist &= " <tr>"
             hist &= " <td colspan=3><b><u>SCHEDULE - 'B'</u></b></td>"
             hist &= " </tr>"
-            If Len(Trim(rs.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("ScheduleID").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
                 hist &= " <td width='73%' valign='top'>" & rs.Fields("ScheduleID").Value & "</td>"
                 hist &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Heading").Value & "")) <> 0 Then
                 hist &= " <tr class=highlight>"
                 hist &= " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
                 hist &= " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Heading").Value) & "</td>"
                 hist &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -765,14 +765,14 @@ Module ScheduleB
                 hist &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("RateOFSalesTAx").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("RateOFSalesTAx").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
                 hist &= " <td width='73%' valign='top'>" & rs.Fields("RateOFSalesTAx").Value & "</td>"
                 hist &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -796,7 +796,7 @@ Module ScheduleB
             hist = hist + " <td width='73%' valign='top'>" & POO & "</td>"
             hist &= " </tr>"
 
-            If Len(Trim(rs.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Notification").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -804,7 +804,7 @@ Module ScheduleB
                 hist &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -812,7 +812,7 @@ Module ScheduleB
                 hist &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Notes</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"

@@ -419,21 +419,21 @@ Module ScheduleC
         'Add Header Section
         strQuestions = strQuestions & "<table width='100%' border='0' cellspacing='0' class=midtable>"
 
-        If Not Len(Trim(RsParent.Fields("ScheduleID").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("ScheduleID").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
             strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("ScheduleID").Value & "</td>"
             strQuestions = strQuestions & " </tr>"
         End If
-        If Not Len(Trim(RsParent.Fields("Heading").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Heading").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr class=highlight>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
             strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("Heading").Value & "</td>"
             strQuestions = strQuestions & " </tr>"
         End If
-        If Not Len(Trim(RsParent.Fields("Description").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Description").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Description</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -442,7 +442,7 @@ Module ScheduleC
         End If
 
 
-        If Not Len(Trim(RsParent.Fields("RateOFSalesTAx").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("RateOFSalesTAx").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -450,7 +450,7 @@ Module ScheduleC
             strQuestions = strQuestions & " </tr>"
         End If
 
-        If Not Len(Trim(RsParent.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -467,7 +467,7 @@ Module ScheduleC
         strQuestions = strQuestions & " </tr>"
 
 
-        If Not Len(Trim(RsParent.Fields("Notification").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Notification").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>References</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -475,7 +475,7 @@ Module ScheduleC
             strQuestions = strQuestions & " </tr>"
         End If
 
-        If Not Len(Trim(RsParent.Fields("Comments").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Comments").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -637,14 +637,14 @@ Module ScheduleC
                 ' notecnt restarts at 0 for each entry before replaceNote runs on that entry's
                 ' fields.
                 notecnt = 0
-                If Not Len(Trim(Rs.Fields("ScheduleID").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("ScheduleID").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
                     strSC = strSC & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                     strSC = strSC & " </tr>"
                 End If
-                If Not Len(Trim(Rs.Fields("Heading").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Heading").Value & "")) = 0 Then
                     strSC = strSC & " <tr class=highlight>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -653,7 +653,7 @@ Module ScheduleC
                     strSC = strSC & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                     strSC = strSC & " </tr>"
                 End If
-                If Not Len(Trim(Rs.Fields("Description").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Description").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -662,7 +662,7 @@ Module ScheduleC
                 End If
 
 
-                If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -671,7 +671,7 @@ Module ScheduleC
 
                 End If
 
-                If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -698,7 +698,7 @@ Module ScheduleC
                 strSC = strSC & " <td width='73%' valign='top'>" & POO & "</td>"
                 strSC = strSC & " </tr>"
 
-                If Not Len(Trim(Rs.Fields("Notification").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Notification").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -706,7 +706,7 @@ Module ScheduleC
                     strSC = strSC & " </tr>"
                 End If
 
-                If Not Len(Trim(Rs.Fields("Comments").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Comments").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -714,7 +714,7 @@ Module ScheduleC
                     strSC = strSC & " </tr>"
                 End If
 
-                If Not Len(Trim(Rs.Fields("Popup").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Popup").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -785,21 +785,21 @@ Module ScheduleC
             strSC = strSC & "  "
 
 
-            If Not Len(Trim(Rs.Fields("ScheduleID").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("ScheduleID").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
                 strSC = strSC & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                 strSC = strSC & " </tr>"
             End If
-            If Not Len(Trim(Rs.Fields("Heading").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Heading").Value & "")) = 0 Then
                 strSC = strSC & " <tr class=highlight>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
                 strSC = strSC & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                 strSC = strSC & " </tr>"
             End If
-            If Not Len(Trim(Rs.Fields("Description").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Description").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -808,7 +808,7 @@ Module ScheduleC
             End If
 
 
-            If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -817,7 +817,7 @@ Module ScheduleC
 
             End If
 
-            If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -844,7 +844,7 @@ Module ScheduleC
             strSC = strSC & " <td width='73%' valign='top'>" & POO & "</td>"
             strSC = strSC & " </tr>"
 
-            If Not Len(Trim(Rs.Fields("Notification").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Notification").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -852,7 +852,7 @@ Module ScheduleC
                 strSC = strSC & " </tr>"
             End If
 
-            If Not Len(Trim(Rs.Fields("Comments").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Comments").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -860,7 +860,7 @@ Module ScheduleC
                 strSC = strSC & " </tr>"
             End If
 
-            If Not Len(Trim(Rs.Fields("Popup").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Popup").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"

@@ -403,7 +403,7 @@ Module ScheduleD
 
         ' The length of the trimmed text acts as the condition. Fields that are empty or only
         ' whitespace get no row.
-        If VB.Len(VB.Trim(rs1.Fields("ScheduleID").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("ScheduleID").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -413,7 +413,7 @@ Module ScheduleD
 
         ' Heading goes into the detail page as stored, without replaceNote, unlike the history
         ' pages.
-        If VB.Len(VB.Trim(rs1.Fields("Heading").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Heading").Value & "")) Then
             tempHTML = tempHTML & " <tr class=highlight>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -421,7 +421,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("Description").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Description").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -429,7 +429,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("RateOFSalesTAx").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("RateOFSalesTAx").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -437,7 +437,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("RateOFPurchaseTAx").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("RateOFPurchaseTAx").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -452,7 +452,7 @@ Module ScheduleD
         tempHTML = tempHTML & " <td width='73%' valign='top'>" & POO & "</td>"
         tempHTML = tempHTML & " </tr>"
 
-        If VB.Len(VB.Trim(rs1.Fields("Notification").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Notification").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -460,7 +460,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("Comments").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Comments").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -614,7 +614,7 @@ Module ScheduleD
             For i = 0 To rs.RecordCount - 1
                 ' notecnt is reset to 0 before each entry's fields pass through replaceNote.
                 notecnt = 0
-                If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -622,7 +622,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("Heading").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Heading").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr class=highlight>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -632,7 +632,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("Description").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Description").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -640,7 +640,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -648,7 +648,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -671,7 +671,7 @@ Module ScheduleD
                 ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='73%' valign='top'>" & POO & "</td>"
                 ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
 
-                If VB.Len(VB.Trim(rs.Fields("Notification").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Notification").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -679,7 +679,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("Comments").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Comments").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -688,7 +688,7 @@ Module ScheduleD
                 End If
 
                 ' Popup text is emitted as stored and does not go through replaceNote.
-                If VB.Len(VB.Trim(rs.Fields("Popup").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Popup").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -751,7 +751,7 @@ Module ScheduleD
             ScheduleDHistory = ScheduleDHistory & " </tr>"
             ScheduleDHistory = ScheduleDHistory & "  "
 
-            If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -759,7 +759,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Heading").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Heading").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr class=highlight>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -767,7 +767,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Description").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Description").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -775,7 +775,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -783,7 +783,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -806,7 +806,7 @@ Module ScheduleD
             ScheduleDHistory = ScheduleDHistory & " <td width='73%' valign='top'>" & POO & "</td>"
             ScheduleDHistory = ScheduleDHistory & " </tr>"
 
-            If VB.Len(VB.Trim(rs.Fields("Notification").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Notification").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -814,7 +814,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Comments").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Comments").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -822,7 +822,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Popup").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Popup").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"

@@ -453,7 +453,7 @@ Module ScheduleE
         ' Main Body
         strHtml = strHtml & "<table width='100%' border='0' cellspacing='0' class=midtable>"
         ' Heading 
-        If Not Len(Trim(rsMain.Fields("ScheduleID").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("ScheduleID").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -461,7 +461,7 @@ Module ScheduleE
             strHtml = strHtml & " </tr>"
         End If
 
-        If Not Len(Trim(rsMain.Fields("Heading").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Heading").Value & "")) = 0 Then
             strHtml = strHtml & " <tr class=highlight>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -470,7 +470,7 @@ Module ScheduleE
         End If
 
         ' Description if any
-        If Not Len(Trim(rsMain.Fields("Description").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Description").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Description</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -478,14 +478,14 @@ Module ScheduleE
             strHtml = strHtml & " </tr>"
         End If
 
-        If Not Len(Trim(rsMain.Fields("RateOFSalesTAx").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("RateOFSalesTAx").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
             strHtml = strHtml & " <td width='73%' valign='top'>" & rsMain.Fields("RateOFSalesTAx").Value & "</td>"
             strHtml = strHtml & " </tr>"
         End If
-        If Not Len(Trim(rsMain.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -500,14 +500,14 @@ Module ScheduleE
         strHtml = strHtml & " <td width='73%' valign='top'>" & POO & "</td>"
         strHtml = strHtml & " </tr>"
 
-        If Not Len(Trim(rsMain.Fields("Notification").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Notification").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>References</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
             strHtml = strHtml & " <td width='73%' valign='top'>" & rsMain.Fields("Notification").Value & "</td>"
             strHtml = strHtml & " </tr>"
         End If
-        If Not Len(Trim(rsMain.Fields("Comments").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Comments").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -685,7 +685,7 @@ Module ScheduleE
                 ' ScheduleEHistory resets it only once per call.
                 notecnt = 0
 
-                If Not Len(Trim(rsTempList.Fields("ScheduleID").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("ScheduleID").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -693,7 +693,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("Heading").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Heading").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr class=highlight>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -702,7 +702,7 @@ Module ScheduleE
                 End If
 
                 ' Description if any
-                If Not Len(Trim(rsTempList.Fields("Description").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Description").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -710,7 +710,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -718,7 +718,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -744,7 +744,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
 
 
-                If Not Len(Trim(rsTempList.Fields("Notification").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Notification").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -752,7 +752,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("Comments").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Comments").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -762,7 +762,7 @@ Module ScheduleE
 
                 ' The Popup text goes out unchanged, unlike the Heading, Description, Notification
                 ' and Comments fields, which pass through replaceNote.
-                If Not Len(Trim(rsTempList.Fields("Popup").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Popup").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -839,7 +839,7 @@ Module ScheduleE
             strHtml = strHtml & " <td colspan=3><b><u> SCHEDULE - 'E' </u> </b></td>"
             strHtml = strHtml & " </tr>"
             strHtml = strHtml & "  "
-            If Not Len(Trim(rsTempList.Fields("ScheduleID").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("ScheduleID").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -847,7 +847,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("Heading").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Heading").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr class=highlight>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -856,7 +856,7 @@ Module ScheduleE
             End If
 
             ' Description if any
-            If Not Len(Trim(rsTempList.Fields("Description").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Description").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -864,7 +864,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -872,7 +872,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -898,7 +898,7 @@ Module ScheduleE
             strHtml = strHtml & " </tr>"
 
 
-            If Not Len(Trim(rsTempList.Fields("Notification").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Notification").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -907,7 +907,7 @@ Module ScheduleE
             End If
 
             ' Show comments if any
-            If Not Len(Trim(rsTempList.Fields("Comments").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Comments").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -915,7 +915,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("Popup").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Popup").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"

@@ -393,14 +393,14 @@ Module vForms
             strHTML &= "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' These fields are trimmed without a DBNull check. A row whose shown fields are never
             ' Null is assumed.
-            If Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("FormName").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Form No</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML &= " <td width='73%' valign='top'>" & rs.Fields("FormName").Value & "</td>"
                 strHTML &= " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("Heading").Value & "")) = 0 Then
                 strHTML &= " <tr >"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -408,21 +408,21 @@ Module vForms
                 strHTML &= " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("LinkedRule").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML &= " <td width='73%' valign='top'>" & rs.Fields("LinkedRule").Value & "</td>"
                 strHTML &= " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("LinkedAct").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML &= " <td width='73%' valign='top'>" & rs.Fields("LinkedAct").Value & "</td>"
                 strHTML &= " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -430,7 +430,7 @@ Module vForms
                 strHTML &= " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("References").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("References").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -438,7 +438,7 @@ Module vForms
                 strHTML &= " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("Comments").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -601,7 +601,7 @@ Module vForms
                 ' would throw. Null and blank fields are both skipped.
                 If Not IsDBNull(rs.Fields("FormName").Value) Then
 
-                    If Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("FormName").Value & "")) = 0 Then
 
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
@@ -614,7 +614,7 @@ Module vForms
                 If Not IsDBNull(rs.Fields("Heading").Value) Then
 
 
-                    If Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("Heading").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr >"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Description</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -624,7 +624,7 @@ Module vForms
                 End If
 
                 If Not IsDBNull(rs.Fields("LinkedRule").Value) Then
-                    If Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("LinkedRule").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -634,7 +634,7 @@ Module vForms
                 End If
 
                 If Not IsDBNull(rs.Fields("LinkedAct").Value) Then
-                    If Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("LinkedAct").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -644,7 +644,7 @@ Module vForms
                 End If
 
                 If Not IsDBNull(rs.Fields("BriefFacts").Value) Then
-                    If Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -655,7 +655,7 @@ Module vForms
 
                 If Not IsDBNull(rs.Fields("References").Value) Then
 
-                    If Not Len(Trim(rs.Fields("References").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("References").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>References</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -664,7 +664,7 @@ Module vForms
                     End If
                 End If
                 If Not IsDBNull(rs.Fields("Comments").Value) Then
-                    If Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("Comments").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -676,7 +676,7 @@ Module vForms
                 ' Popup is printed under the label "Note" on the printable page and is not shown
                 ' on the detail page.
                 If Not IsDBNull(rs.Fields("Popup").Value) Then
-                    If Not Len(Trim(rs.Fields("Popup").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("Popup").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Note</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
