@@ -20,6 +20,7 @@ Module Acts
     Public Sub ActsLoad()
 Try
     Dim ofile As Object
+    Dim strPage As String = makeHTMLActs(1)
     ' A root startup folder such as C:\ is three characters long and already ends in a backslash,
     ' so no separator is added. Any deeper folder has no trailing backslash.
     If Len(Application.StartupPath) = 3 Then
@@ -34,7 +35,7 @@ Try
     Dim oSw As New StreamWriter(ofile, System.Text.Encoding.Default)
    
     ' This always writes page 1. Later pages are written by ActsNavigation into the same file.
-    oSw.Write(makeHTMLActs(1))
+    oSw.Write(strPage)
     ' Closing the writer also closes and flushes the file stream, which has to happen before the
     ' browser loads the file.
     oSw.Close()
@@ -289,6 +290,7 @@ End Try
 
         Try
             Dim ofile As Object
+            Dim strPage As String = makeHTMLActs(idname)
             If Len(Application.StartupPath) = 3 Then
                 ofile = New FileStream(Application.StartupPath & "HTML\ActsHome.html", FileMode.Create, FileAccess.Write)
 
@@ -300,7 +302,7 @@ End Try
 
             ' idname is passed as the page number, not as a record id. fromSearch defaults to 0,
             ' so this always renders the plain acts list.
-            oSw.WriteLine(makeHTMLActs(idname))
+            oSw.WriteLine(strPage)
             oSw.Close()
             If Len(Application.StartupPath) = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ActsHome.html")

@@ -307,8 +307,11 @@ Module DDQs
             Dim MyStreamWriter1 As New IO.StreamWriter(myFile1, System.Text.Encoding.Default)
             ' idname is converted to the page number on the way in. A value that is not numeric
             ' throws.
-            MyStreamWriter1.WriteLine(makeHTMLDDQs(idname))
-            MyStreamWriter1.Close()
+            Try
+                MyStreamWriter1.WriteLine(makeHTMLDDQs(idname))
+            Finally
+                MyStreamWriter1.Close()
+            End Try
 
             ' This points the browser at the file just written, using the same root-drive rule.
             If Application.StartupPath.Length = 3 Then

@@ -190,6 +190,8 @@ Module Notifications
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If fl IsNot Nothing Then fl.Close()
         End Try
     End Sub
 

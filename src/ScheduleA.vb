@@ -48,13 +48,14 @@ Module ScheduleA
     Public Sub ScheduleANavigation(ByVal idname As String)
         Try
             Dim fs As Object
+            Dim page As String = makeHTMLScheduleA(idname)
             If Len(Application.StartupPath) = 3 Then
                 fs = New FileStream(Application.StartupPath & "HTML\ScheduleAHome.html", FileMode.Create, FileAccess.Write)
             Else
                 fs = New FileStream(Application.StartupPath & "\HTML\ScheduleAHome.html", FileMode.Create, FileAccess.Write)
             End If
             Dim sw As New StreamWriter(fs, System.Text.Encoding.Default)
-            sw.WriteLine(makeHTMLScheduleA(idname))
+            sw.WriteLine(page)
             sw.Close()
 
             If Len(Application.StartupPath) = 3 Then

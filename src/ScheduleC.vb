@@ -66,8 +66,11 @@ Module ScheduleC
 
             Dim sw As StreamWriter
             sw = New StreamWriter(fhandle, System.Text.Encoding.Default)
-            sw.Write(makeHTMLScheduleC(idName))
-            sw.Close()
+            Try
+                sw.Write(makeHTMLScheduleC(idName))
+            Finally
+                sw.Close()
+            End Try
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleCHome.html")
             Else

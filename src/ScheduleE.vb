@@ -19,6 +19,7 @@ Module ScheduleE
 
 
         Try
+            Dim strPage As String = makeHTMLScheduleE(1)
             ' A StartupPath of three characters is a drive root such as "C:\", which already ends
             ' in a backslash. Any other path needs one added before "HTML".
             If Application.StartupPath.Length = 3 Then
@@ -30,7 +31,7 @@ Module ScheduleE
             objStr = New StreamWriter(objFs, System.Text.Encoding.Default)
             ' StreamWriter uses Encoding.Default, the machine's ANSI code page. That matches the
             ' windows-1252 meta tag only where that is the system code page.
-            objStr.Write(makeHTMLScheduleE(1))
+            objStr.Write(strPage)
             'Close the Output Stream 
             objStr.Close()
             If Application.StartupPath.Length = 3 Then
@@ -59,6 +60,7 @@ Module ScheduleE
 
 
         Try
+            Dim strPage As String = makeHTMLScheduleE(idName)
             If Application.StartupPath.Length = 3 Then
                 objFs = New FileStream(Application.StartupPath & "HTML\ScheduleEHome.html", FileMode.Create, FileAccess.Write)
             Else
@@ -66,7 +68,7 @@ Module ScheduleE
             End If
             'Open the HTML document. 
             objStr = New StreamWriter(objFs, System.Text.Encoding.Default)
-            objStr.Write(makeHTMLScheduleE(idName))
+            objStr.Write(strPage)
             'Close the Output Stream 
             objStr.Close()
             If Application.StartupPath.Length = 3 Then

@@ -51,6 +51,7 @@ Module vForms
     Public Sub RFormNavigation(ByVal idname As String, Optional ByVal fromSearch As Integer = 0, Optional ByVal character As String = "0")
         Try
             Dim MyStreamFile As Object
+            Dim strPage As String = makeHTMLVForms(idname, 0)
             If Application.StartupPath.Length = 3 Then
                 MyStreamFile = New FileStream(Application.StartupPath & "HTML\vFormsHome.html", FileMode.Create, FileAccess.Write)
             Else
@@ -59,7 +60,7 @@ Module vForms
             Dim MyStreamWriter As New StreamWriter(MyStreamFile, System.Text.Encoding.Default)
             ' idname is used as the page number to render. fromSearch is passed as 0, so this
             ' always builds the plain forms list.
-            MyStreamWriter.WriteLine(makeHTMLVForms(idname, 0))
+            MyStreamWriter.WriteLine(strPage)
             MyStreamWriter.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\vFormsHome.html")
