@@ -691,10 +691,12 @@ Module DDQs
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("OrderText").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                ' This converts to a string so that a null DateFrom compares as empty and leaves
-                ' POO unchanged.
+                ' This converts to a string so that a null DateFrom compares as empty and POO
+                ' starts empty.
                 If Not (rs.Fields("DateFrom").Value.ToString = "") Then
                     POO = rs.Fields("DateFrom").Value
+                Else
+                    POO = ""
                 End If
                 ' True shows "Till Date" in place of DateTo.
                 If (rs.Fields("TillDate").Value = False) Then
