@@ -152,6 +152,7 @@ Module PForms
             End If
             ' A glPageSize of 0 means no paging. The page size becomes the record count, so
             ' everything fits on page 1, and pg is forced to 1.
+            If rsF.RecordCount > 0 Then
             If glPageSize <> 0 Then
                 rsF.PageSize = glPageSize
             Else
@@ -168,6 +169,9 @@ Module PForms
                 endRec = rsF.RecordCount - rsF.AbsolutePosition + 1
             Else
                 endRec = glPageSize
+            End If
+            Else
+                endRec = 0
             End If
 
             makeHTMLVFormsPs = makeHTMLVFormsPs & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"

@@ -148,6 +148,7 @@ Module vForms
 
             ' A glPageSize of 0 means everything is shown on one page. The page size becomes the
             ' full record count and pg is forced to 1 whatever was requested.
+            If rs.RecordCount > 0 Then
             If glPageSize <> 0 Then
                 rs.PageSize = glPageSize
             Else
@@ -164,6 +165,9 @@ Module vForms
                 pageSize = (rs.RecordCount) - (rs.AbsolutePosition) + 1
             Else
                 pageSize = glPageSize
+            End If
+            Else
+                pageSize = 0
             End If
 
             strHTML &= " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
