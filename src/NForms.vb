@@ -161,16 +161,6 @@ Module NForms
                 pgszs = glPageSize
             End If
 
-            s &= " <html> "
-            s &= " <Head>"
-            s &= " <title> Notification Forms List </title>"
-            s &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            s &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            s &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            s &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            s &= " </Head>"
-            s &= " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
-
             s &= " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
             s &= " <tr>"
             If pg = 1 Then
