@@ -279,6 +279,7 @@ End Try
             ' ActsHistory use a bare Throw, which keeps the original trace.
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -592,6 +593,7 @@ End Try
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
 
@@ -752,6 +754,7 @@ End Try
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 
@@ -888,6 +891,7 @@ End Try
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 

@@ -485,6 +485,7 @@ Module Alpha
             temprs.Close()
             temprs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -634,6 +634,8 @@ Module Circulars
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Sub
 
@@ -762,6 +764,7 @@ Module Circulars
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
 
         End Try
@@ -867,6 +870,7 @@ Module Circulars
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
   

@@ -291,6 +291,7 @@ Module DDQs
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -581,6 +582,7 @@ Module DDQs
                 frmExplorer.WebBrowser.Navigate(filepath)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -752,6 +754,7 @@ Module DDQs
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             ' The bare Throw keeps the original stack trace for the caller.
             Throw
         End Try
@@ -894,6 +897,7 @@ Module DDQs
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -450,6 +450,7 @@ Module InternalCirculars
             End If
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
 
@@ -580,6 +581,7 @@ Module InternalCirculars
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
 
@@ -696,6 +698,7 @@ Module InternalCirculars
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
 

@@ -269,9 +269,12 @@ Module List
         html.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         html.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         html.LockType = LockTypeEnum.adLockOptimistic
-        html.Open(strSql, cn)
-        html.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            html.Open(strSql, cn)
+            html.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         Dim strHTML As String
         strHTML = " <html>"
@@ -397,6 +400,8 @@ Module List
             rs = Nothing
         Catch ex As Exception
             Throw
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
     Public Sub PrintableListNavigation(ByVal idname As String)
@@ -472,6 +477,8 @@ Module List
             rs = Nothing
         Catch ex As Exception
             Throw
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 

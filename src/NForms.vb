@@ -305,6 +305,7 @@ Module NForms
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -723,6 +724,8 @@ Module NForms
 
         Catch ex As Exception
 
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
     End Function
@@ -844,6 +847,8 @@ Module NForms
 
         Catch ex As Exception
             Throw
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
 

@@ -530,11 +530,14 @@ Module Notifications
         rsCurrentNotification.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rsCurrentNotification.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rsCurrentNotification.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rsCurrentNotification.Open(strSQL, cn)
+        Try
+            rsCurrentNotification.Open(strSQL, cn)
 
-        ' Every field read below assumes this query found a row.
-        rsCurrentNotification.ActiveConnection = Nothing
-        cn.Close()
+            ' Every field read below assumes this query found a row.
+            rsCurrentNotification.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         'POO
         If rsCurrentNotification.Fields("DateFrom").Value.ToString <> "" Then
@@ -671,11 +674,14 @@ Module Notifications
         rsOtherNotifications.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rsOtherNotifications.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rsOtherNotifications.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rsOtherNotifications.Open(strSQL, cn)
+        Try
+            rsOtherNotifications.Open(strSQL, cn)
 
-        ' Detached like the first recordset, so cn can be closed before the loop.
-        rsOtherNotifications.ActiveConnection = Nothing
-        cn.Close()
+            ' Detached like the first recordset, so cn can be closed before the loop.
+            rsOtherNotifications.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         ' Cleared before the loop and again for each row, so a row with an empty DateFrom starts
         ' from empty text.
@@ -927,6 +933,7 @@ Module Notifications
             rsData = Nothing
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         Finally
         End Try
@@ -1073,6 +1080,7 @@ Module Notifications
             rsData.Close()
             rsData = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -303,6 +303,7 @@ Module PForms
             makeHTMLVFormsPs = makeHTMLVFormsPs & " </html>"
             Return makeHTMLVFormsPs
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Function
@@ -488,6 +489,7 @@ Module PForms
                 frmExplorer.WebBrowser.Navigate(tempFilePath)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -707,6 +709,7 @@ Module PForms
             rsTemp.Close()
             rsTemp = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             ' A bare Throw rethrows with the original stack trace.
             Throw
         End Try

@@ -314,12 +314,15 @@ Module Rules
         ' idName is a Long, so only a number can be put into this SQL.
         strSQL = "select * from Rules where ID=" & idName
         cn.Open()
+        Try
         rstmp2.CursorLocation = CursorLocationEnum.adUseClient
         rstmp2.CursorType = CursorTypeEnum.adOpenStatic
         rstmp2.LockType = LockTypeEnum.adLockBatchOptimistic
         rstmp2.Open(strSQL, cn)
         rstmp2.ActiveConnection = Nothing
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
         Dim fs As FileStream
         If rstmp2.RecordCount > 0 Then
@@ -471,12 +474,15 @@ Module Rules
             End If
 
             cn.Open()
+            Try
             rsTmp.CursorLocation = CursorLocationEnum.adUseClient
             rsTmp.CursorType = CursorTypeEnum.adOpenStatic
             rsTmp.LockType = LockTypeEnum.adLockBatchOptimistic
             rsTmp.Open(cString, cn)
             rsTmp.ActiveConnection = Nothing
-            cn.Close()
+            Finally
+                cn.Close()
+            End Try
             POO = ""
             ' The section heading is written only when there are related entries.
             If rsTmp.RecordCount > 0 Then
@@ -718,6 +724,7 @@ Module Rules
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -841,6 +848,7 @@ Module Rules
             rstmp2.Close()
             rstmp2 = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -298,6 +298,7 @@ Module ScheduleA
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 
@@ -500,6 +501,7 @@ Module ScheduleA
                 frmExplorer.WebBrowser.Navigate(file)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -623,6 +625,7 @@ Module ScheduleA
             Rs.Close()
             Rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
@@ -723,6 +726,7 @@ Module ScheduleA
             Rs.Close()
             Rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

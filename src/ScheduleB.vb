@@ -538,6 +538,7 @@ Module ScheduleB
                 frmExplorer.WebBrowser.Navigate(HtmlFile)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -712,6 +713,7 @@ Module ScheduleB
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -830,6 +832,7 @@ Module ScheduleB
             rs = Nothing
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
         Return sTemp

@@ -505,7 +505,12 @@ Module ScheduleC
         RsOther.CursorLocation = CursorLocationEnum.adUseClient
         RsOther.CursorType = CursorTypeEnum.adOpenDynamic
         RsOther.LockType = LockTypeEnum.adLockOptimistic
-        RsOther.Open(str, cn)
+        Try
+            RsOther.Open(str, cn)
+        Catch
+            cn.Close()
+            Throw
+        End Try
         RsOther.ActiveConnection = Nothing
         cn.Close()
 
@@ -747,6 +752,7 @@ Module ScheduleC
             Throw
 
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -881,6 +887,7 @@ Module ScheduleC
             Rs = Nothing
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -96,12 +96,15 @@ Module ScheduleD
         rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rs.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rs.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rs.Open(tempSql, cn)
-        ' The client-side cursor lets the recordset stay usable after it is detached here and the
-        ' connection is closed. It also makes RecordCount, PageCount and AbsolutePage available
-        ' for paging.
-        rs.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            rs.Open(tempSql, cn)
+            ' The client-side cursor lets the recordset stay usable after it is detached here and the
+            ' connection is closed. It also makes RecordCount, PageCount and AbsolutePage available
+            ' for paging.
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         ' With fromSearch 1, no html or head markup is written, so the result begins with the
         ' heading table. With 0 and 2, a full page head is written first.
@@ -369,9 +372,12 @@ Module ScheduleD
         rs1.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rs1.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rs1.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rs1.Open(tempSql, cn)
-        rs1.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            rs1.Open(tempSql, cn)
+            rs1.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         ' If no Schedule D row has this ID, the recordset is at EOF and reading Fields raises an
         ' error.
@@ -487,9 +493,12 @@ Module ScheduleD
         rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rs.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rs.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rs.Open(tempSql, cn)
-        rs.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            rs.Open(tempSql, cn)
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
         ' Cleared so the related-period links do not start from the main entry's period text.
         POO = ""
 
@@ -713,6 +722,7 @@ Module ScheduleD
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 
@@ -841,6 +851,7 @@ Module ScheduleD
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -116,11 +116,14 @@ Module ScheduleE
         rs.CursorLocation = CursorLocationEnum.adUseClient
         rs.CursorType = CursorTypeEnum.adOpenDynamic
         rs.LockType = LockTypeEnum.adLockOptimistic
-        ' Open the Recordset
-        rs.Open(strSQL, cn)
-        ' Disconnect the Recordset
-        rs.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            ' Open the Recordset
+            rs.Open(strSQL, cn)
+            ' Disconnect the Recordset
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
 
         ' 0 builds the main list, 1 the search list and 2 the mega-search list. Any other value
@@ -409,11 +412,14 @@ Module ScheduleE
         rsMain.CursorLocation = CursorLocationEnum.adUseClient
         rsMain.CursorType = CursorTypeEnum.adOpenDynamic
         rsMain.LockType = LockTypeEnum.adLockOptimistic
-        ' Open the Recordset
-        rsMain.Open(strRS, cn)
-        ' Disconnect the Recordset
-        rsMain.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            ' Open the Recordset
+            rsMain.Open(strRS, cn)
+            ' Disconnect the Recordset
+            rsMain.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         'Prepare Period of Operation String
         POO = ""
@@ -537,11 +543,14 @@ Module ScheduleE
         rsLoop.CursorLocation = CursorLocationEnum.adUseClient
         rsLoop.CursorType = CursorTypeEnum.adOpenDynamic
         rsLoop.LockType = LockTypeEnum.adLockOptimistic
-        ' Open the Recordset
-        rsLoop.Open(strtmpSql, cn)
-        ' Disconnect the Recordset
-        rsLoop.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            ' Open the Recordset
+            rsLoop.Open(strtmpSql, cn)
+            ' Disconnect the Recordset
+            rsLoop.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         ' Cleared so the detail period above does not become the first link's prefix.
         POO = ""
@@ -792,6 +801,7 @@ Module ScheduleE
 
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -940,6 +950,7 @@ Module ScheduleE
 
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 

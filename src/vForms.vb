@@ -311,6 +311,7 @@ Module vForms
             makeHTMLVForms = strHTML
             Exit Function
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
@@ -544,6 +545,7 @@ Module vForms
             End If
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
 
@@ -706,6 +708,7 @@ Module vForms
 
             Exit Function
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
@@ -807,6 +810,7 @@ Module vForms
 
             Exit Function
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
