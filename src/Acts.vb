@@ -20,6 +20,7 @@ Module Acts
     Public Sub ActsLoad()
 Try
     Dim ofile As Object
+    Dim strPage As String = makeHTMLActs(1)
     ' A root startup folder such as C:\ is three characters long and already ends in a backslash,
     ' so no separator is added. Any deeper folder has no trailing backslash.
     If Len(Application.StartupPath) = 3 Then
@@ -34,7 +35,7 @@ Try
     Dim oSw As New StreamWriter(ofile, System.Text.Encoding.Default)
    
     ' This always writes page 1. Later pages are written by ActsNavigation into the same file.
-    oSw.Write(makeHTMLActs(1))
+    oSw.Write(strPage)
     ' Closing the writer also closes and flushes the file stream, which has to happen before the
     ' browser loads the file.
     oSw.Close()
@@ -104,7 +105,7 @@ End Try
                 strHTML = strHTML & " <html> "
                 strHTML = strHTML & " <Head>"
                 strHTML = strHTML & " <title> Mega Search List </title>"
-                strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -116,7 +117,7 @@ End Try
                 strHTML = strHTML & " <html> "
                 strHTML = strHTML & " <Head>"
                 strHTML = strHTML & " <title> Acts List </title>"
-                strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -278,6 +279,7 @@ End Try
             ' ActsHistory use a bare Throw, which keeps the original trace.
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -289,6 +291,7 @@ End Try
 
         Try
             Dim ofile As Object
+            Dim strPage As String = makeHTMLActs(idname)
             If Len(Application.StartupPath) = 3 Then
                 ofile = New FileStream(Application.StartupPath & "HTML\ActsHome.html", FileMode.Create, FileAccess.Write)
 
@@ -300,7 +303,7 @@ End Try
 
             ' idname is passed as the page number, not as a record id. fromSearch defaults to 0,
             ' so this always renders the plain acts list.
-            oSw.WriteLine(makeHTMLActs(idname))
+            oSw.WriteLine(strPage)
             oSw.Close()
             If Len(Application.StartupPath) = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ActsHome.html")
@@ -358,7 +361,7 @@ End Try
                 strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
                 strHTML = strHTML & " </Head>"
                 strHTML = strHTML & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
-                strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
                 strHTML = strHTML & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
                 strHTML = strHTML & " <tr>"
@@ -370,14 +373,14 @@ End Try
                 strHTML = strHTML & " </table><img src='transparent.gif' width='1' height='10'>"
 
                 strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' class=midtable>"
-                If Len(Trim(rsDetails.Fields("Chapter").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Chapter").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td class=left width='25%' valign='top'><b>Chapter No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & rsDetails.Fields("Chapter").Value & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Heading").Value & "")) <> 0 Then
                     ' Every asterisk in the heading is wrapped in red. The heading cell is already
                     ' bold, so the marker is not bolded again.
                     If InStr(1, rsDetails.Fields("Heading").Value, "*") Then
@@ -391,7 +394,7 @@ End Try
                     strHTML = strHTML & " <td width='69%' valign='top'><b>" & tempch & "</b></td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("ActID").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("ActID").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr >"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Section No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -401,7 +404,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsDetails.Fields("SubHeading").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("SubHeading").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr >"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Section Heading</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -409,14 +412,14 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsDetails.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Description").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Description</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & rsDetails.Fields("Description").Value & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Rules").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Rules").Value & "")) <> 0 Then
                     tempch = ""
                     ' Asterisks in the reference fields are wrapped in bold red.
                     If InStr(1, rsDetails.Fields("Rules").Value, "*") Then
@@ -431,7 +434,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Acts").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Acts").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Acts").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Acts").Value, "*", "<font color=red><b>*</b></font>")
@@ -445,7 +448,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Circulars").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Circulars").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Circulars").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Circulars").Value, "*", "<font color=red><b>*</b></font>")
@@ -458,7 +461,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Schedules").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Schedules").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Schedules").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Schedules").Value, "*", "<font color=red><b>*</b></font>")
@@ -473,7 +476,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsDetails.Fields("Notifications").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Notifications").Value & "")) <> 0 Then
                     tempch = ""
                     If InStr(1, rsDetails.Fields("Notifications").Value, "*") Then
                         tempch = Replace(rsDetails.Fields("Notifications").Value, "*", "<font color=red><b>*</b></font>")
@@ -486,7 +489,7 @@ End Try
                     strHTML = strHTML & " <td width='73%' valign='top'>" & tempch & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsDetails.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsDetails.Fields("Comments").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left class=left valign='top'><b>Comments</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -590,6 +593,7 @@ End Try
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
 
@@ -629,7 +633,7 @@ End Try
 
             strHTML = strHTML & "<html>"
             strHTML = strHTML & "<Head>"
-            strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ' The style rules are written inline and ss.css is not linked, so the page keeps its
             ' fonts wherever it is saved or printed.
             strHTML = strHTML & "<style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
@@ -646,7 +650,7 @@ End Try
                 ' notecnt is reset to 0 before each record's replaceNote calls.
                 notecnt = 0
 
-                If Len(Trim(rsTemp.Fields("Chapter").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Chapter").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -654,14 +658,14 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Heading").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("ActID").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("ActID").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr class=highlight>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -669,7 +673,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsTemp.Fields("SubHeading").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("SubHeading").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -677,49 +681,49 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
 
-                If Len(Trim(rsTemp.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Description").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Description").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Rules").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Rules").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Rules").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Acts").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Acts").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Acts").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Notifications").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Notifications").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Notifications").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Circulars").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Circulars").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Circulars").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Schedules").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Schedules").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Schedules").Value) & "</td>"
                     strHTML = strHTML & " </tr>"
                 End If
-                If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -727,7 +731,7 @@ End Try
                     strHTML = strHTML & " </tr>"
                 End If
                 ' Popup text is written as stored, without passing through replaceNote.
-                If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
                     strHTML = strHTML & " <tr>"
                     strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -750,6 +754,7 @@ End Try
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 
@@ -788,7 +793,7 @@ End Try
             strHTML = strHTML & " </tr>"
             ' If no row matches, reading Fields at end of file raises an error, which the Catch
             ' rethrows.
-            If Len(Trim(rsTemp.Fields("Chapter").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Chapter").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -796,14 +801,14 @@ End Try
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Heading").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("ActID").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("ActID").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr class=highlight>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -811,7 +816,7 @@ End Try
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Len(Trim(rsTemp.Fields("SubHeading").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("SubHeading").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -819,56 +824,56 @@ End Try
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Len(Trim(rsTemp.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Description").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Description").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Rules").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Rules").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Rules").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Acts").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Acts").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Acts").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Notifications").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Notifications").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Notifications").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Circulars").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Circulars").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Circulars").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Schedules").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Schedules").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Schedules").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & replaceNote(rsTemp.Fields("Comments").Value) & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -886,6 +891,7 @@ End Try
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 

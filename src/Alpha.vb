@@ -121,7 +121,7 @@ Module Alpha
                 Data = Data & " <html>"
                 Data = Data & " <Head>"
                 Data = Data & " <title> Search Alphabetical Index </title>"
-                Data = Data & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                Data = Data & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 Data = Data & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 Data = Data & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 Data = Data & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -133,7 +133,7 @@ Module Alpha
                 Data = Data & " <html>"
                 Data = Data & " <Head>"
                 Data = Data & " <title> Alphabetical Index </title>"
-                Data = Data & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                Data = Data & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 Data = Data & " <link rel='stylesheet' href='ss.css' type='text/css;'>"
                 Data = Data & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 Data = Data & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -141,6 +141,7 @@ Module Alpha
                 Data = Data & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10'>"
             End If
 
+            If rs.RecordCount > 0 Then
             If glPageSize <> 0 Then
                 rs.PageSize = glPageSize
             Else
@@ -160,6 +161,9 @@ Module Alpha
                 PG1 = rs.RecordCount - rs.AbsolutePosition + 1
             Else
                 PG1 = glPageSize
+            End If
+            Else
+                PG1 = 0
             End If
 
             Data = Data & " <table width='100%' border='0' cellspacing='5' cellpadding='0'>"
@@ -369,6 +373,9 @@ Module Alpha
         Catch ex As Exception
             ' After a failure the message is shown and the function returns Nothing, so the caller
             ' writes an empty or blank page file.
+            If cn.State = 1 Then
+                cn.Close()
+            End If
             MessageBox.Show("Error:" & ex.Message(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -414,7 +421,7 @@ Module Alpha
 
             Data = Data & "<html>"
             Data = Data & "<Head>"
-            Data = Data & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            Data = Data & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             ' The printable page carries its own font rules and does not link ss.css.
             Data = Data & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
@@ -478,6 +485,7 @@ Module Alpha
             temprs.Close()
             temprs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

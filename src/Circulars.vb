@@ -42,6 +42,7 @@ Module Circulars
         Try
             Dim fs As Object
             Dim s As StreamWriter
+            Dim html As String = makeHTMLCirculars(1)
             'Creating HTML Page
             If Application.StartupPath.Length = 3 Then
                 fs = New FileStream(Application.StartupPath + "HTML\CircularHome.html", FileMode.Create, FileAccess.Write)
@@ -50,7 +51,7 @@ Module Circulars
             End If
             ' Encoding.Default is the system ANSI code page.
             s = New StreamWriter(fs, System.Text.Encoding.Default)
-            s.Write(makeHTMLCirculars(1))
+            s.Write(html)
             ' The writer is closed before Navigate so the browser reads a complete, flushed file.
             s.Close()
             If Application.StartupPath.Length = 3 Then
@@ -177,7 +178,7 @@ Module Circulars
                 HTMLstring = HTMLstring & " <html> "
                 HTMLstring = HTMLstring & " <Head>"
                 HTMLstring = HTMLstring & " <title> Mega Search List </title>"
-                HTMLstring = HTMLstring + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+                HTMLstring = HTMLstring + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                     "<script language='JavaScript' src='overlib.js'></script>"
                 HTMLstring += " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 HTMLstring = HTMLstring & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -192,7 +193,7 @@ Module Circulars
                 HTMLstring = HTMLstring & " <html> "
                 HTMLstring = HTMLstring & " <Head>"
                 HTMLstring = HTMLstring & " <title> Circular List </title>"
-                HTMLstring = HTMLstring + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+                HTMLstring = HTMLstring + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                     "<script language='JavaScript' src='overlib.js'></script>"
                 HTMLstring += " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 HTMLstring = HTMLstring & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -416,6 +417,7 @@ Module Circulars
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -429,13 +431,14 @@ Module Circulars
         Dim s As StreamWriter
         'Creating HTML Page
         Try
+            Dim html As String = makeHTMLCirculars(idname)
             If Application.StartupPath.Length = 3 Then
                 stream = New FileStream(Application.StartupPath + "HTML\CircularHome.html", FileMode.Create, FileAccess.Write)
             Else
                 stream = New FileStream(Application.StartupPath + "\HTML\CircularHome.html", FileMode.Create, FileAccess.Write)
             End If
             s = New StreamWriter(stream, System.Text.Encoding.Default)
-            s.WriteLine(makeHTMLCirculars(idname))
+            s.WriteLine(html)
             s.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath + "HTML\CircularHome.html")
@@ -487,7 +490,7 @@ Module Circulars
             ' The fields are read without an EOF check, so idName must be an existing ID.
             ' Otherwise reading Fields raises an error, which is rethrown.
             strCircular = strCircular & " <title> " & rsCirculars.Fields("CircularNo").Value & "</title>"
-            strCircular = strCircular + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+            strCircular = strCircular + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                     "<script language='JavaScript' src='overlib.js'></script>"
             strCircular = strCircular & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             strCircular = strCircular & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -505,21 +508,21 @@ Module Circulars
 
             strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each detail row is written only when its field has non-blank text.
-            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CIRCULARNO").Value & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CDate").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr >"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CDate").Value & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Subject").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr class=highlight>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -527,7 +530,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
 
-            If Len(Trim(rsCirculars.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(Convert.ToString(rsCirculars.Fields("Reference").Value))) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -535,13 +538,13 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
             strCircular = strCircular & " </table>"
-            If Len(Trim(rsCirculars.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Description").Value & "")) <> 0 Then
                 strCircular = strCircular & " <br>Description </b>"
                 ' The body text is stored across four columns and joined in this order:
                 ' Description, MoreDescription, MoreDescription1, MoreDescription2.
                 strCircular = strCircular + "<br>" & rsCirculars.Fields("Description").Value & rsCirculars.Fields("MoreDescription").Value & rsCirculars.Fields("MoreDescription1").Value & rsCirculars.Fields("MoreDescription2").Value
             End If
-            If Len(Trim(rsCirculars.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(Convert.ToString(rsCirculars.Fields("Comments").Value))) <> 0 Then
                 strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' class=midtable>"
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
@@ -631,6 +634,8 @@ Module Circulars
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Sub
 
@@ -663,7 +668,7 @@ Module Circulars
             cn.Close()
             strCircular = strCircular & "<html>"
             strCircular = strCircular & "<Head>"
-            strCircular = strCircular + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
+            strCircular = strCircular + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div>" & _
                 "<script language='JavaScript' src='overlib.js'></script>"
             strCircular = strCircular & " <style type='text/css'><!-- p { text-align: justify}" & _
                 " td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small}" & _
@@ -685,21 +690,21 @@ Module Circulars
 
                 ' notecnt is reset for each circular before replaceNote runs on its fields.
                 notecnt = 0
-                If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                     strCircular = strCircular & " <td width='73%' valign='top'>" & replaceNote(rsCirculars.Fields("CIRCULARNO").Value) & "</td>"
                     strCircular = strCircular & " </tr>"
                 End If
-                If Len(Trim(rsCirculars.Fields("CDate").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("CDate").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr class=highlight>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                     strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CDate").Value & "</td>"
                     strCircular = strCircular & " </tr>"
                 End If
-                If Len(Trim(rsCirculars.Fields("Subject").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Subject").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -707,7 +712,7 @@ Module Circulars
                     strCircular = strCircular & " </tr>"
                 End If
 
-                If Len(Trim(rsCirculars.Fields("Reference").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Reference").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -715,7 +720,7 @@ Module Circulars
                     strCircular = strCircular & " </tr>"
                 End If
                 strCircular = strCircular & " </table>"
-                If Len(Trim(rsCirculars.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Description").Value & "")) <> 0 Then
                     strCircular = strCircular & " <br>Description </b>"
                     ' The four description columns are joined before replaceNote, so text split
                     ' across the columns is handled as one string.
@@ -725,7 +730,7 @@ Module Circulars
                 ' A fresh table is opened for each circular's comments and note rows. It is closed
                 ' at the start of the next circular, or after the loop for the last one.
                 strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' >"
-                If Len(Trim(rsCirculars.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Comments").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -733,7 +738,7 @@ Module Circulars
                     strCircular = strCircular & " </tr>"
                 End If
                 ' new popup
-                If Len(Trim(rsCirculars.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsCirculars.Fields("Popup").Value & "")) <> 0 Then
                     strCircular = strCircular & " <tr>"
                     strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -759,6 +764,7 @@ Module Circulars
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
 
         End Try
@@ -801,21 +807,21 @@ Module Circulars
 
             ' The fields are read without an EOF check, so the ID must exist. Otherwise reading
             ' Fields raises an error, which is rethrown.
-            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & replaceNote(rsCirculars.Fields("CIRCULARNO").Value) & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("CDate").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr class=highlight>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
                 strCircular = strCircular & " <td width='73%' valign='top'>" & rsCirculars.Fields("CDate").Value & "</td>"
                 strCircular = strCircular & " </tr>"
             End If
-            If Len(Trim(rsCirculars.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Subject").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -823,7 +829,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
 
-            If Len(Trim(rsCirculars.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Reference").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -831,13 +837,13 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
             strCircular = strCircular & " </table>"
-            If Len(Trim(rsCirculars.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Description").Value & "")) <> 0 Then
                 strCircular = strCircular & " <br>Description </b>"
                 strCircular = strCircular + "<br>" & replaceNote(rsCirculars.Fields("Description").Value & rsCirculars.Fields("MoreDescription").Value & rsCirculars.Fields("MoreDescription1").Value & rsCirculars.Fields("MoreDescription2").Value)
             End If
 
             strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' >"
-            If Len(Trim(rsCirculars.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Comments").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -845,7 +851,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
             ' new popup
-            If Len(Trim(rsCirculars.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Popup").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -864,6 +870,7 @@ Module Circulars
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
   

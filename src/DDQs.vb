@@ -29,10 +29,13 @@ Module DDQs
             ' Encoding.Default writes in the system ANSI code page, which the windows-1252 meta
             ' tag in the page assumes.
             Dim MyStreamWriter1 As New IO.StreamWriter(myFile1, System.Text.Encoding.Default)
-            MyStreamWriter1.Write(makeHTMLDDQs(1))
-            ' Closing the writer flushes and releases the file before the browser is pointed at
-            ' it. Navigating first could load a partial or locked page.
-            MyStreamWriter1.Close()
+            Try
+                MyStreamWriter1.Write(makeHTMLDDQs(1))
+            Finally
+                ' Closing the writer flushes and releases the file before the browser is pointed at
+                ' it. Navigating first could load a partial or locked page.
+                MyStreamWriter1.Close()
+            End Try
 
             ' The same root-drive check as above keeps the navigated path identical to the written
             ' file.
@@ -89,7 +92,7 @@ Module DDQs
                 strHtml = strHtml & " <title> Mega Search List </title>"
                 '*overlib
 
-                strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHtml = strHtml & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHtml = strHtml & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHtml = strHtml & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -104,7 +107,7 @@ Module DDQs
                 strHtml = strHtml & " <Head>"
                 strHtml = strHtml & " <title> DDQs List </title>"
                 '*overlib
-                strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHtml = strHtml & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHtml = strHtml & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHtml = strHtml & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -117,16 +120,18 @@ Module DDQs
             Else
                 ' With no page size configured, one page holds every record and the requested page
                 ' is ignored.
-                rs.PageSize = rs.RecordCount
+                If rs.RecordCount > 0 Then rs.PageSize = rs.RecordCount
                 pg = 1
             End If
             ' pg must lie between 1 and PageCount, or ADO raises an error here.
-            rs.AbsolutePage = pg
+            If rs.RecordCount > 0 Then rs.AbsolutePage = pg
             Dim numRecords As Long
             ' The last page holds only what is left after the earlier pages. Example: 23 records,
             ' page size 10, page 3 starts at position 21, so 23 - 21 + 1 = 3 rows. With glPageSize
             ' 0, pg is 1 and equals PageCount, so every record is shown.
-            If pg = rs.PageCount Then
+            If rs.RecordCount = 0 Then
+                numRecords = 0
+            ElseIf pg = rs.PageCount Then
                 numRecords = rs.RecordCount - rs.AbsolutePosition + 1
             Else
                 numRecords = glPageSize
@@ -232,7 +237,7 @@ Module DDQs
                 If Not IsDBNull(rs.Fields("Applicants").Value) Then
                     strHtml = strHtml & " <td width='30%' valign=top><a class=pgnolnk href=DDQs.html?id=" & rs.Fields("ID").Value & ">" & rs.Fields("Heading").Value & "</a></td>"
                 Else
-                    If Not Len(rs.Fields("OtherLink").Value) = 0 Then
+                    If Not Len(rs.Fields("OtherLink").Value & "") = 0 Then
                         strHtml = strHtml & " <td width='30%' valign=top>" & rs.Fields("OtherLink").Value & "</td>"
                     Else
                         strHtml = strHtml & " <td width='30%' valign=top>-</td>"
@@ -286,6 +291,7 @@ Module DDQs
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -302,8 +308,11 @@ Module DDQs
             Dim MyStreamWriter1 As New IO.StreamWriter(myFile1, System.Text.Encoding.Default)
             ' idname is converted to the page number on the way in. A value that is not numeric
             ' throws.
-            MyStreamWriter1.WriteLine(makeHTMLDDQs(idname))
-            MyStreamWriter1.Close()
+            Try
+                MyStreamWriter1.WriteLine(makeHTMLDDQs(idname))
+            Finally
+                MyStreamWriter1.Close()
+            End Try
 
             ' This points the browser at the file just written, using the same root-drive rule.
             If Application.StartupPath.Length = 3 Then
@@ -345,16 +354,17 @@ Module DDQs
             cn.Close()
 
             ' The period reads "DateFrom - DateTo", or "DateFrom - Till Date" when TillDate is
-            ' null. If DateFrom is null, POO keeps whatever it held before.
+            ' true. If DateFrom is null, the period starts empty.
+            POO = ""
             If Not IsDBNull(rs.Fields("DateFrom").Value) Then
                 POO = rs.Fields("DateFrom").Value
             End If
 
-            ' A null TillDate means the ruling is still in operation.
-            If Not IsDBNull(rs.Fields("TillDate").Value) Then
+            ' A true TillDate means the ruling is still in operation.
+            If IsDBNull(rs.Fields("TillDate").Value) OrElse rs.Fields("TillDate").Value = False Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
             Else
-                If IsDBNull(rs.Fields("TillDate").Value) Then
+                If rs.Fields("TillDate").Value = True Then
                     POO = POO & " - Till Date"
                 End If
             End If
@@ -370,7 +380,7 @@ Module DDQs
             strHTMLString = strHTMLString & " <title> " & rs.Fields("DDq.Heading").Value & " " & rs.Fields("DDQRefNo").Value & "</title>"
             strHTMLString = strHTMLString & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             '*overlib
-            strHTMLString = strHTMLString & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTMLString = strHTMLString & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             strHTMLString = strHTMLString & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strHTMLString = strHTMLString & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             strHTMLString = strHTMLString & " </Head>"
@@ -387,7 +397,7 @@ Module DDQs
             strHTMLString = strHTMLString & "<table width='100%' border='0' cellspacing='0' class=midtable>"
 
             ' Empty or blank fields are left out rather than shown as empty rows.
-            If Not Len(Trim(rs.Fields("DDQRefNo").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("DDQRefNo").Value & "")) = 0 Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>DDQ Reference No</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -395,7 +405,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
             If Not IsDBNull(rs.Fields("ODate").Value) Then
-                If Not (Len(Trim(rs.Fields("ODate").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("ODate").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr >"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order Date</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -403,7 +413,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
             End If
-            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr class=highlight>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -411,7 +421,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
 
-            If Not (Len(Trim(rs.Fields("Commodity").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Commodity").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -429,7 +439,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " <td width='69%' valign='top'><a href=schedule-" & rs.Fields("ScheduleType").Value & ".html?id=" & rs.Fields("Schedule.ID").Value & ">" & rs.Fields("ScheduleID").Value & "-" & rs.Fields("Schedule.Heading").Value & "</a></td>"
                 strHTMLString = strHTMLString & " </tr>"
             Else
-                If Not (Len(Trim(rs.Fields("OtherLink").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("OtherLink").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>ST Entry</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -438,7 +448,7 @@ Module DDQs
                 End If
             End If
 
-            If Not (Len(Trim(rs.Fields("Applicants").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Applicants").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Name of Company ( Applicants)</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -446,7 +456,7 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
 
-            If Not (Len(Trim(rs.Fields("BriefFacts").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top' ><p><b><br>Brief Facts </b>"
                 ' The four brief-facts columns are joined in this order with no separator, as one
@@ -454,7 +464,7 @@ Module DDQs
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("BriefFacts").Value & rs.Fields("MoreBriefFacts").Value & rs.Fields("BriefFacts1").Value & rs.Fields("BriefFacts2").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("OrderText").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("OrderText").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top'><p><b><br>Order </b>"
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("OrderText").Value & "</td>"
@@ -466,13 +476,13 @@ Module DDQs
             strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & POO & "</td>"
             strHTMLString = strHTMLString & " </tr>"
 
-            If Not (Len(Trim(rs.Fields("References").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("References").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top' ><p ><b><br>References </b>"
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("References").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Comments").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Comments").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td colspan='3' valign='top'><p><b><br>Comments</b>"
                 strHTMLString = strHTMLString & "<br>" & rs.Fields("Comments").Value & "</td>"
@@ -505,11 +515,13 @@ Module DDQs
 
             End If
             Dim i As Long
-            ' This runs once per related ruling. POO carries over between rows when DateFrom is
+            ' This runs once per related ruling. POO starts empty for a row whose DateFrom is
             ' empty.
             For i = 0 To rsSchedule.RecordCount - 1
-                If rsSchedule.Fields("DateFrom").Value <> "" Then
+                If rsSchedule.Fields("DateFrom").Value.ToString <> "" Then
                     POO = rsSchedule.Fields("DateFrom").Value
+                Else
+                    POO = ""
                 End If
                 ' TillDate is read as a Boolean here. False appends DateTo, and True appends "Till
                 ' Date".
@@ -570,6 +582,7 @@ Module DDQs
                 frmExplorer.WebBrowser.Navigate(filepath)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -604,7 +617,7 @@ Module DDQs
             strHTMLString = strHTMLString & "<Head>"
             strHTMLString = strHTMLString & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             '*overlib
-            strHTMLString = strHTMLString & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTMLString = strHTMLString & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             strHTMLString = strHTMLString & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strHTMLString = strHTMLString & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             strHTMLString = strHTMLString & "</Head>"
@@ -620,21 +633,21 @@ Module DDQs
             For i = 0 To rs.RecordCount - 1
                 ' notecnt is reset for each record, so its count covers only one ruling's fields.
                 notecnt = 0
-                If Not (Len(Trim(rs.Fields("DDQRefNo").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("DDQRefNo").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>DDQ Reference No</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("DDQRefNo").Value & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("ODate").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("ODate").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr class=highlight>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order Date</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("oDate").Value & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("DDQ.Heading").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("DDQ.Heading").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -643,7 +656,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("DDQ.Heading").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("Commodity").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Commodity").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -651,7 +664,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
                 ' A blank ScheduleID skips the schedule row.
-                If Not (Len(Trim(rs.Fields("ScheduleID").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("ScheduleID").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>ST Entry</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -659,31 +672,33 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
 
-                If Not (Len(Trim(rs.Fields("Applicants").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Applicants").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Name of Company ( Applicants)</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Applicants").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("BriefFacts").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Brief Facts </b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("BriefFacts").Value & rs.Fields("MoreBriefFacts").Value & rs.Fields("BriefFacts1").Value & rs.Fields("BriefFacts2").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("OrderText").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("OrderText").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("OrderText").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                ' This converts to a string so that a null DateFrom compares as empty and leaves
-                ' POO unchanged.
+                ' This converts to a string so that a null DateFrom compares as empty and POO
+                ' starts empty.
                 If Not (rs.Fields("DateFrom").Value.ToString = "") Then
                     POO = rs.Fields("DateFrom").Value
+                Else
+                    POO = ""
                 End If
                 ' True shows "Till Date" in place of DateTo.
                 If (rs.Fields("TillDate").Value = False) Then
@@ -700,14 +715,14 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
 
 
-                If Not (Len(Trim(rs.Fields("References").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("References").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                     strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("References").Value) & "</td>"
                     strHTMLString = strHTMLString & " </tr>"
                 End If
-                If Not (Len(Trim(rs.Fields("Comments").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Comments").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -715,7 +730,7 @@ Module DDQs
                     strHTMLString = strHTMLString & " </tr>"
                 End If
                 ' The Popup text becomes a separate "Note" row after Comments.
-                If Not (Len(Trim(rs.Fields("Popup").Value)) = 0) Then
+                If Not (Len(Trim(rs.Fields("Popup").Value & "")) = 0) Then
                     strHTMLString = strHTMLString & " <tr>"
                     strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -739,6 +754,7 @@ Module DDQs
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             ' The bare Throw keeps the original stack trace for the caller.
             Throw
         End Try
@@ -774,21 +790,21 @@ Module DDQs
             strHTMLString = strHTMLString & " <td colspan=3><b><u>DDQs</b></u></td>"
             strHTMLString = strHTMLString & " </tr>"
 
-            If Not (Len(Trim(rs.Fields("DDQRefNo").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("DDQRefNo").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>DDQ Reference No</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("DDQRefNo").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("ODate").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("ODate").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr class=highlight>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order Date</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & rs.Fields("oDate").Value & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("DDQ.Heading").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 ' The rows match those in DDQHistoryTemp, so both printouts read the same way.
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
@@ -796,14 +812,14 @@ Module DDQs
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("DDQ.Heading").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Commodity").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Commodity").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Commodity").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("ScheduleID").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("ScheduleID").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>ST Entry</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -811,21 +827,21 @@ Module DDQs
                 strHTMLString = strHTMLString & " </tr>"
             End If
 
-            If Not (Len(Trim(rs.Fields("Applicants").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Applicants").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Name of Company ( Applicants)</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Applicants").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("BriefFacts").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Brief Facts </b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("BriefFacts").Value & rs.Fields("MoreBriefFacts").Value & rs.Fields("BriefFacts1").Value & rs.Fields("BriefFacts2").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("OrderText").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("OrderText").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Order</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -836,6 +852,8 @@ Module DDQs
             ' "Till Date" depending on TillDate.
             If Not (rs.Fields("DateFrom").Value.ToString = "") Then
                 POO = rs.Fields("DateFrom").Value
+            Else
+                POO = ""
             End If
             If (rs.Fields("TillDate").Value = False) Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
@@ -850,21 +868,21 @@ Module DDQs
             strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & POO & "</td>"
             strHTMLString = strHTMLString & " </tr>"
 
-            If Not (Len(Trim(rs.Fields("References").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("References").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("References").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Comments").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Comments").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTMLString = strHTMLString & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Comments").Value) & "</td>"
                 strHTMLString = strHTMLString & " </tr>"
             End If
-            If Not (Len(Trim(rs.Fields("Popup").Value)) = 0) Then
+            If Not (Len(Trim(rs.Fields("Popup").Value & "")) = 0) Then
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTMLString = strHTMLString & " <td width='2%' valign='top'><b>:</b></td>"
@@ -879,6 +897,7 @@ Module DDQs
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

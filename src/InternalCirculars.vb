@@ -15,6 +15,7 @@ Module InternalCirculars
     Sub CircularInternalLoad()
         Try
             Dim fs As System.IO.FileStream
+            Dim htmlText As String = makeHTMLInternalCirculars(1)
 
             ' A length of 3 means the program runs from a drive root such as "C:\". That path
             ' already ends in a backslash, so no second separator is added.
@@ -27,7 +28,7 @@ Module InternalCirculars
             Dim sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Default)
 
             ' This always renders page 1 of the full list in mode 0.
-            sw.Write(makeHTMLInternalCirculars(1))
+            sw.Write(htmlText)
             sw.Close()
 
             ' Navigation comes after sw.Close so the file is flushed and released before the
@@ -85,7 +86,7 @@ Module InternalCirculars
                 tmpStrHTML &= " <html> "
                 tmpStrHTML &= " <Head>"
                 tmpStrHTML &= " <title> Mega Search List </title>"
-                tmpStrHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                tmpStrHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 tmpStrHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 tmpStrHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 tmpStrHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -96,7 +97,7 @@ Module InternalCirculars
                 tmpStrHTML &= " <html> "
                 tmpStrHTML &= " <Head>"
                 tmpStrHTML &= " <title>Internal Circular List </title>"
-                tmpStrHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                tmpStrHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 tmpStrHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 tmpStrHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 tmpStrHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -280,6 +281,7 @@ Module InternalCirculars
             tmpStrHTML = tmpStrHTML & " </html>"
             Return tmpStrHTML
         Catch ex As Exception
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
     End Function
@@ -315,7 +317,7 @@ Module InternalCirculars
             ht = " <html>"
             ht = ht & " <Head>"
             ht = ht & " <title> " & rs.Fields("CircularNo").Value & "</title>"
-            ht = ht & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            ht = ht & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ht = ht & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             ht = ht & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             ht = ht & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -330,7 +332,7 @@ Module InternalCirculars
             ht = ht & " </tr>"
             ht = ht & " </table><img src='transparent.gif' width='1' height='10'>"
             ht = ht & "<table width='100%' border='0' cellspacing='0' class=midtable>"
-            If Len(Trim(rs.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 ht = ht & " <tr>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -338,7 +340,7 @@ Module InternalCirculars
                 ht = ht & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CDate").Value & "")) <> 0 Then
                 ht = ht & " <tr >"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -346,7 +348,7 @@ Module InternalCirculars
                 ht = ht & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Subject").Value & "")) <> 0 Then
                 ht = ht & " <tr class=highlight>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -354,7 +356,7 @@ Module InternalCirculars
                 ht = ht & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Reference").Value & "")) <> 0 Then
                 ht = ht & " <tr>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 ht = ht & " <td width='2%' valign='top'><b>:</b></td>"
@@ -365,11 +367,11 @@ Module InternalCirculars
 
             ' The description is stored across four columns and joined in this order. It is shown
             ' only when the first column is not blank.
-            If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                 ht = ht & " <br>Description </b>"
                 ht = ht & "<br>" & rs.Fields("Description").Value & rs.Fields("MoreDescription").Value & rs.Fields("MoreDescription1").Value & rs.Fields("MoreDescription2").Value
             End If
-            If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                 ht = ht & "<table width='100%' border='0' cellspacing='0' class=midtable>"
                 ht = ht & " <tr>"
                 ht = ht & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
@@ -448,6 +450,7 @@ Module InternalCirculars
             End If
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
 
@@ -460,6 +463,7 @@ Module InternalCirculars
 
         Try
             Dim fs As System.IO.FileStream
+            Dim htmlText As String = makeHTMLInternalCirculars(CLng(idname), 0)
 
             If Len(Application.StartupPath) = 3 Then
                 fs = New IO.FileStream(Application.StartupPath & "HTML\InternalCircularHome.html", System.IO.FileMode.Create, System.IO.FileAccess.Write)
@@ -469,7 +473,7 @@ Module InternalCirculars
 
 
             Dim sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Default)
-            sw.WriteLine(makeHTMLInternalCirculars(CLng(idname), 0))
+            sw.WriteLine(htmlText)
             sw.Close()
             If Len(Application.StartupPath) = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\InternalCircularHome.html")
@@ -516,7 +520,7 @@ Module InternalCirculars
 
             ' replaceNote is applied to the number, subject, reference, description and comments.
             ' It is not applied to the date or the Popup note.
-            If Len(Trim(rs.Fields("CIRCULARNO").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CIRCULARNO").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -524,7 +528,7 @@ Module InternalCirculars
                 ht &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("CDate").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("CDate").Value & "")) <> 0 Then
                 ht &= " <tr class=highlight>"
                 ht &= " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -532,7 +536,7 @@ Module InternalCirculars
                 ht &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Subject").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Subject").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -540,7 +544,7 @@ Module InternalCirculars
                 ht &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Reference").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Reference").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -549,19 +553,19 @@ Module InternalCirculars
             End If
             ht &= " </table>"
 
-            If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                 ht &= " <br>Description </b>"
                 ht = ht & "<br>" & replaceNote(rs.Fields("Description").Value & rs.Fields("MoreDescription").Value & rs.Fields("MoreDescription1").Value & rs.Fields("MoreDescription2").Value)
             End If
             ht = ht & "<table width='100%' border='0' cellspacing='0' >"
-            If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
                 ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Comments").Value) & "</td>"
                 ht &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                 ht &= " <tr>"
                 ht &= " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -577,6 +581,7 @@ Module InternalCirculars
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
 
@@ -608,7 +613,7 @@ Module InternalCirculars
             ht &= "<html>"
             ht &= "<Head>"
 
-            ht &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            ht &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ' Styles are written inline, and no link to ss.css is added for this page.
             ht &= " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             ht &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -625,28 +630,28 @@ Module InternalCirculars
                 ' notecnt is reset for each record, so the numbering from replaceNote starts again
                 ' per circular.
                 notecnt = 0
-                If Len(Trim(rs.Fields("CIRCULARNO").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("CIRCULARNO").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Circular No</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("CIRCULARNO").Value) & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("CDate").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("CDate").Value & "")) <> 0 Then
                     ht &= " <tr class=highlight>"
                     ht &= " <td width='25%' class=left valign='top'><b>Dated</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht &= " <td width='73%' valign='top'>" & rs.Fields("CDate").Value & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Subject").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Subject").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Subject</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Subject").Value) & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Reference").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Reference").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -658,19 +663,19 @@ Module InternalCirculars
                 ' record.
                 ht &= " </table>"
 
-                If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                     ht &= " <br>Description </b>"
                     ht = ht & "<br>" & replaceNote(rs.Fields("Description").Value & rs.Fields("MoreDescription").Value & rs.Fields("MoreDescription1").Value & rs.Fields("MoreDescription2").Value)
                 End If
                 ht = ht & "<table width='100%' border='0' cellspacing='0' >"
-                If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
                     ht = ht & " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Comments").Value) & "</td>"
                     ht &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                     ht &= " <tr>"
                     ht &= " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     ht &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -693,6 +698,7 @@ Module InternalCirculars
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
 

@@ -47,7 +47,7 @@ Module List
                 POO = POO & " <html> "
                 POO = POO & " <Head>"
                 POO = POO & " <title> Mega Search List </title>"
-                POO = POO & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                POO = POO & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 POO = POO & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 POO = POO & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 POO = POO & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -58,7 +58,7 @@ Module List
                 POO = POO & " <html> "
                 POO = POO & " <Head>"
                 POO = POO & " <title> List List </title>"
-                POO = POO & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                POO = POO & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 POO = POO & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 POO = POO & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 POO = POO & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -207,6 +207,9 @@ Module List
         Catch ex As Exception
             Throw (ex)
         Finally
+            If cn.State = 1 Then
+                cn.Close()
+            End If
         End Try
     End Function
 
@@ -235,6 +238,12 @@ Module List
             End If
         Catch ex As Exception
             Throw (ex)
+        Finally
+            If f IsNot Nothing Then
+                f.Close()
+            ElseIf fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
     End Sub
     Public Sub ShowPrintableList(ByVal idName As Long, Optional ByVal fromExplorer As Boolean = False)
@@ -260,16 +269,19 @@ Module List
         html.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         html.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         html.LockType = LockTypeEnum.adLockOptimistic
-        html.Open(strSql, cn)
-        html.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            html.Open(strSql, cn)
+            html.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         Dim strHTML As String
         strHTML = " <html>"
 
         strHTML = strHTML & " <Head>"
         strHTML = strHTML & " <title> " & html("Heading").Value & "</title>"
-        strHTML = strHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
         strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -341,7 +353,7 @@ Module List
 
             St = St & "<html>"
             St = St & "<Head>"
-            St = St & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            St = St & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ' Styles are inline, so this compilation does not depend on ss.css.
             St = St & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             St = St & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -363,7 +375,7 @@ Module List
 
                 St = St & "<table width='100%' border='0' cellspacing='0' >"
                 ' The Note row is added only when Popup holds more than blanks.
-                If Len(Trim(rs("Popup").Value)) <> 0 Then
+                If Len(Trim(rs("Popup").Value & "")) <> 0 Then
                     St = St & " <tr>"
                     St = St & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     St = St & " <td width='2%' valign='top'><b>:</b></td>"
@@ -388,6 +400,8 @@ Module List
             rs = Nothing
         Catch ex As Exception
             Throw
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
     Public Sub PrintableListNavigation(ByVal idname As String)
@@ -413,6 +427,12 @@ Module List
             End If
         Catch ex As Exception
             Throw (ex)
+        Finally
+            If f IsNot Nothing Then
+                f.Close()
+            ElseIf fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
     End Sub
     Public Function PrintableListHistory(ByVal idName As String) As String
@@ -442,7 +462,7 @@ Module List
             St = St & rs("Description").Value & rs("Description1").Value & rs("Description2").Value & rs("Description3").Value & rs("Description4").Value & rs("Description5").Value & rs("Description6").Value
             St = St & "<table width='100%' border='0' cellspacing='0' >"
 
-            If Len(Trim(rs("Popup").Value)) <> 0 Then
+            If Len(Trim(rs("Popup").Value & "")) <> 0 Then
                 St = St & " <tr>"
                 St = St & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 St = St & " <td width='2%' valign='top'><b>:</b></td>"
@@ -457,6 +477,8 @@ Module List
             rs = Nothing
         Catch ex As Exception
             Throw
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 

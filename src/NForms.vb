@@ -46,6 +46,8 @@ Module NForms
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub
 
@@ -76,7 +78,7 @@ Module NForms
                 s &= " <html> "
                 s &= " <Head>"
                 s &= " <title> Mega Search List </title>"
-                s &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                s &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 s &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 s &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 s &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -129,7 +131,7 @@ Module NForms
                     s &= " <html> "
                     s &= " <Head>"
                     s &= " <title> Forms List </title>"
-                    s &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                    s &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                     s &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                     s &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                     s &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -158,16 +160,6 @@ Module NForms
                 'Another page exists after this so pgsize is constant
                 pgszs = glPageSize
             End If
-
-            s &= " <html> "
-            s &= " <Head>"
-            s &= " <title> Notification Forms List </title>"
-            s &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            s &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            s &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            s &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            s &= " </Head>"
-            s &= " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
 
             s &= " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
             s &= " <tr>"
@@ -313,6 +305,7 @@ Module NForms
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -365,7 +358,7 @@ Module NForms
             s &= " <Head>"
             ' Heading may be DBNull, and the title then shows only the form name.
             s &= " <title> " & rs.Fields.Item("FormName").Value & " " & VB.IIf(IsDBNull(rs.Fields.Item("Heading").Value), "", rs.Fields.Item("Heading").Value) & "</title>"
-            s &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            s &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             s &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             s &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             s &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
@@ -385,7 +378,7 @@ Module NForms
 
             s &= "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' The length acts as a Boolean, so a value that is empty or only spaces skips its row.
-            If Len(Trim(rs.Fields.Item("FormName").Value)) Then
+            If Len(Trim(rs.Fields.Item("FormName").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left class=left valign='top'><b>Form No</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -393,7 +386,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Heading").Value)) Then
+            If Not IsDBNull(rs.Fields.Item("Heading").Value) AndAlso Len(Trim(rs.Fields.Item("Heading").Value)) Then
                 s &= " <tr >"
                 s &= " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -401,7 +394,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("LinkedRule").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedRule").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -410,7 +403,7 @@ Module NForms
             End If
 
 
-            If Len(Trim(rs.Fields.Item("LinkedAct").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedAct").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -418,7 +411,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("BriefFacts").Value)) Then
+            If Len(Trim(rs.Fields.Item("BriefFacts").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -427,7 +420,7 @@ Module NForms
             End If
 
 
-            If Len(Trim(rs.Fields.Item("References").Value)) Then
+            If Len(Trim(rs.Fields.Item("References").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -435,7 +428,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Comments").Value)) Then
+            If Len(Trim(rs.Fields.Item("Comments").Value & "")) Then
                 s &= " <tr>"
                 s &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -545,6 +538,8 @@ Module NForms
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
     End Sub
@@ -579,6 +574,8 @@ Module NForms
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
     End Sub
@@ -620,7 +617,7 @@ Module NForms
 
             res = res & "<html>"
             res = res & "<Head>"
-            res = res & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            res = res & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             res = res & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             res = res & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             res = res & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -639,14 +636,14 @@ Module NForms
                 'Variable to track notecount
                 notecnt = 0
 
-                If Len(Trim(rs.Fields.Item("FormName").Value)) Then
+                If Len(Trim(rs.Fields.Item("FormName").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Form Name</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
                     res = res & " <td width='73%' valign='top'>" & rs.Fields.Item("FormName").Value & "</td>"
                     res = res & " </tr>"
                 End If
-                If Len(Trim(rs.Fields.Item("Heading").Value)) Then
+                If Len(Trim(rs.Fields.Item("Heading").Value & "")) Then
                     res = res & " <tr >"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Description</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -654,7 +651,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("LinkedRule").Value)) Then
+                If Len(Trim(rs.Fields.Item("LinkedRule").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Related Rule</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -681,7 +678,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("References").Value)) Then
+                If Len(Trim(rs.Fields.Item("References").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>References</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -689,7 +686,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("Comments").Value)) Then
+                If Len(Trim(rs.Fields.Item("Comments").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Comments</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -697,7 +694,7 @@ Module NForms
                     res = res & " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields.Item("Popup").Value)) Then
+                If Len(Trim(rs.Fields.Item("Popup").Value & "")) Then
                     res = res & " <tr>"
                     res = res & " <td width='25%' class=left class=left valign='top'><b>Note</b></td>"
                     res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -727,6 +724,8 @@ Module NForms
 
         Catch ex As Exception
 
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
     End Function
@@ -772,14 +771,14 @@ Module NForms
 
 
             ' No loop is used here, so only the first row of the query is rendered.
-            If Len(Trim(rs.Fields.Item("FormName").Value)) Then
+            If Len(Trim(rs.Fields.Item("FormName").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Form Name</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
                 res = res & " <td width='73%' valign='top'>" & rs.Fields.Item("FormName").Value & "</td>"
                 res = res & " </tr>"
             End If
-            If Len(Trim(rs.Fields.Item("Heading").Value)) Then
+            If Len(Trim(rs.Fields.Item("Heading").Value & "")) Then
                 res = res & " <tr >"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Description</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -787,7 +786,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("LinkedRule").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedRule").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Related Rule</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -795,7 +794,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("LinkedAct").Value)) Then
+            If Len(Trim(rs.Fields.Item("LinkedAct").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Related Act</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -804,7 +803,7 @@ Module NForms
             End If
 
 
-            If Len(Trim(rs.Fields.Item("BriefFacts").Value)) Then
+            If Len(Trim(rs.Fields.Item("BriefFacts").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Brief Facts</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -812,7 +811,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("References").Value)) Then
+            If Len(Trim(rs.Fields.Item("References").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>References</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -820,7 +819,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Comments").Value)) Then
+            If Len(Trim(rs.Fields.Item("Comments").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Comments</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -828,7 +827,7 @@ Module NForms
                 res = res & " </tr>"
             End If
 
-            If Len(Trim(rs.Fields.Item("Popup").Value)) Then
+            If Len(Trim(rs.Fields.Item("Popup").Value & "")) Then
                 res = res & " <tr>"
                 res = res & " <td width='25%' class=left class=left valign='top'><b>Note</b></td>"
                 res = res & " <td width='2%' valign='top'><b>:</b></td>"
@@ -848,6 +847,8 @@ Module NForms
 
         Catch ex As Exception
             Throw
+        Finally
+            If cn.State = 1 Then cn.Close()
         End Try
 
 

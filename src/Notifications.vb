@@ -9,8 +9,8 @@ Module Notifications
 
     Private strSQL As String
     ''' <summary>
-    ''' Period-of-operation text is held at module level and is not cleared between rows. When a
-    ''' row's DateFrom is empty, the text left from the previous row is kept and extended.
+    ''' Period-of-operation text is held at module level and is cleared before each row is built.
+    ''' When a row's DateFrom is empty, only the end of the range is shown.
     ''' </summary>
     Private POO As String
     ''' <summary>
@@ -46,6 +46,8 @@ Module Notifications
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If fl IsNot Nothing Then fl.Close()
         End Try
 
     End Sub
@@ -188,6 +190,8 @@ Module Notifications
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If fl IsNot Nothing Then fl.Close()
         End Try
     End Sub
 
@@ -218,7 +222,7 @@ Module Notifications
                 list += " <html> "
                 list += " <Head>"
                 list += " <title> Mega Search List </title>"
-                list += "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                list += "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 list += " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 list += " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 list += " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -246,7 +250,7 @@ Module Notifications
                 list += " <html> "
                 list += " <Head>"
                 list += " <title> Notification List </title>"
-                list += "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                list += "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 list += " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 list += " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 list += " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -403,6 +407,7 @@ Module Notifications
                     list += " <td class=left width='32%' valign=top><a class=pgnolnk href=Notifications.html?id=" & rsList.Fields("ID").Value & ">" & rsList.Fields("Authority").Value & "</a></td>"
                     list += " <td class=left width='40%' valign=top>" & rsList.Fields("Heading").Value & "</td>"
                     'POO
+                    POO = ""
                     If rsList.Fields("DateFrom").Value.ToString <> "" Then
                         POO = rsList.Fields("DateFrom").Value
                     End If
@@ -483,6 +488,7 @@ Module Notifications
             list += " </html>"
             Return list
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         Finally
         End Try
@@ -524,11 +530,14 @@ Module Notifications
         rsCurrentNotification.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rsCurrentNotification.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rsCurrentNotification.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rsCurrentNotification.Open(strSQL, cn)
+        Try
+            rsCurrentNotification.Open(strSQL, cn)
 
-        ' Every field read below assumes this query found a row.
-        rsCurrentNotification.ActiveConnection = Nothing
-        cn.Close()
+            ' Every field read below assumes this query found a row.
+            rsCurrentNotification.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         'POO
         If rsCurrentNotification.Fields("DateFrom").Value.ToString <> "" Then
@@ -544,7 +553,7 @@ Module Notifications
 
         strContent += " <Head>"
         strContent += " <title> " & rsCurrentNotification.Fields("NotificationID").Value & " " & rsCurrentNotification.Fields("Heading").Value & " " & strPeriodOfOperation & "</title>"
-        strContent += "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strContent += "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         strContent += " <link rel='stylesheet' href='ss.css' type='text/css'>"
         strContent += " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         strContent += " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -565,7 +574,7 @@ Module Notifications
         strContent += "<table width='100%' border='0' cellspacing='0' class=midtable>"
 
         'Display All Record Data
-        If Len(Trim(rsCurrentNotification.Fields("NotificationID").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("NotificationID").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Serial No</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -573,7 +582,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Heading").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Heading").Value & "")) <> 0 Then
             strContent += " <tr class=highlight>"
             strContent += " <td width='25%' class=left valign='top'><b>Subject</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -581,7 +590,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Description").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Description").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Description</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -591,7 +600,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("ExtentofExemption").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("ExtentofExemption").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Extent of Exemption</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -599,7 +608,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("PTRate").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("PTRate").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (RD)</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -607,7 +616,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("PTRateURD").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("PTRateURD").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (URD) </b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -615,7 +624,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("STRate").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("STRate").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Schedule Rate</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -623,7 +632,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Conditions").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Conditions").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Conditions of exemption</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -631,7 +640,7 @@ Module Notifications
             strContent += " </tr>"
         End If
 
-        If Len(Trim(rsCurrentNotification.Fields("Authority").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Authority").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Authority of exemption</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -646,7 +655,7 @@ Module Notifications
         strContent += " <td width='73%' valign='top'>" & strPeriodOfOperation & "</td>"
         strContent += " </tr>"
 
-        If Len(Trim(rsCurrentNotification.Fields("Comments").Value)) <> 0 Then
+        If Len(Trim(rsCurrentNotification.Fields("Comments").Value & "")) <> 0 Then
             strContent += " <tr>"
             strContent += " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -665,14 +674,17 @@ Module Notifications
         rsOtherNotifications.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rsOtherNotifications.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rsOtherNotifications.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rsOtherNotifications.Open(strSQL, cn)
+        Try
+            rsOtherNotifications.Open(strSQL, cn)
 
-        ' Detached like the first recordset, so cn can be closed before the loop.
-        rsOtherNotifications.ActiveConnection = Nothing
-        cn.Close()
+            ' Detached like the first recordset, so cn can be closed before the loop.
+            rsOtherNotifications.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
-        ' Cleared once before the loop, not once per row, so a row with an empty DateFrom starts
-        ' from the previous row's text.
+        ' Cleared before the loop and again for each row, so a row with an empty DateFrom starts
+        ' from empty text.
         strPeriodOfOperation = ""
 
         ' The "Other" heading table is opened only when at least one other version exists.
@@ -690,6 +702,7 @@ Module Notifications
         For r = 0 To rsOtherNotifications.RecordCount - 1
             strContent += " <tr>"
             'POO
+            strPeriodOfOperation = ""
             If rsOtherNotifications.Fields("DateFrom").Value.ToString <> "" Then
                 ' Only the first 10 characters of the date text are kept, which drops a time part.
                 ' For example, "01/04/2005 00:00:00" becomes "01/04/2005".
@@ -779,7 +792,7 @@ Module Notifications
 
             strContent += "<html>"
             strContent += "<Head>"
-            strContent += "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strContent += "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             strContent += " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             strContent += " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strContent += " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -794,7 +807,7 @@ Module Notifications
                 ' notecnt is reset for each record before that record's fields are passed to
                 ' replaceNote.
                 notecnt = 0
-                If Len(Trim(rsData.Fields("NotificationID").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("NotificationID").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Serial No</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -802,7 +815,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Heading").Value & "")) <> 0 Then
                     strContent += " <tr class=highlight>"
                     strContent += " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -810,7 +823,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Description").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Class of Sale / Purchase </b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -820,7 +833,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("ExtentofExemption").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("ExtentofExemption").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Extent of Exemption</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -828,7 +841,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("PTRate").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("PTRate").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (RD)</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -836,7 +849,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("PTRateURD").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("PTRateURD").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Notification Rate (URD)</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -844,7 +857,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("STRate").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("STRate").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Schedule Rate</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -852,7 +865,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Conditions").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Conditions").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Conditions of exemption</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -860,7 +873,7 @@ Module Notifications
                     strContent += " </tr>"
                 End If
 
-                If Len(Trim(rsData.Fields("Authority").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Authority").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Authority of exemption</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -869,6 +882,7 @@ Module Notifications
                 End If
 
                 'POO
+                POO = ""
                 If rsData.Fields("DateFrom").Value.ToString <> "" Then
                     POO = rsData.Fields("DateFrom").Value
                 End If
@@ -884,7 +898,7 @@ Module Notifications
                 strContent += " <td width='73%' valign='top'>" & POO & "</td>"
                 strContent += " </tr>"
 
-                If Len(Trim(rsData.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Comments").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -893,7 +907,7 @@ Module Notifications
                 End If
 
                 ' The Popup text is written without being passed through replaceNote.
-                If Len(Trim(rsData.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsData.Fields("Popup").Value & "")) <> 0 Then
                     strContent += " <tr>"
                     strContent += " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -919,6 +933,7 @@ Module Notifications
             rsData = Nothing
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         Finally
         End Try
@@ -953,7 +968,7 @@ Module Notifications
             strContent += " <td colspan=3><b><u> Notification</u> </b></td>"
             strContent += " </tr>"
 
-            If Len(Trim(rsData.Fields("NotificationID").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("NotificationID").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Serial No</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -961,7 +976,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Heading").Value & "")) <> 0 Then
                 strContent += " <tr class=highlight>"
                 strContent += " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -969,7 +984,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Description").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Class of Sale / Purchase </b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -977,7 +992,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("ExtentofExemption").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("ExtentofExemption").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Extent of Exemption</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -985,7 +1000,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("PTRate").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("PTRate").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Notification Rate(RD)</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -993,7 +1008,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("PTRateURD").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("PTRateURD").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Notification Rate(URD)</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1001,7 +1016,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("STRate").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("STRate").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Schedule Rate</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1009,7 +1024,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Conditions").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Conditions").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Conditions of exemption</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1017,7 +1032,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Authority").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Authority").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Authority of exemption</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1025,6 +1040,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
             'POO
+            POO = ""
             If rsData.Fields("DateFrom").Value.ToString <> "" Then
                 POO = rsData.Fields("DateFrom").Value
             End If
@@ -1040,7 +1056,7 @@ Module Notifications
             strContent += " <td width='73%' valign='top'>" & POO & "</td>"
             strContent += " </tr>"
 
-            If Len(Trim(rsData.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Comments").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1048,7 +1064,7 @@ Module Notifications
                 strContent += " </tr>"
             End If
 
-            If Len(Trim(rsData.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rsData.Fields("Popup").Value & "")) <> 0 Then
                 strContent += " <tr>"
                 strContent += " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strContent += " <td width='2%' valign='top'><b>:</b></td>"
@@ -1064,6 +1080,7 @@ Module Notifications
             rsData.Close()
             rsData = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -7,6 +7,7 @@ Module PForms
     Public Sub PFormsLoad()
         Try
             Dim fs As Object
+            Dim strPage As String = makeHTMLVFormsP(1)
             ' A StartupPath of length 3 is a drive root such as "C:\" that already ends in a
             ' backslash. Any deeper folder, such as "C:\App", needs the separator added before
             ' "HTML".
@@ -21,7 +22,7 @@ Module PForms
             ' Encoding.Default writes in the machine's ANSI code page. The page's meta tags
             ' declare windows-1252.
             Dim m_streamWriter As New IO.StreamWriter(fs, System.Text.Encoding.Default)
-            m_streamWriter.Write(makeHTMLVFormsP(1))
+            m_streamWriter.Write(strPage)
             m_streamWriter.Close()
 
             ' The writer is closed before navigating, so the browser reads the fully written file.
@@ -41,6 +42,7 @@ Module PForms
     Public Sub PFormsNavigation(ByVal idname As String)
         Try
             Dim fs As Object
+            Dim strPage As String = makeHTMLVFormsP(idname)
             If Application.StartupPath.Length = 3 Then
                 fs = New IO.FileStream(Application.StartupPath & "HTML\VFormsPHome.html", IO.FileMode.Create, IO.FileAccess.Write)
             Else
@@ -48,7 +50,7 @@ Module PForms
 
             End If
             Dim m_streamWriter As New IO.StreamWriter(fs, System.Text.Encoding.Default)
-            m_streamWriter.WriteLine(makeHTMLVFormsP(idname))
+            m_streamWriter.WriteLine(strPage)
             m_streamWriter.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\VFormsPHome.html")
@@ -130,7 +132,7 @@ Module PForms
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <html> "
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <Head>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <title> Mega Search List </title>"
-                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -141,7 +143,7 @@ Module PForms
                 makeHTMLVFormsPs = " <html> "
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <Head>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <title> Forms List </title>"
-                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                makeHTMLVFormsPs = makeHTMLVFormsPs & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -150,6 +152,7 @@ Module PForms
             End If
             ' A glPageSize of 0 means no paging. The page size becomes the record count, so
             ' everything fits on page 1, and pg is forced to 1.
+            If rsF.RecordCount > 0 Then
             If glPageSize <> 0 Then
                 rsF.PageSize = glPageSize
             Else
@@ -167,17 +170,10 @@ Module PForms
             Else
                 endRec = glPageSize
             End If
+            Else
+                endRec = 0
+            End If
 
-
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <html> "
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <Head>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <title> Forms List </title>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " </Head>"
-            makeHTMLVFormsPs = makeHTMLVFormsPs & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " <tr>"
             If pg = 1 Then
@@ -307,6 +303,7 @@ Module PForms
             makeHTMLVFormsPs = makeHTMLVFormsPs & " </html>"
             Return makeHTMLVFormsPs
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Function
@@ -341,7 +338,7 @@ Module PForms
             ' Heading is checked for DBNull only here, for the title. The field rows below go
             ' through Trim directly.
             sid = sid & " <title> " & rsV.Fields("FormName").Value & " " & IIf(IsDBNull(rsV.Fields("Heading").Value), "", rsV.Fields("Heading").Value) & "</title>"
-            sid = sid & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            sid = sid & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             sid = sid & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             sid = sid & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             sid = sid & " <link rel='stylesheet' href='ss.css' type='text/css'>"
@@ -357,49 +354,49 @@ Module PForms
             sid = sid & " </table><img src='transparent.gif' width='1' height='10'>"
             sid = sid & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each detail row is written only when its field has text that is not blank.
-            If Len(Trim(rsV.Fields("FormName").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("FormName").Value & "")) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Form No</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("FormName").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("Heading").Value & "")) <> 0 Then
                 sid = sid & " <tr >"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("Heading").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("LinkedRule").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("LinkedRule").Value) AndAlso Len(Trim(rsV.Fields("LinkedRule").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("LinkedRule").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("LinkedAct").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("LinkedAct").Value) AndAlso Len(Trim(rsV.Fields("LinkedAct").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("LinkedAct").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("BriefFacts").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("BriefFacts").Value) AndAlso Len(Trim(rsV.Fields("BriefFacts").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("BriefFacts").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("References").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("References").Value) AndAlso Len(Trim(rsV.Fields("References").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("References").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsV.Fields("Comments").Value)) <> 0 Then
+            If Not IsDBNull(rsV.Fields("Comments").Value) AndAlso Len(Trim(rsV.Fields("Comments").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -492,6 +489,7 @@ Module PForms
                 frmExplorer.WebBrowser.Navigate(tempFilePath)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -520,7 +518,7 @@ Module PForms
         cn.Close()
         sid = sid & "<html>"
         sid = sid & "<Head>"
-        sid = sid & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        sid = sid & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         sid = sid & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
         sid = sid & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         sid = sid & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -535,7 +533,7 @@ Module PForms
             ' DBNull is checked before Trim here, so empty database fields are skipped rather than
             ' converted.
             If Not IsDBNull(rsTemp.Fields("FormName").Value) Then
-                If Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("FormName").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -544,7 +542,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Heading").Value) Then
-                If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
                     sid = sid & " <tr >"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -553,7 +551,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedRule").Value) Then
-                If Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("LinkedRule").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -562,7 +560,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedAct").Value) Then
-                If Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("LinkedAct").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -571,7 +569,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("BriefFacts").Value) Then
-                If Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("BriefFacts").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -580,7 +578,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("References").Value) Then
-                If Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("References").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -589,7 +587,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Comments").Value) Then
-                If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -598,7 +596,7 @@ Module PForms
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Popup").Value) Then
-                If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
                     sid = sid & " <tr>"
                     sid = sid & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -648,56 +646,56 @@ Module PForms
             sid = sid & " <tr>"
             sid = sid & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
             sid = sid & " </tr>"
-            If Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("FormName").Value) AndAlso Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("FormName").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("Heading").Value) AndAlso Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
                 sid = sid & " <tr >"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Heading").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("LinkedRule").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedRule").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("LinkedAct").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedAct").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("BriefFacts").Value) AndAlso Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("BriefFacts").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("References").Value) AndAlso Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("References").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("Comments").Value) AndAlso Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
                 sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Comments").Value & "</td>"
                 sid = sid & " </tr>"
             End If
-            If Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+            If Not IsDBNull(rsTemp.Fields("Popup").Value) AndAlso Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
                 sid = sid & " <tr>"
                 sid = sid & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
@@ -711,6 +709,7 @@ Module PForms
             rsTemp.Close()
             rsTemp = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             ' A bare Throw rethrows with the original stack trace.
             Throw
         End Try

@@ -13,6 +13,7 @@ Module Rules
         Try
 
             Dim fs As Object
+            Dim strPage As String = makeHTMLRules(1)
             ' StartupPath ends in a backslash only when it is a drive root such as "C:\", which
             ' has length 3. In that case no separator is added. Otherwise "\HTML" supplies it.
             If Application.StartupPath.Length = 3 Then
@@ -24,7 +25,7 @@ Module Rules
             ' Encoding.Default writes in the system ANSI code page. That is the code page the
             ' windows-1252 meta tag in the page declares.
             Dim sw2 As New StreamWriter(fs, System.Text.Encoding.Default)
-            sw2.Write(makeHTMLRules(1))
+            sw2.Write(strPage)
             sw2.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML" & "\RulesHome.html")
@@ -84,6 +85,7 @@ Module Rules
 
 
         cn.Open()
+        Try
         ' A client-side static cursor is needed here. A server-side forward-only cursor would
         ' leave RecordCount at -1 and would break the disconnect below.
         rsTmp.CursorLocation = CursorLocationEnum.adUseClient
@@ -94,8 +96,9 @@ Module Rules
         ' because the cursor is client-side and static. The same cursor settings are what make
         ' RecordCount, PageSize and PageCount valid, and the paging below depends on them.
         rsTmp.ActiveConnection = Nothing
-
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
 
         If fromSearch = 1 Then
@@ -112,7 +115,7 @@ Module Rules
             s = s & " <html> "
             s = s & " <Head>"
             s = s & " <title> Mega Search List </title>"
-            s = s + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            s = s + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             s = s & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             s = s & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             s = s & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -125,7 +128,7 @@ Module Rules
             s = s & " <html> "
             s = s & " <Head>"
             s = s & " <title> Rules List </title>"
-            s = s + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            s = s + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             s = s & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             s = s & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             s = s & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -158,16 +161,6 @@ Module Rules
             ' Every page before the last is full, so x is glPageSize.
             x = glPageSize
         End If
-
-        s = s & " <html> "
-        s = s & " <Head>"
-        s = s & " <title> Rules List </title>"
-        s = s + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-        s = s & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-        s = s & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-        s = s & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-        s = s & " </Head>"
-        s = s & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
 
         s = s & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
         s = s & " <tr>"
@@ -321,19 +314,22 @@ Module Rules
         ' idName is a Long, so only a number can be put into this SQL.
         strSQL = "select * from Rules where ID=" & idName
         cn.Open()
+        Try
         rstmp2.CursorLocation = CursorLocationEnum.adUseClient
         rstmp2.CursorType = CursorTypeEnum.adOpenStatic
         rstmp2.LockType = LockTypeEnum.adLockBatchOptimistic
         rstmp2.Open(strSQL, cn)
         rstmp2.ActiveConnection = Nothing
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
         Dim fs As FileStream
         If rstmp2.RecordCount > 0 Then
             strAttach = " <html>"
             strAttach = strAttach & " <Head>"
             strAttach = strAttach & " <title> " & IIf(IsDBNull(rstmp2.Fields("RuleID").Value) = True, "", rstmp2.Fields("RuleID").Value) & " " & IIf(IsDBNull(rstmp2.Fields("Heading")) = True, "", rstmp2.Fields("Heading").Value) & "</title>"
-            strAttach = strAttach & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strAttach = strAttach & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             strAttach = strAttach & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strAttach = strAttach & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             strAttach = strAttach & " <link rel='stylesheet' href='ss.css' type='text/css'>"
@@ -350,42 +346,42 @@ Module Rules
             strAttach = strAttach & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each field row is written only when its text is not blank after trimming, so empty
             ' fields leave no label behind.
-            If Len(Trim(rstmp2.Fields("Chapter").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Chapter").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & UCase(rstmp2.Fields("Chapter").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
+            If Not IsDBNull(rstmp2.Fields("Heading").Value) AndAlso Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
                 strAttach = strAttach & " <tr class=highlight>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='69%' valign='top'><b>" & rstmp2.Fields("Heading").Value & "</b></td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("RuleID").Value)) <> 0 Or Len(Trim(rstmp2.Fields("SubSection").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("RuleID").Value & "")) <> 0 Or Len(Trim(rstmp2.Fields("SubSection").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr >"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Rule</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("RuleID").Value & rstmp2.Fields("SubSection").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("SubHeading").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("SubHeading").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Sub Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Subheading").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Description").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Description").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Rules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Rules").Value & "")) <> 0 Then
                 strRem = ""
                 ' Every "*" in a reference field is shown as a bold red asterisk. The same markup
                 ' is applied to Acts, Circulars, Schedules and Notifications, but not to
@@ -402,7 +398,7 @@ Module Rules
                 strAttach = strAttach & " </tr>"
             End If
 
-            If Len(Trim(rstmp2.Fields("Acts").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Acts").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Acts").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Acts").Value, "*", "<font color=red><b>*</b></font>")
@@ -415,7 +411,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Circulars").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Circulars").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Circulars").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Circulars").Value, "*", "<font color=red><b>*</b></font>")
@@ -428,7 +424,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Schedules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Schedules").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Schedules").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Schedules").Value, "*", "<font color=red><b>*</b></font>")
@@ -441,7 +437,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Notifications").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Notifications").Value & "")) <> 0 Then
                 strRem = ""
                 If InStr(1, rstmp2.Fields("Notifications").Value, "*") Then
                     strRem = Replace(rstmp2.Fields("Notifications").Value, "*", "<font color=red><b>*</b></font>")
@@ -454,7 +450,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & strRem & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Comments").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -478,12 +474,15 @@ Module Rules
             End If
 
             cn.Open()
+            Try
             rsTmp.CursorLocation = CursorLocationEnum.adUseClient
             rsTmp.CursorType = CursorTypeEnum.adOpenStatic
             rsTmp.LockType = LockTypeEnum.adLockBatchOptimistic
             rsTmp.Open(cString, cn)
             rsTmp.ActiveConnection = Nothing
-            cn.Close()
+            Finally
+                cn.Close()
+            End Try
             POO = ""
             ' The section heading is written only when there are related entries.
             If rsTmp.RecordCount > 0 Then
@@ -555,6 +554,7 @@ Module Rules
     Public Sub RulesNavigation(ByVal idname As String)
 
         Dim fs As Object
+        Dim strPage As String = makeHTMLRules(idname)
         If Application.StartupPath.Length = 3 Then
             fs = New FileStream(Application.StartupPath & "HTML" & "\RulesHome.html", FileMode.Create, FileAccess.Write)
         Else
@@ -563,7 +563,7 @@ Module Rules
         Dim sw2 As New StreamWriter(fs, System.Text.Encoding.Default)
         ' This writes the requested page over RulesHome.html, which is the file the list's back
         ' link and RulesLoad use.
-        sw2.WriteLine(makeHTMLRules(idname))
+        sw2.WriteLine(strPage)
         sw2.Close()
         If Application.StartupPath.Length = 3 Then
             frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML" & "\RulesHome.html")
@@ -607,7 +607,7 @@ Module Rules
 
             strAttach = strAttach & "<html>"
             strAttach = strAttach & "<Head>"
-            strAttach = strAttach & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strAttach = strAttach & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ' The styles are written inline because this page does not link ss.css.
             strAttach = strAttach & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             strAttach = strAttach & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -623,14 +623,14 @@ Module Rules
                 ' notecnt is reset before each record, so every rule's text goes through
                 ' replaceNote starting from 0.
                 notecnt = 0
-                If Len(Trim(rstmp2.Fields("Chapter").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Chapter").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Chapter").Value & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Heading").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -639,70 +639,70 @@ Module Rules
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Heading").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("RuleID").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("RuleID").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr class=highlight>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("RuleID").Value & rstmp2.Fields("SubSection").Value & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("SubHeading").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("SubHeading").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("SubHeading").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Description").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Description").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Rules").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Rules").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Rules").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Acts").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Acts").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Acts").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Notifications").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Notifications").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Notifications").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Circulars").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Circulars").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Circulars").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Schedules").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Schedules").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Schedules").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Comments").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                     strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Comments").Value) & "</td>"
                     strAttach = strAttach & " </tr>"
                 End If
-                If Len(Trim(rstmp2.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rstmp2.Fields("Popup").Value & "")) <> 0 Then
                     strAttach = strAttach & " <tr>"
                     strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -724,6 +724,7 @@ Module Rules
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -755,84 +756,84 @@ Module Rules
             strAttach = strAttach & " <tr>"
             strAttach = strAttach & " <td colspan=3><b><u> Rules</u> </b></td>"
             strAttach = strAttach & " </tr>"
-            If Len(Trim(rstmp2.Fields("Chapter").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Chapter").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter No</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("Chapter").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Heading").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Chapter Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Heading").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("RuleID").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("RuleID").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr class=highlight>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section No</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & rstmp2.Fields("RuleID").Value & rstmp2.Fields("SubSection").Value & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("SubHeading").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("SubHeading").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Section Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("SubHeading").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Description").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Description").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Rules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Rules").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Rule</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Rules").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Acts").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Acts").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Acts</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Acts").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Notifications").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Notifications").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Notifications</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Notifications").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Circulars").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Circulars").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Circulars</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Circulars").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Schedules").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Schedules").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Reference Schedules</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Schedules").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Comments").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
                 strAttach = strAttach & " <td width='73%' valign='top'>" & replaceNote(rstmp2.Fields("Comments").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Len(Trim(rstmp2.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Popup").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"
@@ -847,6 +848,7 @@ Module Rules
             rstmp2.Close()
             rstmp2 = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -18,6 +18,7 @@ Module ScheduleA
     Public Sub ScheduleALoad()
         Try
             Dim fs As Object
+            Dim page As String = makeHTMLScheduleA(1)
             ' A StartupPath of length 3 is a drive root such as "C:\", which already ends in a
             ' backslash. Any longer path needs the separator added.
             If Len(Application.StartupPath) = 3 Then
@@ -27,7 +28,7 @@ Module ScheduleA
             End If
             ' Encoding.Default writes in the system's ANSI code page, not UTF-8.
             Dim sw As New StreamWriter(fs, System.Text.Encoding.Default)
-            sw.Write(makeHTMLScheduleA(1))
+            sw.Write(page)
             sw.Close()
 
             If Len(Application.StartupPath) = 3 Then
@@ -47,13 +48,14 @@ Module ScheduleA
     Public Sub ScheduleANavigation(ByVal idname As String)
         Try
             Dim fs As Object
+            Dim page As String = makeHTMLScheduleA(idname)
             If Len(Application.StartupPath) = 3 Then
                 fs = New FileStream(Application.StartupPath & "HTML\ScheduleAHome.html", FileMode.Create, FileAccess.Write)
             Else
                 fs = New FileStream(Application.StartupPath & "\HTML\ScheduleAHome.html", FileMode.Create, FileAccess.Write)
             End If
             Dim sw As New StreamWriter(fs, System.Text.Encoding.Default)
-            sw.WriteLine(makeHTMLScheduleA(idname))
+            sw.WriteLine(page)
             sw.Close()
 
             If Len(Application.StartupPath) = 3 Then
@@ -113,7 +115,7 @@ Module ScheduleA
                 html = html & " <html> "
                 html = html & " <Head>"
                 html = html & " <title> Mega Search List </title>"
-                html = html & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                html = html & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 html = html & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 html = html & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 html = html & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -124,7 +126,7 @@ Module ScheduleA
                 html = html & " <html> "
                 html = html & " <Head>"
                 html = html & " <title> Schedule A List </title>"
-                html = html & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                html = html & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 html = html & " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 html = html & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 html = html & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -296,6 +298,7 @@ Module ScheduleA
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 
@@ -330,8 +333,9 @@ Module ScheduleA
             End With
             cn.Close()
 
-            ' Unlike the list loop, POO is not cleared here first, so an empty DateFrom keeps
-            ' whatever text POO already held.
+            ' As in the list loop, POO is cleared here first, so an empty DateFrom leaves only
+            ' the part after the dash.
+            POO = ""
             If xRs.Fields("DateFrom").Value.ToString <> "" Then
                 POO = xRs.Fields("DateFrom").Value
             End If
@@ -346,7 +350,7 @@ Module ScheduleA
             msg = " <html>"
             msg = msg & " <Head>"
             msg = msg & " <Title>" & xRs.Fields("ScheduleID").Value & " " & xRs.Fields("Heading").Value & " " & POO & "</title>"
-            msg = msg & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            msg = msg & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             msg = msg & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             msg = msg & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             msg = msg & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -362,28 +366,28 @@ Module ScheduleA
             msg = msg & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each field row appears only when its trimmed text is non-empty. Period of operation
             ' is always shown.
-            If Len(Trim(xRs.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("ScheduleID").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("ScheduleID").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Heading").Value & "")) <> 0 Then
                 msg = msg & " <tr class=highlight>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Heading").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Description").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Description").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Conditions").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Conditions").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
@@ -395,14 +399,14 @@ Module ScheduleA
             msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
             msg = msg & " <td width='73%' valign='top'>" & POO & "</td>"
             msg = msg & " </tr>"
-            If Len(Trim(xRs.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Notification").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
                 msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Notification").Value & "</td>"
                 msg = msg & " </tr>"
             End If
-            If Len(Trim(xRs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(xRs.Fields("Comments").Value & "")) <> 0 Then
                 msg = msg & " <tr>"
                 msg = msg & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
@@ -497,6 +501,7 @@ Module ScheduleA
                 frmExplorer.WebBrowser.Navigate(file)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -529,7 +534,7 @@ Module ScheduleA
             html = html & "<html>"
             html = html & "<Head>"
             html = html & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
-            html = html & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            html = html & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             html = html & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             html = html & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
             html = html & "</Head>"
@@ -541,34 +546,35 @@ Module ScheduleA
             For i = 0 To Rs.RecordCount - 1
                 ' notecnt is reset before each entry's fields go through replaceNote.
                 notecnt = 0
-                If Len(Trim(Rs.Fields("ScheduleID").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("ScheduleID").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Heading").Value & "")) <> 0 Then
                     html = html & " <tr >"
                     html = html & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Description").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Description").Value) & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Conditions").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Conditions").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Conditions").Value) & "</td>"
                     html = html & " </tr>"
                 End If
+                POO = ""
                 If Rs.Fields("DateFrom").Value.ToString <> "" Then
                     POO = Rs.Fields("DateFrom").Value
                 End If
@@ -582,14 +588,14 @@ Module ScheduleA
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & POO & "</td>"
                 html = html & " </tr>"
-                If Len(Trim(Rs.Fields("Notification").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Notification").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
                     html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Notification").Value) & "</td>"
                     html = html & " </tr>"
                 End If
-                If Len(Trim(Rs.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Comments").Value & "")) <> 0 Then
                     html = html & " <tr>"
                     html = html & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     html = html & " <td width='2%' valign='top'><b>:</b></td>"
@@ -598,7 +604,7 @@ Module ScheduleA
                 End If
                 ' The Popup text is inserted as stored, without replaceNote, and uses its own
                 ' column widths.
-                If Len(Trim(Rs.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(Rs.Fields("Popup").Value & "")) <> 0 Then
                     html = html & " <tr > "
                     html = html & " <td width='30%' valign='top' ><b>Note</b></td>"
                     html = html & " <td width='1%' valign='top' ><b>:</b></td>"
@@ -619,6 +625,7 @@ Module ScheduleA
             Rs.Close()
             Rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
@@ -650,34 +657,35 @@ Module ScheduleA
             html = html & " <tr>"
             html = html & " <td colspan=3><b><u>  SCHEDULE - A </u> </b></td>"
             html = html & " </tr>"
-            If Len(Trim(Rs.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("ScheduleID").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Heading").Value & "")) <> 0 Then
                 html = html & " <tr >"
                 html = html & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Description").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Description").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Conditions").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Conditions").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Conditions").Value) & "</td>"
                 html = html & " </tr>"
             End If
+            POO = ""
             If Rs.Fields("DateFrom").Value.ToString <> "" Then
                 POO = Rs.Fields("DateFrom").Value
             End If
@@ -691,21 +699,21 @@ Module ScheduleA
             html = html & " <td width='2%' valign='top'><b>:</b></td>"
             html = html & " <td width='73%' valign='top'>" & POO & "</td>"
             html = html & " </tr>"
-            If Len(Trim(Rs.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Notification").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Notification").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Comments").Value & "")) <> 0 Then
                 html = html & " <tr>"
                 html = html & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 html = html & " <td width='2%' valign='top'><b>:</b></td>"
                 html = html & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Comments").Value) & "</td>"
                 html = html & " </tr>"
             End If
-            If Len(Trim(Rs.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(Rs.Fields("Popup").Value & "")) <> 0 Then
                 html = html & " <tr > "
                 html = html & " <td width='30%' valign='top' ><b>Note</b></td>"
                 html = html & " <td width='1%' valign='top' ><b>:</b></td>"
@@ -718,6 +726,7 @@ Module ScheduleA
             Rs.Close()
             Rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -50,6 +50,8 @@ Module ScheduleB
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub
 
@@ -83,13 +85,15 @@ Module ScheduleB
         rs.CursorType = 3 'adOpenStatic
         rs.LockType = 4 'adLockBatchOptimistic
 
-        rs.Open(strSQL, cn)
+        Try
+            rs.Open(strSQL, cn)
 
-        ' Detaching the connection works only because the client cursor was set above. The
-        ' recordset keeps its rows after cn.Close, and the paging below relies on that.
-        rs.ActiveConnection = Nothing
-
-        cn.Close()
+            ' Detaching the connection works only because the client cursor was set above. The
+            ' recordset keeps its rows after cn.Close, and the paging below relies on that.
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         'resetting the recordset object because of paging
         'seperate recordset object for normal page and search page
@@ -107,7 +111,7 @@ Module ScheduleB
             htmlDESC &= " <html> "
             htmlDESC &= " <Head>"
             htmlDESC &= " <title> Mega Search List </title>"
-            htmlDESC &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            htmlDESC &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             htmlDESC &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
             htmlDESC &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             htmlDESC &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -120,7 +124,7 @@ Module ScheduleB
             htmlDESC &= " <html> "
             htmlDESC &= " <Head>"
             htmlDESC &= " <title> Schedule B List </title>"
-            htmlDESC &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            htmlDESC &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             htmlDESC &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
             htmlDESC &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             htmlDESC &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -357,7 +361,7 @@ Module ScheduleB
             HtmlDESC = " <html>"
             HtmlDESC &= " <Head>"
             HtmlDESC &= " <Title>" & rs1.Fields("ScheduleID").Value & " " & rs1.Fields("Heading").Value & " " & POO & "</title>"
-            HtmlDESC &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            HtmlDESC &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             HtmlDESC &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
             HtmlDESC &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             HtmlDESC &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -372,21 +376,21 @@ Module ScheduleB
             HtmlDESC &= " </table><img src='transparent.gif' width='1' height='10'>"
             'Title information starts here
             HtmlDESC &= "<table width='100%' border='0' cellspacing='0' class=midtable>"
-            If Len(Trim(rs1.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("ScheduleID").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
                 HtmlDESC &= " <td width='73%' valign='top'>" & rs1.Fields("ScheduleID").Value & "</td>"
                 HtmlDESC &= " </tr>"
             End If
-            If Len(Trim(rs1.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Heading").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr class=highlight>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
                 HtmlDESC &= " <td width='73%' valign='top'>" & rs1.Fields("Heading").Value & "</td>"
                 HtmlDESC &= " </tr>"
             End If
-            If Len(Trim(rs1.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Description").Value.ToString)) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -395,14 +399,14 @@ Module ScheduleB
             End If
 
 
-            If Len(Trim(rs1.Fields("RateOFSalesTAx").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("RateOFSalesTAx").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
                 HtmlDESC &= " <td width='73%' valign='top'>" & rs1.Fields("RateOFSalesTAx").Value & "</td>"
                 HtmlDESC &= " </tr>"
             End If
-            If Len(Trim(rs1.Fields("RateOFPurchaseTAx").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("RateOFPurchaseTAx").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -418,7 +422,7 @@ Module ScheduleB
             HtmlDESC &= " </tr>"
 
 
-            If Len(Trim(rs1.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Notification").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -426,7 +430,7 @@ Module ScheduleB
                 HtmlDESC &= " </tr>"
             End If
 
-            If Len(Trim(rs1.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs1.Fields("Comments").Value.ToString)) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -534,6 +538,7 @@ Module ScheduleB
                 frmExplorer.WebBrowser.Navigate(HtmlFile)
             End If
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -566,6 +571,8 @@ Module ScheduleB
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub
 
@@ -596,7 +603,7 @@ Module ScheduleB
             cn.Close()
             hist &= "<html>"
             hist &= "<Head>"
-            hist &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            hist &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             hist &= " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             hist &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             hist &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -610,21 +617,21 @@ Module ScheduleB
             For i = 0 To rs.RecordCount - 1
                 ' notecnt is set to 0 before each entry's text passes through replaceNote.
                 notecnt = 0
-                If Len(Trim(rs.Fields("ScheduleID").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("ScheduleID").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
                     hist &= " <td width='73%' valign='top'>" & rs.Fields("ScheduleID").Value & "</td>"
                     hist &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Heading").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Heading").Value & "")) <> 0 Then
                     hist &= " <tr class=highlight>"
                     hist &= " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
                     hist &= " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Heading").Value) & "</td>"
                     hist &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -632,14 +639,14 @@ Module ScheduleB
                     hist &= " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields("RateOFSalesTAx").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("RateOFSalesTAx").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
                     hist &= " <td width='73%' valign='top'>" & rs.Fields("RateOFSalesTAx").Value & "</td>"
                     hist &= " </tr>"
                 End If
-                If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -663,7 +670,7 @@ Module ScheduleB
                 hist = hist + " <td width='73%' valign='top'>" & POO & "</td>"
                 hist &= " </tr>"
 
-                If Len(Trim(rs.Fields("Notification").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Notification").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -671,7 +678,7 @@ Module ScheduleB
                     hist &= " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -679,7 +686,7 @@ Module ScheduleB
                     hist &= " </tr>"
                 End If
 
-                If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+                If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                     hist &= " <tr>"
                     hist &= " <td width='25%' class=left valign='top'><b>Notes</b></td>"
                     hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -706,6 +713,7 @@ Module ScheduleB
         Catch ex As Exception
             Throw ex
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -737,21 +745,21 @@ Module ScheduleB
             hist &= " <tr>"
             hist &= " <td colspan=3><b><u>SCHEDULE - 'B'</u></b></td>"
             hist &= " </tr>"
-            If Len(Trim(rs.Fields("ScheduleID").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("ScheduleID").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
                 hist &= " <td width='73%' valign='top'>" & rs.Fields("ScheduleID").Value & "</td>"
                 hist &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Heading").Value & "")) <> 0 Then
                 hist &= " <tr class=highlight>"
                 hist &= " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
                 hist &= " <td width='73%' valign='top'>" & replaceNote(rs.Fields("Heading").Value) & "</td>"
                 hist &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("Description").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Description").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -759,14 +767,14 @@ Module ScheduleB
                 hist &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("RateOFSalesTAx").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("RateOFSalesTAx").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
                 hist &= " <td width='73%' valign='top'>" & rs.Fields("RateOFSalesTAx").Value & "</td>"
                 hist &= " </tr>"
             End If
-            If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -790,7 +798,7 @@ Module ScheduleB
             hist = hist + " <td width='73%' valign='top'>" & POO & "</td>"
             hist &= " </tr>"
 
-            If Len(Trim(rs.Fields("Notification").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Notification").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -798,7 +806,7 @@ Module ScheduleB
                 hist &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Comments").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -806,7 +814,7 @@ Module ScheduleB
                 hist &= " </tr>"
             End If
 
-            If Len(Trim(rs.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rs.Fields("Popup").Value & "")) <> 0 Then
                 hist &= " <tr>"
                 hist &= " <td width='25%' class=left valign='top'><b>Notes</b></td>"
                 hist &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -824,6 +832,7 @@ Module ScheduleB
             rs = Nothing
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
         Return sTemp

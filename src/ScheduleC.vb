@@ -33,8 +33,11 @@ Module ScheduleC
             sw = New StreamWriter(fhandle, System.Text.Encoding.Default)
             ' The page is written in full and the writer closed before Navigate, so the browser
             ' reads the complete file.
-            sw.Write(makeHTMLScheduleC(1))
-            sw.Close()
+            Try
+                sw.Write(makeHTMLScheduleC(1))
+            Finally
+                sw.Close()
+            End Try
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleCHome.html")
             Else
@@ -63,8 +66,11 @@ Module ScheduleC
 
             Dim sw As StreamWriter
             sw = New StreamWriter(fhandle, System.Text.Encoding.Default)
-            sw.Write(makeHTMLScheduleC(idName))
-            sw.Close()
+            Try
+                sw.Write(makeHTMLScheduleC(idName))
+            Finally
+                sw.Close()
+            End Try
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleCHome.html")
             Else
@@ -103,7 +109,12 @@ Module ScheduleC
         rsList.CursorLocation = CursorLocationEnum.adUseClient
         rsList.CursorType = CursorTypeEnum.adOpenDynamic
         rsList.LockType = LockTypeEnum.adLockOptimistic
-        rsList.Open(strSQL, cn)
+        Try
+            rsList.Open(strSQL, cn)
+        Catch
+            cn.Close()
+            Throw
+        End Try
 
         ' Detaching before cn.Close keeps the rows readable after the shared connection is closed.
         rsList.ActiveConnection = Nothing
@@ -122,7 +133,7 @@ Module ScheduleC
             html = html & " <html> "
             html = html & " <Head>"
             html = html & " <title> Mega Search List </title>"
-            html = html + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            html = html + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             html = html & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             html = html & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             html = html & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -134,7 +145,7 @@ Module ScheduleC
             html = html & " <html> "
             html = html & " <Head>"
             html = html & " <title> Schedule C List </title>"
-            html = html + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            html = html + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             html = html & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             html = html & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             html = html & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -365,7 +376,12 @@ Module ScheduleC
         RsParent.CursorLocation = CursorLocationEnum.adUseClient
         RsParent.CursorType = CursorTypeEnum.adOpenDynamic
         RsParent.LockType = LockTypeEnum.adLockOptimistic
-        RsParent.Open(strSQL, cn)
+        Try
+            RsParent.Open(strSQL, cn)
+        Catch
+            cn.Close()
+            Throw
+        End Try
         RsParent.ActiveConnection = Nothing
         cn.Close()
 
@@ -386,7 +402,7 @@ Module ScheduleC
         strQuestions = " <html>"
         strQuestions = strQuestions & " <Head>"
         strQuestions = strQuestions & " <Title>" & RsParent.Fields("ScheduleID").Value & " " & RsParent.Fields("Heading").Value & " " & POO & "</title>"
-        strQuestions = strQuestions + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strQuestions = strQuestions + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         strQuestions = strQuestions & " <link rel='stylesheet' href='ss.css' type='text/css'>"
         strQuestions = strQuestions & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         strQuestions = strQuestions & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -406,21 +422,21 @@ Module ScheduleC
         'Add Header Section
         strQuestions = strQuestions & "<table width='100%' border='0' cellspacing='0' class=midtable>"
 
-        If Not Len(Trim(RsParent.Fields("ScheduleID").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("ScheduleID").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
             strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("ScheduleID").Value & "</td>"
             strQuestions = strQuestions & " </tr>"
         End If
-        If Not Len(Trim(RsParent.Fields("Heading").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Heading").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr class=highlight>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
             strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("Heading").Value & "</td>"
             strQuestions = strQuestions & " </tr>"
         End If
-        If Not Len(Trim(RsParent.Fields("Description").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Description").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Description</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -429,7 +445,7 @@ Module ScheduleC
         End If
 
 
-        If Not Len(Trim(RsParent.Fields("RateOFSalesTAx").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("RateOFSalesTAx").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -437,7 +453,7 @@ Module ScheduleC
             strQuestions = strQuestions & " </tr>"
         End If
 
-        If Not Len(Trim(RsParent.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -454,7 +470,7 @@ Module ScheduleC
         strQuestions = strQuestions & " </tr>"
 
 
-        If Not Len(Trim(RsParent.Fields("Notification").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Notification").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>References</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -462,7 +478,7 @@ Module ScheduleC
             strQuestions = strQuestions & " </tr>"
         End If
 
-        If Not Len(Trim(RsParent.Fields("Comments").Value)) = 0 Then
+        If Not Len(Trim(RsParent.Fields("Comments").Value & "")) = 0 Then
             strQuestions = strQuestions & " <tr>"
             strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
@@ -489,7 +505,12 @@ Module ScheduleC
         RsOther.CursorLocation = CursorLocationEnum.adUseClient
         RsOther.CursorType = CursorTypeEnum.adOpenDynamic
         RsOther.LockType = LockTypeEnum.adLockOptimistic
-        RsOther.Open(str, cn)
+        Try
+            RsOther.Open(str, cn)
+        Catch
+            cn.Close()
+            Throw
+        End Try
         RsOther.ActiveConnection = Nothing
         cn.Close()
 
@@ -532,11 +553,13 @@ Module ScheduleC
             RsOther.MoveNext()
             strQuestions = strQuestions & " </tr>"
         Next
-        strQuestions = strQuestions & " <tr>"
-        strQuestions = strQuestions & " <td><img src='transparent.gif' width='1' height='5'></td>"
-        strQuestions = strQuestions & " </tr>"
+        If RsOther.RecordCount > 0 Then
+            strQuestions = strQuestions & " <tr>"
+            strQuestions = strQuestions & " <td><img src='transparent.gif' width='1' height='5'></td>"
+            strQuestions = strQuestions & " </tr>"
 
-        strQuestions = strQuestions & " </table>"
+            strQuestions = strQuestions & " </table>"
+        End If
 
         'Print out nav bar on bottom if needed
         strQuestions = strQuestions & "<img src='transparent.gif' width='1' height='10'>"
@@ -606,7 +629,7 @@ Module ScheduleC
             cn.Close()
             strSC = strSC & "<html>"
             strSC = strSC & "<Head>"
-            strSC = strSC & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strSC = strSC & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             strSC = strSC & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             strSC = strSC & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strSC = strSC & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -622,14 +645,14 @@ Module ScheduleC
                 ' notecnt restarts at 0 for each entry before replaceNote runs on that entry's
                 ' fields.
                 notecnt = 0
-                If Not Len(Trim(Rs.Fields("ScheduleID").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("ScheduleID").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
                     strSC = strSC & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                     strSC = strSC & " </tr>"
                 End If
-                If Not Len(Trim(Rs.Fields("Heading").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Heading").Value & "")) = 0 Then
                     strSC = strSC & " <tr class=highlight>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -638,7 +661,7 @@ Module ScheduleC
                     strSC = strSC & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                     strSC = strSC & " </tr>"
                 End If
-                If Not Len(Trim(Rs.Fields("Description").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Description").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -647,7 +670,7 @@ Module ScheduleC
                 End If
 
 
-                If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -656,7 +679,7 @@ Module ScheduleC
 
                 End If
 
-                If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -683,7 +706,7 @@ Module ScheduleC
                 strSC = strSC & " <td width='73%' valign='top'>" & POO & "</td>"
                 strSC = strSC & " </tr>"
 
-                If Not Len(Trim(Rs.Fields("Notification").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Notification").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -691,7 +714,7 @@ Module ScheduleC
                     strSC = strSC & " </tr>"
                 End If
 
-                If Not Len(Trim(Rs.Fields("Comments").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Comments").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -699,7 +722,7 @@ Module ScheduleC
                     strSC = strSC & " </tr>"
                 End If
 
-                If Not Len(Trim(Rs.Fields("Popup").Value)) = 0 Then
+                If Not Len(Trim(Rs.Fields("Popup").Value & "")) = 0 Then
                     strSC = strSC & " <tr>"
                     strSC = strSC & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -729,6 +752,7 @@ Module ScheduleC
             Throw
 
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
     End Function
@@ -770,21 +794,21 @@ Module ScheduleC
             strSC = strSC & "  "
 
 
-            If Not Len(Trim(Rs.Fields("ScheduleID").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("ScheduleID").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
                 strSC = strSC & " <td width='73%' valign='top'>" & Rs.Fields("ScheduleID").Value & "</td>"
                 strSC = strSC & " </tr>"
             End If
-            If Not Len(Trim(Rs.Fields("Heading").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Heading").Value & "")) = 0 Then
                 strSC = strSC & " <tr class=highlight>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
                 strSC = strSC & " <td width='73%' valign='top'>" & replaceNote(Rs.Fields("Heading").Value) & "</td>"
                 strSC = strSC & " </tr>"
             End If
-            If Not Len(Trim(Rs.Fields("Description").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Description").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -793,7 +817,7 @@ Module ScheduleC
             End If
 
 
-            If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -802,7 +826,7 @@ Module ScheduleC
 
             End If
 
-            If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -829,7 +853,7 @@ Module ScheduleC
             strSC = strSC & " <td width='73%' valign='top'>" & POO & "</td>"
             strSC = strSC & " </tr>"
 
-            If Not Len(Trim(Rs.Fields("Notification").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Notification").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -837,7 +861,7 @@ Module ScheduleC
                 strSC = strSC & " </tr>"
             End If
 
-            If Not Len(Trim(Rs.Fields("Comments").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Comments").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -845,7 +869,7 @@ Module ScheduleC
                 strSC = strSC & " </tr>"
             End If
 
-            If Not Len(Trim(Rs.Fields("Popup").Value)) = 0 Then
+            If Not Len(Trim(Rs.Fields("Popup").Value & "")) = 0 Then
                 strSC = strSC & " <tr>"
                 strSC = strSC & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strSC = strSC & " <td width='2%' valign='top'><b>:</b></td>"
@@ -863,6 +887,7 @@ Module ScheduleC
             Rs = Nothing
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

@@ -15,6 +15,7 @@ Module ScheduleD
     Public Sub ScheduleDLoad()
         Try
             Dim strstyle1 As Object
+            Dim pageHTML As String = makeHTMLScheduleD(1, 0)
             ' A startup path of length 3 is a drive root such as "C:\", which already ends in a
             ' backslash. Every other path needs the separator added.
             If Application.StartupPath.Length = 3 Then
@@ -28,7 +29,7 @@ Module ScheduleD
             ' Encoding.Default writes in the system ANSI code page. The page head declares
             ' windows-1252.
             Dim sw5 As New StreamWriter(strstyle1, System.Text.Encoding.Default)
-            sw5.Write(makeHTMLScheduleD(1, 0))
+            sw5.Write(pageHTML)
             sw5.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleDHome.html")
@@ -46,6 +47,7 @@ Module ScheduleD
     Public Sub ScheduleDNavigation(ByVal idName As Integer)
         Try
             Dim strstyle1 As Object
+            Dim pageHTML As String = makeHTMLScheduleD(idName, 0)
             If Application.StartupPath.Length = 3 Then
                 strstyle1 = New FileStream(Application.StartupPath & "HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
             Else
@@ -54,7 +56,7 @@ Module ScheduleD
 
             Dim sw5 As New StreamWriter(strstyle1, System.Text.Encoding.Default)
             ' Writes page idName of the list to the same file that ScheduleDLoad uses.
-            sw5.Write(makeHTMLScheduleD(idName, 0))
+            sw5.Write(pageHTML)
             sw5.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\ScheduleDHome.html")
@@ -94,12 +96,15 @@ Module ScheduleD
         rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rs.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rs.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rs.Open(tempSql, cn)
-        ' The client-side cursor lets the recordset stay usable after it is detached here and the
-        ' connection is closed. It also makes RecordCount, PageCount and AbsolutePage available
-        ' for paging.
-        rs.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            rs.Open(tempSql, cn)
+            ' The client-side cursor lets the recordset stay usable after it is detached here and the
+            ' connection is closed. It also makes RecordCount, PageCount and AbsolutePage available
+            ' for paging.
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         ' With fromSearch 1, no html or head markup is written, so the result begins with the
         ' heading table. With 0 and 2, a full page head is written first.
@@ -116,7 +121,7 @@ Module ScheduleD
             makeHTMLScheduleD = makeHTMLScheduleD & " <html> "
             makeHTMLScheduleD = makeHTMLScheduleD & " <Head>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <title> Mega Search List </title>"
-            makeHTMLScheduleD = makeHTMLScheduleD & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            makeHTMLScheduleD = makeHTMLScheduleD & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -129,7 +134,7 @@ Module ScheduleD
             makeHTMLScheduleD = makeHTMLScheduleD & " <html> "
             makeHTMLScheduleD = makeHTMLScheduleD & " <Head>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <title> Schedule D List </title>"
-            makeHTMLScheduleD = makeHTMLScheduleD & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            makeHTMLScheduleD = makeHTMLScheduleD & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             makeHTMLScheduleD = makeHTMLScheduleD & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -367,12 +372,16 @@ Module ScheduleD
         rs1.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rs1.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rs1.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rs1.Open(tempSql, cn)
-        rs1.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            rs1.Open(tempSql, cn)
+            rs1.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         ' If no Schedule D row has this ID, the recordset is at EOF and reading Fields raises an
         ' error.
+        POO = ""
         If rs1.Fields("DateFrom").Value.ToString <> "" Then POO = rs1.Fields("DateFrom").Value
         If rs1.Fields("TillDate").Value = False Then
             POO = POO & " - " & rs1.Fields("DateTo").Value
@@ -383,7 +392,7 @@ Module ScheduleD
         tempHTML = " <html>"
         tempHTML = tempHTML & " <Head>"
         tempHTML = tempHTML & " <Title>" & rs1.Fields("ScheduleID").Value & " " & rs1.Fields("Heading").Value & " " & POO & "</title>"
-        tempHTML = tempHTML & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        tempHTML = tempHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         tempHTML = tempHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
         tempHTML = tempHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         tempHTML = tempHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -400,7 +409,7 @@ Module ScheduleD
 
         ' The length of the trimmed text acts as the condition. Fields that are empty or only
         ' whitespace get no row.
-        If VB.Len(VB.Trim(rs1.Fields("ScheduleID").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("ScheduleID").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -410,7 +419,7 @@ Module ScheduleD
 
         ' Heading goes into the detail page as stored, without replaceNote, unlike the history
         ' pages.
-        If VB.Len(VB.Trim(rs1.Fields("Heading").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Heading").Value & "")) Then
             tempHTML = tempHTML & " <tr class=highlight>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -418,7 +427,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("Description").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Description").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -426,7 +435,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("RateOFSalesTAx").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("RateOFSalesTAx").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -434,7 +443,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("RateOFPurchaseTAx").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("RateOFPurchaseTAx").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -449,7 +458,7 @@ Module ScheduleD
         tempHTML = tempHTML & " <td width='73%' valign='top'>" & POO & "</td>"
         tempHTML = tempHTML & " </tr>"
 
-        If VB.Len(VB.Trim(rs1.Fields("Notification").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Notification").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -457,7 +466,7 @@ Module ScheduleD
             tempHTML = tempHTML & " </tr>"
         End If
 
-        If VB.Len(VB.Trim(rs1.Fields("Comments").Value)) Then
+        If VB.Len(VB.Trim(rs1.Fields("Comments").Value & "")) Then
             tempHTML = tempHTML & " <tr>"
             tempHTML = tempHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             tempHTML = tempHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -484,9 +493,12 @@ Module ScheduleD
         rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         rs.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         rs.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        rs.Open(tempSql, cn)
-        rs.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            rs.Open(tempSql, cn)
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
         ' Cleared so the related-period links do not start from the main entry's period text.
         POO = ""
 
@@ -505,6 +517,7 @@ Module ScheduleD
 
         For i = 0 To rs.RecordCount - 1
             tempHTML = tempHTML & " <tr>"
+            POO = ""
             If (rs.Fields("DateFrom").Value).ToString <> "" Then POO = rs.Fields("DateFrom").Value
             If rs.Fields("TillDate").Value = False Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
@@ -594,7 +607,7 @@ Module ScheduleD
             ' prints with fixed fonts.
             ScheduleDHistoryTemp = ScheduleDHistoryTemp & "<html>"
             ScheduleDHistoryTemp = ScheduleDHistoryTemp & "<Head>"
-            ScheduleDHistoryTemp = ScheduleDHistoryTemp & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            ScheduleDHistoryTemp = ScheduleDHistoryTemp & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
             ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -610,7 +623,7 @@ Module ScheduleD
             For i = 0 To rs.RecordCount - 1
                 ' notecnt is reset to 0 before each entry's fields pass through replaceNote.
                 notecnt = 0
-                If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -618,7 +631,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("Heading").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Heading").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr class=highlight>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -628,7 +641,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("Description").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Description").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -636,7 +649,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -644,7 +657,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -653,6 +666,7 @@ Module ScheduleD
                 End If
 
                 ' Same period format as the list: "DateFrom - DateTo" or "DateFrom - Till Date".
+                POO = ""
                 If (rs.Fields("DateFrom").Value).ToString <> "" Then POO = rs.Fields("DateFrom").Value
                 If rs.Fields("TillDate").Value = False Then
                     POO = POO & " - " & rs.Fields("DateTo").Value
@@ -666,7 +680,7 @@ Module ScheduleD
                 ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='73%' valign='top'>" & POO & "</td>"
                 ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
 
-                If VB.Len(VB.Trim(rs.Fields("Notification").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Notification").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -674,7 +688,7 @@ Module ScheduleD
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " </tr>"
                 End If
 
-                If VB.Len(VB.Trim(rs.Fields("Comments").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Comments").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -683,7 +697,7 @@ Module ScheduleD
                 End If
 
                 ' Popup text is emitted as stored and does not go through replaceNote.
-                If VB.Len(VB.Trim(rs.Fields("Popup").Value)) Then
+                If VB.Len(VB.Trim(rs.Fields("Popup").Value & "")) Then
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <tr>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     ScheduleDHistoryTemp = ScheduleDHistoryTemp & " <td width='2%' valign='top'><b>:</b></td>"
@@ -708,6 +722,7 @@ Module ScheduleD
         Catch ex As Exception
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
         End Try
     End Function
 
@@ -746,7 +761,7 @@ Module ScheduleD
             ScheduleDHistory = ScheduleDHistory & " </tr>"
             ScheduleDHistory = ScheduleDHistory & "  "
 
-            If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("ScheduleID").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -754,7 +769,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Heading").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Heading").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr class=highlight>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -762,7 +777,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Description").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Description").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -770,7 +785,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("RateOFSalesTAx").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -778,7 +793,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("RateOFPurchaseTAx").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -787,6 +802,7 @@ Module ScheduleD
             End If
 
             ' The period is built the same way as on the list and detail pages.
+            POO = ""
             If (rs.Fields("DateFrom").Value).ToString <> "" Then POO = rs.Fields("DateFrom").Value
             If rs.Fields("TillDate").Value = False Then
                 POO = POO & " - " & rs.Fields("DateTo").Value
@@ -800,7 +816,7 @@ Module ScheduleD
             ScheduleDHistory = ScheduleDHistory & " <td width='73%' valign='top'>" & POO & "</td>"
             ScheduleDHistory = ScheduleDHistory & " </tr>"
 
-            If VB.Len(VB.Trim(rs.Fields("Notification").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Notification").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -808,7 +824,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Comments").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Comments").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -816,7 +832,7 @@ Module ScheduleD
                 ScheduleDHistory = ScheduleDHistory & " </tr>"
             End If
 
-            If VB.Len(VB.Trim(rs.Fields("Popup").Value)) Then
+            If VB.Len(VB.Trim(rs.Fields("Popup").Value & "")) Then
                 ScheduleDHistory = ScheduleDHistory & " <tr>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 ScheduleDHistory = ScheduleDHistory & " <td width='2%' valign='top'><b>:</b></td>"
@@ -835,6 +851,7 @@ Module ScheduleD
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function

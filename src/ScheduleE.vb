@@ -19,6 +19,7 @@ Module ScheduleE
 
 
         Try
+            Dim strPage As String = makeHTMLScheduleE(1)
             ' A StartupPath of three characters is a drive root such as "C:\", which already ends
             ' in a backslash. Any other path needs one added before "HTML".
             If Application.StartupPath.Length = 3 Then
@@ -30,7 +31,7 @@ Module ScheduleE
             objStr = New StreamWriter(objFs, System.Text.Encoding.Default)
             ' StreamWriter uses Encoding.Default, the machine's ANSI code page. That matches the
             ' windows-1252 meta tag only where that is the system code page.
-            objStr.Write(makeHTMLScheduleE(1))
+            objStr.Write(strPage)
             'Close the Output Stream 
             objStr.Close()
             If Application.StartupPath.Length = 3 Then
@@ -59,6 +60,7 @@ Module ScheduleE
 
 
         Try
+            Dim strPage As String = makeHTMLScheduleE(idName)
             If Application.StartupPath.Length = 3 Then
                 objFs = New FileStream(Application.StartupPath & "HTML\ScheduleEHome.html", FileMode.Create, FileAccess.Write)
             Else
@@ -66,7 +68,7 @@ Module ScheduleE
             End If
             'Open the HTML document. 
             objStr = New StreamWriter(objFs, System.Text.Encoding.Default)
-            objStr.Write(makeHTMLScheduleE(idName))
+            objStr.Write(strPage)
             'Close the Output Stream 
             objStr.Close()
             If Application.StartupPath.Length = 3 Then
@@ -114,11 +116,14 @@ Module ScheduleE
         rs.CursorLocation = CursorLocationEnum.adUseClient
         rs.CursorType = CursorTypeEnum.adOpenDynamic
         rs.LockType = LockTypeEnum.adLockOptimistic
-        ' Open the Recordset
-        rs.Open(strSQL, cn)
-        ' Disconnect the Recordset
-        rs.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            ' Open the Recordset
+            rs.Open(strSQL, cn)
+            ' Disconnect the Recordset
+            rs.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
 
         ' 0 builds the main list, 1 the search list and 2 the mega-search list. Any other value
@@ -136,7 +141,7 @@ Module ScheduleE
             res = res & " <html> "
             res = res & " <Head>"
             res = res & " <title> Mega Search List </title>"
-            res = res & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            res = res & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
             res = res & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             res = res & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             res = res & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -148,7 +153,7 @@ Module ScheduleE
             res = res & " <Head>"
             res = res & " <title> Schedule E List </title>"
 
-            res = res & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            res = res & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             res = res & " <link rel='stylesheet' href='ss.css' type='text/css'>"
             res = res & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -407,13 +412,17 @@ Module ScheduleE
         rsMain.CursorLocation = CursorLocationEnum.adUseClient
         rsMain.CursorType = CursorTypeEnum.adOpenDynamic
         rsMain.LockType = LockTypeEnum.adLockOptimistic
-        ' Open the Recordset
-        rsMain.Open(strRS, cn)
-        ' Disconnect the Recordset
-        rsMain.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            ' Open the Recordset
+            rsMain.Open(strRS, cn)
+            ' Disconnect the Recordset
+            rsMain.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         'Prepare Period of Operation String
+        POO = ""
         If Not rsMain.Fields("DateFrom").Value.ToString = "" Then
             POO = rsMain.Fields("DateFrom").Value
         End If
@@ -431,7 +440,7 @@ Module ScheduleE
         strHtml = strHtml & " <Title>" & rsMain.Fields("ScheduleID").Value & " " & rsMain.Fields("Heading").Value & " " & POO & "</title>"
         strHtml = strHtml & " <link rel='stylesheet' href='ss.css' type='text/css'>"
 
-        strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
         strHtml = strHtml & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
         strHtml = strHtml & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -452,7 +461,7 @@ Module ScheduleE
         ' Main Body
         strHtml = strHtml & "<table width='100%' border='0' cellspacing='0' class=midtable>"
         ' Heading 
-        If Not Len(Trim(rsMain.Fields("ScheduleID").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("ScheduleID").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -460,7 +469,7 @@ Module ScheduleE
             strHtml = strHtml & " </tr>"
         End If
 
-        If Not Len(Trim(rsMain.Fields("Heading").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Heading").Value & "")) = 0 Then
             strHtml = strHtml & " <tr class=highlight>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -469,7 +478,7 @@ Module ScheduleE
         End If
 
         ' Description if any
-        If Not Len(Trim(rsMain.Fields("Description").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Description").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Description</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -477,14 +486,14 @@ Module ScheduleE
             strHtml = strHtml & " </tr>"
         End If
 
-        If Not Len(Trim(rsMain.Fields("RateOFSalesTAx").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("RateOFSalesTAx").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
             strHtml = strHtml & " <td width='73%' valign='top'>" & rsMain.Fields("RateOFSalesTAx").Value & "</td>"
             strHtml = strHtml & " </tr>"
         End If
-        If Not Len(Trim(rsMain.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -499,14 +508,14 @@ Module ScheduleE
         strHtml = strHtml & " <td width='73%' valign='top'>" & POO & "</td>"
         strHtml = strHtml & " </tr>"
 
-        If Not Len(Trim(rsMain.Fields("Notification").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Notification").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>References</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
             strHtml = strHtml & " <td width='73%' valign='top'>" & rsMain.Fields("Notification").Value & "</td>"
             strHtml = strHtml & " </tr>"
         End If
-        If Not Len(Trim(rsMain.Fields("Comments").Value)) = 0 Then
+        If Not Len(Trim(rsMain.Fields("Comments").Value & "")) = 0 Then
             strHtml = strHtml & " <tr>"
             strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
             strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -534,11 +543,14 @@ Module ScheduleE
         rsLoop.CursorLocation = CursorLocationEnum.adUseClient
         rsLoop.CursorType = CursorTypeEnum.adOpenDynamic
         rsLoop.LockType = LockTypeEnum.adLockOptimistic
-        ' Open the Recordset
-        rsLoop.Open(strtmpSql, cn)
-        ' Disconnect the Recordset
-        rsLoop.ActiveConnection = Nothing
-        cn.Close()
+        Try
+            ' Open the Recordset
+            rsLoop.Open(strtmpSql, cn)
+            ' Disconnect the Recordset
+            rsLoop.ActiveConnection = Nothing
+        Finally
+            cn.Close()
+        End Try
 
         ' Cleared so the detail period above does not become the first link's prefix.
         POO = ""
@@ -558,6 +570,7 @@ Module ScheduleE
             strHtml = strHtml & " <tr>"
 
 
+            POO = ""
             If Not rsLoop.Fields("DateFrom").Value.ToString = "" Then
                 POO = rsLoop.Fields("DateFrom").Value
             End If
@@ -665,7 +678,7 @@ Module ScheduleE
             strHtml = strHtml & "<html>"
             strHtml = strHtml & "<Head>"
 
-            strHtml = strHtml & "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHtml = strHtml & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             ' Styles are written inline, and this page links no ss.css.
             strHtml = strHtml & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
@@ -683,7 +696,7 @@ Module ScheduleE
                 ' ScheduleEHistory resets it only once per call.
                 notecnt = 0
 
-                If Not Len(Trim(rsTempList.Fields("ScheduleID").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("ScheduleID").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -691,7 +704,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("Heading").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Heading").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr class=highlight>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -700,7 +713,7 @@ Module ScheduleE
                 End If
 
                 ' Description if any
-                If Not Len(Trim(rsTempList.Fields("Description").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Description").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -708,7 +721,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -716,7 +729,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -724,6 +737,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
+                POO = ""
                 If Not rsTempList.Fields("DateFrom").Value.ToString = "" Then
                     POO = rsTempList.Fields("DateFrom").Value
                 End If
@@ -741,7 +755,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
 
 
-                If Not Len(Trim(rsTempList.Fields("Notification").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Notification").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>References</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -749,7 +763,7 @@ Module ScheduleE
                     strHtml = strHtml & " </tr>"
                 End If
 
-                If Not Len(Trim(rsTempList.Fields("Comments").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Comments").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -759,7 +773,7 @@ Module ScheduleE
 
                 ' The Popup text goes out unchanged, unlike the Heading, Description, Notification
                 ' and Comments fields, which pass through replaceNote.
-                If Not Len(Trim(rsTempList.Fields("Popup").Value)) = 0 Then
+                If Not Len(Trim(rsTempList.Fields("Popup").Value & "")) = 0 Then
                     strHtml = strHtml & " <tr>"
                     strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                     strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -787,6 +801,7 @@ Module ScheduleE
 
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 
@@ -836,7 +851,7 @@ Module ScheduleE
             strHtml = strHtml & " <td colspan=3><b><u> SCHEDULE - 'E' </u> </b></td>"
             strHtml = strHtml & " </tr>"
             strHtml = strHtml & "  "
-            If Not Len(Trim(rsTempList.Fields("ScheduleID").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("ScheduleID").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -844,7 +859,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("Heading").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Heading").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr class=highlight>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -853,7 +868,7 @@ Module ScheduleE
             End If
 
             ' Description if any
-            If Not Len(Trim(rsTempList.Fields("Description").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Description").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -861,7 +876,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("RateOFSalesTAx").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -869,7 +884,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -877,6 +892,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
+            POO = ""
             If Not rsTempList.Fields("DateFrom").Value.ToString = "" Then
                 POO = rsTempList.Fields("DateFrom").Value
             End If
@@ -894,7 +910,7 @@ Module ScheduleE
             strHtml = strHtml & " </tr>"
 
 
-            If Not Len(Trim(rsTempList.Fields("Notification").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Notification").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -903,7 +919,7 @@ Module ScheduleE
             End If
 
             ' Show comments if any
-            If Not Len(Trim(rsTempList.Fields("Comments").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Comments").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -911,7 +927,7 @@ Module ScheduleE
                 strHtml = strHtml & " </tr>"
             End If
 
-            If Not Len(Trim(rsTempList.Fields("Popup").Value)) = 0 Then
+            If Not Len(Trim(rsTempList.Fields("Popup").Value & "")) = 0 Then
                 strHtml = strHtml & " <tr>"
                 strHtml = strHtml & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHtml = strHtml & " <td width='2%' valign='top'><b>:</b></td>"
@@ -934,6 +950,7 @@ Module ScheduleE
 
             Throw
         Finally
+            If cn.State = 1 Then cn.Close()
 
         End Try
 

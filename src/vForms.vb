@@ -23,6 +23,7 @@ Module vForms
     Public Sub RFormsLoad()
         Try
             Dim MyStreamFile As Object
+            Dim strPage As String = makeHTMLVForms(1, 0)
             ' A path of length 3 is a drive root such as "C:\", which already ends in a separator.
             ' Any other startup path needs one added before "HTML".
             If Application.StartupPath.Length = 3 Then
@@ -33,7 +34,7 @@ Module vForms
             ' Encoding.Default writes with the system ANSI code page, while the page itself
             ' declares windows-1252.
             Dim MyStreamWriter As New StreamWriter(MyStreamFile, System.Text.Encoding.Default)
-            MyStreamWriter.Write(makeHTMLVForms(1, 0))
+            MyStreamWriter.Write(strPage)
             ' The writer is closed before Navigate so the file is completely flushed when the
             ' browser reads it.
             MyStreamWriter.Close()
@@ -50,6 +51,7 @@ Module vForms
     Public Sub RFormNavigation(ByVal idname As String, Optional ByVal fromSearch As Integer = 0, Optional ByVal character As String = "0")
         Try
             Dim MyStreamFile As Object
+            Dim strPage As String = makeHTMLVForms(idname, 0)
             If Application.StartupPath.Length = 3 Then
                 MyStreamFile = New FileStream(Application.StartupPath & "HTML\vFormsHome.html", FileMode.Create, FileAccess.Write)
             Else
@@ -58,7 +60,7 @@ Module vForms
             Dim MyStreamWriter As New StreamWriter(MyStreamFile, System.Text.Encoding.Default)
             ' idname is used as the page number to render. fromSearch is passed as 0, so this
             ' always builds the plain forms list.
-            MyStreamWriter.WriteLine(makeHTMLVForms(idname, 0))
+            MyStreamWriter.WriteLine(strPage)
             MyStreamWriter.Close()
             If Application.StartupPath.Length = 3 Then
                 frmhtml.WebBrowser.Navigate(Application.StartupPath & "HTML\vFormsHome.html")
@@ -123,7 +125,7 @@ Module vForms
                 strHTML &= " <html> "
                 strHTML &= " <Head>"
                 strHTML &= " <title> Mega Search List </title>"
-                strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -135,7 +137,7 @@ Module vForms
                 strHTML &= " <html> "
                 strHTML &= " <Head>"
                 strHTML &= " <title> Forms List </title>"
-                strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
                 strHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
                 strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
                 strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -146,6 +148,7 @@ Module vForms
 
             ' A glPageSize of 0 means everything is shown on one page. The page size becomes the
             ' full record count and pg is forced to 1 whatever was requested.
+            If rs.RecordCount > 0 Then
             If glPageSize <> 0 Then
                 rs.PageSize = glPageSize
             Else
@@ -163,16 +166,9 @@ Module vForms
             Else
                 pageSize = glPageSize
             End If
-
-            strHTML &= " <html> "
-            strHTML &= " <Head>"
-            strHTML &= " <title> Forms List </title>"
-            strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            strHTML &= " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            strHTML &= " </Head>"
-            strHTML &= " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
+            Else
+                pageSize = 0
+            End If
 
             strHTML &= " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
             strHTML &= " <tr>"
@@ -315,6 +311,7 @@ Module vForms
             makeHTMLVForms = strHTML
             Exit Function
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
@@ -344,7 +341,7 @@ Module vForms
 
     ''' <summary>
     ''' Builds and shows the detail page for one form, plus links to the other forms sharing its
-    ''' PID. Any exception is caught and ignored. In that case no file may be written and nothing is
+    ''' PID. Any exception is passed on to the caller. In that case no file may be written and nothing is
     ''' navigated.
     ''' </summary>
     Public Sub ShowVForm(ByVal idName As Long, Optional ByVal fromExplorer As Boolean = False)
@@ -383,7 +380,7 @@ Module vForms
             strHTML &= " <Head>"
             strHTML &= " <title> " & rs.Fields("FormName").Value & " " & rs.Fields("Heading").Value & "</title>"
 
-            strHTML &= "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML &= "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
             strHTML &= " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
             strHTML &= " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
@@ -402,14 +399,14 @@ Module vForms
             strHTML &= "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' These fields are trimmed without a DBNull check. A row whose shown fields are never
             ' Null is assumed.
-            If Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("FormName").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Form No</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML &= " <td width='73%' valign='top'>" & rs.Fields("FormName").Value & "</td>"
                 strHTML &= " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("Heading").Value & "")) = 0 Then
                 strHTML &= " <tr >"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -417,21 +414,21 @@ Module vForms
                 strHTML &= " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("LinkedRule").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML &= " <td width='73%' valign='top'>" & rs.Fields("LinkedRule").Value & "</td>"
                 strHTML &= " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("LinkedAct").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML &= " <td width='73%' valign='top'>" & rs.Fields("LinkedAct").Value & "</td>"
                 strHTML &= " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -439,7 +436,7 @@ Module vForms
                 strHTML &= " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("References").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("References").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -447,7 +444,7 @@ Module vForms
                 strHTML &= " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("Comments").Value & "")) = 0 Then
                 strHTML &= " <tr>"
                 strHTML &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -548,6 +545,8 @@ Module vForms
             End If
 
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
+            Throw
         End Try
 
     End Sub
@@ -584,7 +583,7 @@ Module vForms
             strHTML = strHTML + "<Head>"
 
 
-            strHTML = strHTML + "<div sid='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML = strHTML + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
 
 
             ' Styles are written inline rather than linked from ss.css, so the printable summary
@@ -609,7 +608,7 @@ Module vForms
                 ' would throw. Null and blank fields are both skipped.
                 If Not IsDBNull(rs.Fields("FormName").Value) Then
 
-                    If Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("FormName").Value & "")) = 0 Then
 
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
@@ -622,7 +621,7 @@ Module vForms
                 If Not IsDBNull(rs.Fields("Heading").Value) Then
 
 
-                    If Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("Heading").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr >"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Description</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -632,7 +631,7 @@ Module vForms
                 End If
 
                 If Not IsDBNull(rs.Fields("LinkedRule").Value) Then
-                    If Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("LinkedRule").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -642,7 +641,7 @@ Module vForms
                 End If
 
                 If Not IsDBNull(rs.Fields("LinkedAct").Value) Then
-                    If Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("LinkedAct").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -652,7 +651,7 @@ Module vForms
                 End If
 
                 If Not IsDBNull(rs.Fields("BriefFacts").Value) Then
-                    If Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -663,7 +662,7 @@ Module vForms
 
                 If Not IsDBNull(rs.Fields("References").Value) Then
 
-                    If Not Len(Trim(rs.Fields("References").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("References").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>References</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -672,7 +671,7 @@ Module vForms
                     End If
                 End If
                 If Not IsDBNull(rs.Fields("Comments").Value) Then
-                    If Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("Comments").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -684,7 +683,7 @@ Module vForms
                 ' Popup is printed under the label "Note" on the printable page and is not shown
                 ' on the detail page.
                 If Not IsDBNull(rs.Fields("Popup").Value) Then
-                    If Not Len(Trim(rs.Fields("Popup").Value)) = 0 Then
+                    If Not Len(Trim(rs.Fields("Popup").Value & "")) = 0 Then
                         strHTML = strHTML + " <tr>"
                         strHTML = strHTML + " <td width='25%' class=left valign='top'><b>Note</b></td>"
                         strHTML = strHTML + " <td width='2%' valign='top'><b>:</b></td>"
@@ -709,6 +708,7 @@ Module vForms
 
             Exit Function
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
@@ -741,36 +741,36 @@ Module vForms
             strHTML = strHTML & " <tr>"
             strHTML = strHTML & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
             strHTML = strHTML & " </tr>"
-            ' Unlike vFormsHistoryTemp, fields are trimmed here without a DBNull check.
-            If Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
+            ' As in vFormsHistoryTemp, IsDBNull is tested before Trim, so Null and blank fields are skipped.
+            If Not IsDBNull(rs.Fields("FormName").Value) AndAlso Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("FormName").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("Heading").Value) AndAlso Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
                 strHTML = strHTML & " <tr >"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("Heading").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("LinkedRule").Value) AndAlso Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("LinkedRule").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("LinkedAct").Value) AndAlso Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("LinkedAct").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("BriefFacts").Value) AndAlso Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -778,7 +778,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("References").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("References").Value) AndAlso Not Len(Trim(rs.Fields("References").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -786,7 +786,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("Comments").Value) AndAlso Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -794,7 +794,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not Len(Trim(rs.Fields("Popup").Value)) = 0 Then
+            If Not IsDBNull(rs.Fields("Popup").Value) AndAlso Not Len(Trim(rs.Fields("Popup").Value)) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -810,6 +810,7 @@ Module vForms
 
             Exit Function
         Catch ex As Exception
+            If cn.State = 1 Then cn.Close()
             Throw
         End Try
     End Function
