@@ -68,8 +68,8 @@ Module PForms
     ''' the search recordset and 2 uses the mega search recordset.
     ''' </summary>
     Public Function makeHTMLVFormsP(ByVal pg As Long, Optional ByVal fromSearch As Integer = 0) As String
-        Dim startRec As Integer
-        Dim endRec As Long, quevar As Integer
+        Dim altRow As Integer
+        Dim endRec As Long, i As Integer
         Dim rsF As New ADODB.Recordset
         Dim strData As String
         Dim makeHTMLVFormsPs As String
@@ -214,11 +214,11 @@ Module PForms
                         makeHTMLVFormsPs = makeHTMLVFormsPs & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
                     End If
                     ' Every page number is listed. The current page is bold and has no link.
-                    For quevar = 1 To rsF.PageCount
-                        If quevar <> pg Then
-                            makeHTMLVFormsPs = makeHTMLVFormsPs & " <b><a class=pgnolnk href=" & strData & "?pg=" & quevar & "&searchtype=VFormsP>" & quevar & "</a></b>"
+                    For i = 1 To rsF.PageCount
+                        If i <> pg Then
+                            makeHTMLVFormsPs = makeHTMLVFormsPs & " <b><a class=pgnolnk href=" & strData & "?pg=" & i & "&searchtype=VFormsP>" & i & "</a></b>"
                         Else
-                            makeHTMLVFormsPs = makeHTMLVFormsPs & " <b>" & quevar & "</b>"
+                            makeHTMLVFormsPs = makeHTMLVFormsPs & " <b>" & i & "</b>"
                         End If
                     Next
                     If pg < rsF.PageCount Then
@@ -246,18 +246,18 @@ Module PForms
             makeHTMLVFormsPs = makeHTMLVFormsPs & " <td class=left width='15%'><b>Form No</b></td>"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " <td class=left width='85%'><b>Form Name</b></td>"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " </tr>"
-            startRec = 0
+            altRow = 0
             ' Runs endRec times from the page's first record, so MoveNext never goes past the last
             ' row of the page.
-            For quevar = 0 To endRec - 1
-                ' startRec flips every row so the rows alternate altLight and altDark, starting
+            For i = 0 To endRec - 1
+                ' altRow flips every row so the rows alternate altLight and altDark, starting
                 ' with altLight.
-                If startRec = 0 Then
+                If altRow = 0 Then
                     makeHTMLVFormsPs = makeHTMLVFormsPs & " <tr class=altLight>"
-                    startRec = 1
+                    altRow = 1
                 Else
                     makeHTMLVFormsPs = makeHTMLVFormsPs & " <tr class=altDark>"
-                    startRec = 0
+                    altRow = 0
                 End If
                 ' The Form No cell links to the editable form by ActualForm. The Form Name cell
                 ' links to the detail page by ID.
@@ -265,7 +265,7 @@ Module PForms
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " <td  class=left valign=top> <a class=pgnolnk href=VFormsP.html?id=" & rsF.Fields("ID").Value & ">" & rsF.Fields("Heading").Value & " </a></td>"
                 makeHTMLVFormsPs = makeHTMLVFormsPs & " </tr>"
                 rsF.MoveNext()
-            Next quevar
+            Next i
             makeHTMLVFormsPs = makeHTMLVFormsPs & " </table>"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " </td>"
             makeHTMLVFormsPs = makeHTMLVFormsPs & " </tr>"
@@ -282,11 +282,11 @@ Module PForms
                 Else
                     makeHTMLVFormsPs = makeHTMLVFormsPs & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
                 End If
-                For quevar = 1 To rsF.PageCount
-                    If quevar <> pg Then
-                        makeHTMLVFormsPs = makeHTMLVFormsPs & " <b><a class=pgnolnk href=" & strData & "?pg=" & quevar & "&searchtype=VFormsP>" & quevar & "</a></b>"
+                For i = 1 To rsF.PageCount
+                    If i <> pg Then
+                        makeHTMLVFormsPs = makeHTMLVFormsPs & " <b><a class=pgnolnk href=" & strData & "?pg=" & i & "&searchtype=VFormsP>" & i & "</a></b>"
                     Else
-                        makeHTMLVFormsPs = makeHTMLVFormsPs & " <b>" & quevar & "</b>"
+                        makeHTMLVFormsPs = makeHTMLVFormsPs & " <b>" & i & "</b>"
                     End If
                 Next
                 If pg < rsF.PageCount Then
@@ -317,7 +317,7 @@ Module PForms
             Dim fs As IO.FileStream, tempFilePath As String, j As Long
             Dim rsT As New ADODB.Recordset
             Dim rsV As New ADODB.Recordset
-            Dim sid As String, strAmd As String
+            Dim strHTML As String, strAmd As String
             If Application.StartupPath.Length = 3 Then
                 tempFilePath = Application.StartupPath & "html\" & idName & "VFormsP.html"
             Else
@@ -333,79 +333,79 @@ Module PForms
             rsV.ActiveConnection = Nothing
             cn.Close()
 
-            sid = " <html>"
-            sid = sid & " <Head>"
+            strHTML = " <html>"
+            strHTML = strHTML & " <Head>"
             ' Heading is checked for DBNull only here, for the title. The field rows below go
             ' through Trim directly.
-            sid = sid & " <title> " & rsV.Fields("FormName").Value & " " & IIf(IsDBNull(rsV.Fields("Heading").Value), "", rsV.Fields("Heading").Value) & "</title>"
-            sid = sid & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            sid = sid & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            sid = sid & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            sid = sid & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            sid = sid & " </Head>"
-            sid = sid & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
-            sid = sid & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
-            sid = sid & " <tr>"
-            sid = sid & " <td align='center' class=listheading>"
-            sid = sid & " <b>Rule Forms "
-            sid = sid & " </b>"
-            sid = sid & " </td>"
-            sid = sid & " </tr>"
-            sid = sid & " </table><img src='transparent.gif' width='1' height='10'>"
-            sid = sid & "<table width='100%' border='0' cellspacing='0' class=midtable>"
+            strHTML = strHTML & " <title> " & rsV.Fields("FormName").Value & " " & IIf(IsDBNull(rsV.Fields("Heading").Value), "", rsV.Fields("Heading").Value) & "</title>"
+            strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
+            strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
+            strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
+            strHTML = strHTML & " </Head>"
+            strHTML = strHTML & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
+            strHTML = strHTML & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td align='center' class=listheading>"
+            strHTML = strHTML & " <b>Rule Forms "
+            strHTML = strHTML & " </b>"
+            strHTML = strHTML & " </td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table><img src='transparent.gif' width='1' height='10'>"
+            strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each detail row is written only when its field has text that is not blank.
             If Len(Trim(rsV.Fields("FormName").Value & "")) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Form No</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("FormName").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form No</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("FormName").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Len(Trim(rsV.Fields("Heading").Value & "")) <> 0 Then
-                sid = sid & " <tr >"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("Heading").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr >"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("Heading").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsV.Fields("LinkedRule").Value) AndAlso Len(Trim(rsV.Fields("LinkedRule").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("LinkedRule").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("LinkedRule").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsV.Fields("LinkedAct").Value) AndAlso Len(Trim(rsV.Fields("LinkedAct").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("LinkedAct").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("LinkedAct").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsV.Fields("BriefFacts").Value) AndAlso Len(Trim(rsV.Fields("BriefFacts").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("BriefFacts").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("BriefFacts").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsV.Fields("References").Value) AndAlso Len(Trim(rsV.Fields("References").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("References").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("References").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsV.Fields("Comments").Value) AndAlso Len(Trim(rsV.Fields("Comments").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsV.Fields("Comments").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("Comments").Value & "</td>"
+                strHTML = strHTML & " </tr>"
 
             End If
-            sid = sid & " </table>"
-            sid = sid & "<img src='transparent.gif' width='1' height='10'>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
             ' Lists the other P forms that share this form's PID, excluding the form itself, in
             ' gid then id order.
             strAmd = "select id ,FormName + ' - ' + Heading as Amendements from vForm where Formtype='P' and PID= " & rsV.Fields("PID").Value & " and id <> " & rsV.Fields("ID").Value & " order by gid,id"
@@ -419,62 +419,62 @@ Module PForms
             POO = ""
             ' The "Other" heading is written only when at least one related form exists.
             If rsT.RecordCount > 0 Then
-                sid = sid & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
-                sid = sid & " <tr>"
-                sid = sid & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>Other</font>"
-                sid = sid & "</b></td>"
-                sid = sid & " </tr>"
-                sid = sid & " <tr>"
-                sid = sid & " <td><img src='transparent.gif' width='1' height='5'></td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>Other</font>"
+                strHTML = strHTML & "</b></td>"
+                strHTML = strHTML & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td><img src='transparent.gif' width='1' height='5'></td>"
+                strHTML = strHTML & " </tr>"
             End If
             ' Runs once per related row. With no rows the loop body never runs.
             For j = 0 To rsT.RecordCount - 1
-                sid = sid & " <tr>"
-                sid = sid & "<td>"
-                sid = sid & "<p style='padding-left: 10'>"
-                sid = sid & "<img src='transbullet.gif' align='absmiddle' width='18' height='13'>&nbsp;"
-                sid = sid & "<a href=VFormsP.html?id=" & rsT.Fields("ID").Value & ">" & rsT.Fields("Amendements").Value & "</a></p>"
-                sid = sid & "</td>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & "<td>"
+                strHTML = strHTML & "<p style='padding-left: 10'>"
+                strHTML = strHTML & "<img src='transbullet.gif' align='absmiddle' width='18' height='13'>&nbsp;"
+                strHTML = strHTML & "<a href=VFormsP.html?id=" & rsT.Fields("ID").Value & ">" & rsT.Fields("Amendements").Value & "</a></p>"
+                strHTML = strHTML & "</td>"
                 rsT.MoveNext()
-                sid = sid & " </tr>"
+                strHTML = strHTML & " </tr>"
             Next
-            sid = sid & " <tr>"
-            sid = sid & " <td><img src='transparent.gif' width='1' height='5'></td>"
-            sid = sid & " </tr>"
-            sid = sid & " </table>"
-            sid = sid & "<img src='transparent.gif' width='1' height='10'>"
-            sid = sid & " <table width=100% class=listnos>"
-            sid = sid & " <tr>"
-            sid = sid & " </tr>"
-            sid = sid & " </table>"
-            sid = sid & "<img src='transparent.gif' width='1' height='10'>"
-            sid = sid & " <table width=100% class=listnos>"
-            sid = sid & " <tr>"
-            sid = sid & " <td class=center>"
-            sid = sid & "<a href='EditableForm.html?id=" & rsV.Fields("ActualForm").Value & "'>Show Editable " & rsV.Fields("FormName").Value & "</font></a>"
-            sid = sid & " </td>"
-            sid = sid & " </tr>"
-            sid = sid & " </table>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td><img src='transparent.gif' width='1' height='5'></td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
+            strHTML = strHTML & " <table width=100% class=listnos>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
+            strHTML = strHTML & " <table width=100% class=listnos>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td class=center>"
+            strHTML = strHTML & "<a href='EditableForm.html?id=" & rsV.Fields("ActualForm").Value & "'>Show Editable " & rsV.Fields("FormName").Value & "</font></a>"
+            strHTML = strHTML & " </td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table>"
             ' The link back to the forms list is left out when the page is shown in the explorer
             ' window.
             If fromExplorer = False Then
-                sid = sid & "<img src='transparent.gif' width='1' height='10'>"
-                sid = sid & " <table width=100% class=listnos>"
-                sid = sid & " <tr>"
-                sid = sid & " <td class=center>"
-                sid = sid & " <a href='VFormsPHome.html'>Show Rule Forms List</a>"
-                sid = sid & " </td>"
-                sid = sid & " </tr>"
-                sid = sid & " </table>"
+                strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
+                strHTML = strHTML & " <table width=100% class=listnos>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td class=center>"
+                strHTML = strHTML & " <a href='VFormsPHome.html'>Show Rule Forms List</a>"
+                strHTML = strHTML & " </td>"
+                strHTML = strHTML & " </tr>"
+                strHTML = strHTML & " </table>"
             End If
-            sid = sid & " </body>"
-            sid = sid & " </html>"
+            strHTML = strHTML & " </body>"
+            strHTML = strHTML & " </html>"
             ' FileMode.Create overwrites any earlier page for the same id, so the file always
             ' reflects the current database row.
             fs = New IO.FileStream(tempFilePath, IO.FileMode.Create, IO.FileAccess.Write)
             Dim m_streamWriter As New IO.StreamWriter(fs, System.Text.Encoding.Default)
-            m_streamWriter.WriteLine(sid)
+            m_streamWriter.WriteLine(strHTML)
             m_streamWriter.Close()
             rsV.Close()
             rsV = Nothing
@@ -500,7 +500,7 @@ Module PForms
     ''' </summary>
     Public Function VFormsPHistoryTemp() As String
         Dim i As Long
-        Dim sid As String
+        Dim strHTML As String
         Dim VFormsPHistory_Temp As String
         ' This local strSQL hides the module-level strSQL shared by the other methods.
         Dim strSQL As String
@@ -516,105 +516,105 @@ Module PForms
         rsTemp.Open(strSQL, cn, -1, -1)
         rsTemp.ActiveConnection = Nothing
         cn.Close()
-        sid = sid & "<html>"
-        sid = sid & "<Head>"
-        sid = sid & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-        sid = sid & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
-        sid = sid & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-        sid = sid & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-        sid = sid & "</Head>"
-        sid = sid & " <body >"
-        sid = sid & "<table width='100%' border='0' cellspacing='0'>"
-        sid = sid & " <tr>"
-        sid = sid & " <td colspan=3><b><u> Rule Forms</u> </b></td>"
-        sid = sid & " </tr>"
+        strHTML = strHTML & "<html>"
+        strHTML = strHTML & "<Head>"
+        strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strHTML = strHTML & " <style type='text/css'><!-- p { text-align: justify} td {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} font {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} body {  font-family: Verdana, Arial, Helvetica, sans-serif; font-size: x-small} .note {  font-family: Arial, Helvetica, sans-serif; font-size: x-small} --> </style>"
+        strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
+        strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
+        strHTML = strHTML & "</Head>"
+        strHTML = strHTML & " <body >"
+        strHTML = strHTML & "<table width='100%' border='0' cellspacing='0'>"
+        strHTML = strHTML & " <tr>"
+        strHTML = strHTML & " <td colspan=3><b><u> Rule Forms</u> </b></td>"
+        strHTML = strHTML & " </tr>"
         For i = 0 To rsTemp.RecordCount - 1
             notecnt = 0
             ' DBNull is checked before Trim here, so empty database fields are skipped rather than
             ' converted.
             If Not IsDBNull(rsTemp.Fields("FormName").Value) Then
                 If Len(Trim(rsTemp.Fields("FormName").Value & "")) <> 0 Then
-                    sid = sid & " <tr>"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("FormName").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr>"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("FormName").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Heading").Value) Then
                 If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
-                    sid = sid & " <tr >"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>Description</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Heading").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr >"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Heading").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedRule").Value) Then
                 If Len(Trim(rsTemp.Fields("LinkedRule").Value & "")) <> 0 Then
-                    sid = sid & " <tr>"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedRule").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr>"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedRule").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedAct").Value) Then
                 If Len(Trim(rsTemp.Fields("LinkedAct").Value & "")) <> 0 Then
-                    sid = sid & " <tr>"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedAct").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr>"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedAct").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("BriefFacts").Value) Then
                 If Len(Trim(rsTemp.Fields("BriefFacts").Value & "")) <> 0 Then
-                    sid = sid & " <tr>"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("BriefFacts").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr>"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("BriefFacts").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("References").Value) Then
                 If Len(Trim(rsTemp.Fields("References").Value & "")) <> 0 Then
-                    sid = sid & " <tr>"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("References").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr>"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("References").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Comments").Value) Then
                 If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
-                    sid = sid & " <tr>"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Comments").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr>"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Comments").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
             If Not IsDBNull(rsTemp.Fields("Popup").Value) Then
                 If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
-                    sid = sid & " <tr>"
-                    sid = sid & " <td width='25%' class=left valign='top'><b>Note</b></td>"
-                    sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                    sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Popup").Value & "</td>"
-                    sid = sid & " </tr>"
+                    strHTML = strHTML & " <tr>"
+                    strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
+                    strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                    strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Popup").Value & "</td>"
+                    strHTML = strHTML & " </tr>"
                 End If
             End If
 
-            sid = sid & " <tr>"
+            strHTML = strHTML & " <tr>"
             ' page-break-before makes each form start on a new printed page.
-            sid = sid & " <td ><br><br><p style='page-break-before: always'></p></td>"
-            sid = sid & " </tr>"
+            strHTML = strHTML & " <td ><br><br><p style='page-break-before: always'></p></td>"
+            strHTML = strHTML & " </tr>"
             rsTemp.MoveNext()
         Next
-        sid = sid & " </table>"
-        sid = sid & "</body>"
-        sid = sid & "</html>"
-        VFormsPHistory_Temp = sid
+        strHTML = strHTML & " </table>"
+        strHTML = strHTML & "</body>"
+        strHTML = strHTML & "</html>"
+        VFormsPHistory_Temp = strHTML
         rsTemp.Close()
         rsTemp = Nothing
         Return VFormsPHistory_Temp
@@ -625,8 +625,8 @@ Module PForms
     ''' inside a table and an html body.
     ''' </summary>
     Public Function VFormsPHistory(ByVal idName As String) As String
-        Dim sid As String, rsTemp As New ADODB.Recordset
-        sid = ""
+        Dim strHTML As String, rsTemp As New ADODB.Recordset
+        strHTML = ""
         ' notecnt is reset before each form's rows are built, as the history document also does
         ' per record.
         notecnt = 0
@@ -643,69 +643,69 @@ Module PForms
             rsTemp.Open(strSQL, cn, -1, -1)
             rsTemp.ActiveConnection = Nothing
             cn.Close()
-            sid = sid & " <tr>"
-            sid = sid & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
-            sid = sid & " </tr>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
+            strHTML = strHTML & " </tr>"
             If Not IsDBNull(rsTemp.Fields("FormName").Value) AndAlso Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("FormName").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("FormName").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsTemp.Fields("Heading").Value) AndAlso Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
-                sid = sid & " <tr >"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Description</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Heading").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr >"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Heading").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedRule").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedRule").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedRule").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsTemp.Fields("LinkedAct").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedAct").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedAct").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsTemp.Fields("BriefFacts").Value) AndAlso Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("BriefFacts").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("BriefFacts").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsTemp.Fields("References").Value) AndAlso Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>References</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("References").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("References").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsTemp.Fields("Comments").Value) AndAlso Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Comments").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Comments").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Not IsDBNull(rsTemp.Fields("Popup").Value) AndAlso Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
-                sid = sid & " <tr>"
-                sid = sid & " <td width='25%' class=left valign='top'><b>Note</b></td>"
-                sid = sid & " <td width='2%' valign='top'><b>:</b></td>"
-                sid = sid & " <td width='73%' valign='top'>" & rsTemp.Fields("Popup").Value & "</td>"
-                sid = sid & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Popup").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
-            sid = sid & " <tr>"
-            sid = sid & " <td >&nbsp;</td>"
-            sid = sid & " </tr>"
-            VFormsPHistory = sid
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td >&nbsp;</td>"
+            strHTML = strHTML & " </tr>"
+            VFormsPHistory = strHTML
             rsTemp.Close()
             rsTemp = Nothing
         Catch ex As Exception
