@@ -16,9 +16,8 @@ Module List
     Public Function makeHTMLPrintableList(ByVal pg As Long, Optional ByVal fromSearch As Integer = 0) As String
         Dim rsList As New ADODB.Recordset
         Dim f As Integer
-        ' This local POO hides the module-level one, so every call builds its page from an empty
-        ' string.
-        Dim POO As String
+        ' Local, so every call builds its page from an empty string.
+        Dim strHTML As String
         Dim OpenFilePath As String
 
         Try
@@ -44,26 +43,26 @@ Module List
             ElseIf fromSearch = 2 Then
                 rsList = rsMegaSearch
                 OpenFilePath = "MegaList.html"
-                POO = POO & " <html> "
-                POO = POO & " <Head>"
-                POO = POO & " <title> Mega Search List </title>"
-                POO = POO & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-                POO = POO & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-                POO = POO & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-                POO = POO & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-                POO = POO & " </Head>"
-                POO = POO & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
+                strHTML = strHTML & " <html> "
+                strHTML = strHTML & " <Head>"
+                strHTML = strHTML & " <title> Mega Search List </title>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
+                strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
+                strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
+                strHTML = strHTML & " </Head>"
+                strHTML = strHTML & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
             ElseIf fromSearch = 0 Then
                 OpenFilePath = "PrintableListHome.html"
-                POO = POO & " <html> "
-                POO = POO & " <Head>"
-                POO = POO & " <title> List List </title>"
-                POO = POO & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-                POO = POO & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-                POO = POO & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-                POO = POO & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-                POO = POO & " </Head>"
-                POO = POO & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
+                strHTML = strHTML & " <html> "
+                strHTML = strHTML & " <Head>"
+                strHTML = strHTML & " <title> List List </title>"
+                strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+                strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
+                strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
+                strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
+                strHTML = strHTML & " </Head>"
+                strHTML = strHTML & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
             End If
             ' A glPageSize of 0 means no paging: the whole set is one page, and any pg passed in
             ' is forced to 1.
@@ -83,71 +82,71 @@ Module List
             Else
                 fsize = glPageSize
             End If
-            POO = POO & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
-            POO = POO & " <tr>"
+            strHTML = strHTML & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
+            strHTML = strHTML & " <tr>"
             If pg = 1 Then
-                POO = POO & " <td class=listheading align='center'>"
-                POO = POO & "<font class=bigfont><b> The Maharashtra Value Added Tax (Levy and Amendement) Act 2005.</b></font>"
-                POO = POO & " <br><font class=smallfont>(As amended up to 31/03/2005 by the Maharashtra Value Added Tax Act, (Bill No. IX OF 2005 Levy"
-                POO = POO & " and Amendment ) Act, 2005.</font>"
-                POO = POO & " </td>"
+                strHTML = strHTML & " <td class=listheading align='center'>"
+                strHTML = strHTML & "<font class=bigfont><b> The Maharashtra Value Added Tax (Levy and Amendement) Act 2005.</b></font>"
+                strHTML = strHTML & " <br><font class=smallfont>(As amended up to 31/03/2005 by the Maharashtra Value Added Tax Act, (Bill No. IX OF 2005 Levy"
+                strHTML = strHTML & " and Amendment ) Act, 2005.</font>"
+                strHTML = strHTML & " </td>"
             Else
-                POO = POO & " <td class=listheading align='center'>"
-                POO = POO & " Continued... "
-                POO = POO & " <br>"
-                POO = POO & " <b><font class=bigfont> The Maharashtra Value Added Tax (Levy and Amendement) Act 2005.</font></b>"
+                strHTML = strHTML & " <td class=listheading align='center'>"
+                strHTML = strHTML & " Continued... "
+                strHTML = strHTML & " <br>"
+                strHTML = strHTML & " <b><font class=bigfont> The Maharashtra Value Added Tax (Levy and Amendement) Act 2005.</font></b>"
             End If
-            POO = POO & " </tr>"
-            POO = POO & " </table>"
-            POO = POO & " <img src='transparent.gif' width='1' height='10'><table width='100%' cellspacing='0' cellpadding='0' >"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & " <img src='transparent.gif' width='1' height='10'><table width='100%' cellspacing='0' cellpadding='0' >"
             If glPageSize <> 0 Then
-                POO = POO & " <tr>"
-                POO = POO & " <td class=listnos>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td class=listnos>"
                 ' Shows the range of rows on this page. With a page size of 20 and pg 3 holding 5
                 ' rows, this prints "41 - 45".
-                POO = POO & " | Page <font class=smallfont><b>" & pg & "</b></font> of <font class=smallfont><b>" & rsList.PageCount & "</b></font> |Showing records <font class=smallfont><b> " & ((pg - 1) * glPageSize) + 1 & " - " & ((pg - 1) * glPageSize) + fsize & "</b></font> of <font class=smallfont><b>" & rsList.RecordCount & "  </b></font>|<br>"
+                strHTML = strHTML & " | Page <font class=smallfont><b>" & pg & "</b></font> of <font class=smallfont><b>" & rsList.PageCount & "</b></font> |Showing records <font class=smallfont><b> " & ((pg - 1) * glPageSize) + 1 & " - " & ((pg - 1) * glPageSize) + fsize & "</b></font> of <font class=smallfont><b>" & rsList.RecordCount & "  </b></font>|<br>"
                 If glPageSize <> 0 Then
                     If pg > 1 Then
                         ' The target page travels in the query string together with
                         ' searchtype=PrintableList.
-                        POO = POO & " <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg - 1) & "&searchtype=PrintableList><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
+                        strHTML = strHTML & " <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg - 1) & "&searchtype=PrintableList><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
                     Else
-                        POO = POO & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
+                        strHTML = strHTML & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
                     End If
                     ' One link per page. The current page number is shown plain, not linked.
                     For f = 1 To rsList.PageCount
                         If f <> pg Then
-                            POO = POO & " <font class=smallfont><b><a class=pgnolnk href=" & OpenFilePath & "?pg=" & f & "&searchtype=PrintableList>" & f & "</a></b></font>"
+                            strHTML = strHTML & " <font class=smallfont><b><a class=pgnolnk href=" & OpenFilePath & "?pg=" & f & "&searchtype=PrintableList>" & f & "</a></b></font>"
                         Else
-                            POO = POO & " <font class=smallfont><b>" & f & "</b></font>"
+                            strHTML = strHTML & " <font class=smallfont><b>" & f & "</b></font>"
                         End If
                     Next
 
                     If pg < rsList.PageCount Then
-                        POO = POO & " | <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg + 1) & "&searchtype=PrintableList>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
+                        strHTML = strHTML & " | <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg + 1) & "&searchtype=PrintableList>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
                     Else
-                        POO = POO & " | Next <img src='nexentry.gif'  border='0' align='absmiddle'>"
+                        strHTML = strHTML & " | Next <img src='nexentry.gif'  border='0' align='absmiddle'>"
                     End If
                 End If
-                POO = POO & " </td>"
-                POO = POO & " </tr>"
+                strHTML = strHTML & " </td>"
+                strHTML = strHTML & " </tr>"
             Else
-                POO = POO & " <tr>"
-                POO = POO & " <td class=listnos>"
-                POO = POO & " Total Entries  " & rsList.RecordCount
-                POO = POO & " </td>"
-                POO = POO & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td class=listnos>"
+                strHTML = strHTML & " Total Entries  " & rsList.RecordCount
+                strHTML = strHTML & " </td>"
+                strHTML = strHTML & " </tr>"
             End If
-            POO = POO & " </table>"
-            POO = POO & " <img src='transparent.gif' width='1' height='10'><table width='100%' cellspacing='0' cellpadding='0' >"
-            POO = POO & " <tr>"
-            POO = POO & " <td>"
-            POO = POO & " <table width='100%' cellspacing='2' cellpadding='2'>"
-            POO = POO & " <tr class=listheading>"
-            POO = POO & " <td class=center width='5%'><b>Sr. No</b></td>"
-            POO = POO & " <td width='20%' class=center><b>Noti. No </b></td>"
-            POO = POO & " <td width='85%' class=center><b>Heading </b></td>"
-            POO = POO & " </tr>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & " <img src='transparent.gif' width='1' height='10'><table width='100%' cellspacing='0' cellpadding='0' >"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td>"
+            strHTML = strHTML & " <table width='100%' cellspacing='2' cellpadding='2'>"
+            strHTML = strHTML & " <tr class=listheading>"
+            strHTML = strHTML & " <td class=center width='5%'><b>Sr. No</b></td>"
+            strHTML = strHTML & " <td width='20%' class=center><b>Noti. No </b></td>"
+            strHTML = strHTML & " <td width='85%' class=center><b>Heading </b></td>"
+            strHTML = strHTML & " </tr>"
             Dim tempst As Integer
             tempst = 0
             Dim j As Long
@@ -157,53 +156,53 @@ Module List
             ' and dark row classes. The Sr. No column restarts at 1 on every page.
             For j = 0 To tempsize
                 If tempst = 0 Then
-                    POO = POO & " <tr class=altLight>"
+                    strHTML = strHTML & " <tr class=altLight>"
                     tempst = 1
                 Else
-                    POO = POO & " <tr class=altDark>"
+                    strHTML = strHTML & " <tr class=altDark>"
                     tempst = 0
                 End If
-                POO = POO & " <td width='5%' class=center valign=top><i><font class=smallfont>" & j + 1 & "</font></i></td>"
-                POO = POO & " <td width='20%' class=center valign=top><i><font class=smallfont>" & rsList("ShortNo").Value & "</font></i></td>"
-                POO = POO & " <td width='85%' class=left valign=top><a class=pgnolnk href=PrintableList.html?id=" & rsList("ID").Value & ">" & rsList("Heading").Value & "</a></td>"
-                POO = POO & " </tr>"
+                strHTML = strHTML & " <td width='5%' class=center valign=top><i><font class=smallfont>" & j + 1 & "</font></i></td>"
+                strHTML = strHTML & " <td width='20%' class=center valign=top><i><font class=smallfont>" & rsList("ShortNo").Value & "</font></i></td>"
+                strHTML = strHTML & " <td width='85%' class=left valign=top><a class=pgnolnk href=PrintableList.html?id=" & rsList("ID").Value & ">" & rsList("Heading").Value & "</a></td>"
+                strHTML = strHTML & " </tr>"
                 rsList.MoveNext()
             Next
-            POO = POO & " </table>"
-            POO = POO & " </td>"
-            POO = POO & " </tr>"
-            POO = POO & " </table>"
-            POO = POO & " <img src='transparent.gif' width='1' height='10'><table width='100%'  cellspacing='0' cellpadding='0' >"
-            POO = POO & " <tr>"
-            POO = POO & " <td class=listnos>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & " </td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & " <img src='transparent.gif' width='1' height='10'><table width='100%'  cellspacing='0' cellpadding='0' >"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td class=listnos>"
             ' Repeats the top navigation below the list. When paging is off, a non-breaking space
             ' keeps the cell from collapsing.
             If glPageSize <> 0 Then
                 If pg > 1 Then
-                    POO = POO & " <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg - 1) & "&searchtype=PrintableList><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
+                    strHTML = strHTML & " <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg - 1) & "&searchtype=PrintableList><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
                 Else
-                    POO = POO & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
+                    strHTML = strHTML & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
                 End If
                 For f = 1 To rsList.PageCount
                     If f <> pg Then
-                        POO = POO & " <font class=smallfont><b><a class=pgnolnk href=" & OpenFilePath & "?pg=" & f & "&searchtype=PrintableList>" & f & "</a></b></font>"
+                        strHTML = strHTML & " <font class=smallfont><b><a class=pgnolnk href=" & OpenFilePath & "?pg=" & f & "&searchtype=PrintableList>" & f & "</a></b></font>"
                     Else
-                        POO = POO & " <font class=smallfont><b>" & f & "</b></font>"
+                        strHTML = strHTML & " <font class=smallfont><b>" & f & "</b></font>"
                     End If
                 Next
                 If pg < rsList.PageCount Then
-                    POO = POO & " | <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg + 1) & "&searchtype=PrintableList>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
+                    strHTML = strHTML & " | <a class=pgnolnk href=" & OpenFilePath & "?pg=" & (pg + 1) & "&searchtype=PrintableList>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
                 Else
-                    POO = POO & " | Next <img src='nexentry.gif'  border='0' align='absmiddle'>"
+                    strHTML = strHTML & " | Next <img src='nexentry.gif'  border='0' align='absmiddle'>"
                 End If
             Else
-                POO = POO & "&nbsp;"
+                strHTML = strHTML & "&nbsp;"
             End If
-            POO = POO & " </td>"
-            POO = POO & " </tr>"
-            POO = POO & " </body>"
-            POO = POO & " </html>"
-            Return POO
+            strHTML = strHTML & " </td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </body>"
+            strHTML = strHTML & " </html>"
+            Return strHTML
         Catch ex As Exception
             Throw (ex)
         Finally
@@ -251,7 +250,7 @@ Module List
         Dim FileName As String
 
         Dim Printableitem1 As New ADODB.Recordset
-        Dim html As New ADODB.Recordset
+        Dim rsItem As New ADODB.Recordset
 
         FileName = "PrintableList.html"
         If Application.StartupPath.Length = 3 Then
@@ -266,12 +265,12 @@ Module List
         ' fields throws.
         strSql = "select * from List where ID=" & idName
         cn.Open()
-        html.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-        html.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
-        html.LockType = LockTypeEnum.adLockOptimistic
+        rsItem.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        rsItem.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
+        rsItem.LockType = LockTypeEnum.adLockOptimistic
         Try
-            html.Open(strSql, cn)
-            html.ActiveConnection = Nothing
+            rsItem.Open(strSql, cn)
+            rsItem.ActiveConnection = Nothing
         Finally
             cn.Close()
         End Try
@@ -280,7 +279,7 @@ Module List
         strHTML = " <html>"
 
         strHTML = strHTML & " <Head>"
-        strHTML = strHTML & " <title> " & html("Heading").Value & "</title>"
+        strHTML = strHTML & " <title> " & rsItem("Heading").Value & "</title>"
         strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
         strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
         strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
@@ -291,17 +290,17 @@ Module List
         strHTML = strHTML & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
         strHTML = strHTML & " <tr>"
         strHTML = strHTML & " <td align='center'>"
-        strHTML = strHTML & "<b>Notification No </b> - " & html("ShortNo").Value
+        strHTML = strHTML & "<b>Notification No </b> - " & rsItem("ShortNo").Value
         strHTML = strHTML & " </td>"
         strHTML = strHTML & " </tr>"
         strHTML = strHTML & " <tr>"
         strHTML = strHTML & " <td align='center' >"
-        strHTML = strHTML & html("Heading").Value
+        strHTML = strHTML & rsItem("Heading").Value
         strHTML = strHTML & " </td>"
         strHTML = strHTML & " </tr>"
         strHTML = strHTML & " </table><img src='transparent.gif' width='1' height='10'>"
         ' The body text is split across seven columns and is rejoined here in column order.
-        strHTML = strHTML & html("Description").Value & html("Description1").Value & html("Description2").Value & html("Description3").Value & html("Description4").Value & html("Description5").Value & html("Description6").Value
+        strHTML = strHTML & rsItem("Description").Value & rsItem("Description1").Value & rsItem("Description2").Value & rsItem("Description3").Value & rsItem("Description4").Value & rsItem("Description5").Value & rsItem("Description6").Value
         strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
         ' The link back to the index is added only for the main window. The explorer window gets
         ' the page without it.
