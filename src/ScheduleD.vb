@@ -14,21 +14,21 @@ Module ScheduleD
     ''' </summary>
     Public Sub ScheduleDLoad()
         Try
-            Dim strstyle1 As Object
+            Dim fs As Object
             Dim pageHTML As String = makeHTMLScheduleD(1, 0)
             ' A startup path of length 3 is a drive root such as "C:\", which already ends in a
             ' backslash. Every other path needs the separator added.
             If Application.StartupPath.Length = 3 Then
                 ' FileMode.Create truncates and rewrites the same ScheduleDHome.html on every
                 ' call.
-                strstyle1 = New FileStream(Application.StartupPath & "HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
+                fs = New FileStream(Application.StartupPath & "HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
             Else
-                strstyle1 = New FileStream(Application.StartupPath & "\HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
+                fs = New FileStream(Application.StartupPath & "\HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
             End If
 
             ' Encoding.Default writes in the system ANSI code page. The page head declares
             ' windows-1252.
-            Dim sw5 As New StreamWriter(strstyle1, System.Text.Encoding.Default)
+            Dim sw5 As New StreamWriter(fs, System.Text.Encoding.Default)
             sw5.Write(pageHTML)
             sw5.Close()
             If Application.StartupPath.Length = 3 Then
@@ -46,15 +46,15 @@ Module ScheduleD
     ''' </summary>
     Public Sub ScheduleDNavigation(ByVal idName As Integer)
         Try
-            Dim strstyle1 As Object
+            Dim fs As Object
             Dim pageHTML As String = makeHTMLScheduleD(idName, 0)
             If Application.StartupPath.Length = 3 Then
-                strstyle1 = New FileStream(Application.StartupPath & "HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
+                fs = New FileStream(Application.StartupPath & "HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
             Else
-                strstyle1 = New FileStream(Application.StartupPath & "\HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
+                fs = New FileStream(Application.StartupPath & "\HTML\ScheduleDHome.html", FileMode.Create, FileAccess.Write)
             End If
 
-            Dim sw5 As New StreamWriter(strstyle1, System.Text.Encoding.Default)
+            Dim sw5 As New StreamWriter(fs, System.Text.Encoding.Default)
             ' Writes page idName of the list to the same file that ScheduleDLoad uses.
             sw5.Write(pageHTML)
             sw5.Close()
@@ -347,8 +347,8 @@ Module ScheduleD
     ''' leaves out the link back to the list.
     ''' </summary>
     Public Sub ShowScheduleD(ByVal idName As Long, Optional ByVal fromExplorer As Boolean = False)
-        Dim strstyle As FileStream
-        Dim strstyle1 As String
+        Dim fs As FileStream
+        Dim strFileName As String
         Dim output As StreamWriter
         Dim tempSql, tempHTML As String
         Dim detailHeading As String
@@ -356,14 +356,14 @@ Module ScheduleD
         Dim rs As New ADODB.Recordset
         Dim rs1 As New ADODB.Recordset
 
-        strstyle1 = "Schedule-D.html"
+        strFileName = "Schedule-D.html"
 
         If Application.StartupPath.Length = 3 Then
             ' Prefixing the id gives each entry its own file. For example, id 42 writes
             ' "42Schedule-D.html".
-            strstyle1 = Application.StartupPath & "html\" & idName & strstyle1
+            strFileName = Application.StartupPath & "html\" & idName & strFileName
         Else
-            strstyle1 = Application.StartupPath & "\html\" & idName & strstyle1
+            strFileName = Application.StartupPath & "\html\" & idName & strFileName
         End If
 
         ' idName is a Long, so only a number is concatenated into the SQL.
@@ -556,8 +556,8 @@ Module ScheduleD
         End If
 
         ' FileMode.Create overwrites any earlier page written for this id.
-        strstyle = New FileStream(strstyle1, FileMode.Create, FileAccess.Write)
-        output = New StreamWriter(strstyle, System.Text.Encoding.Default)
+        fs = New FileStream(strFileName, FileMode.Create, FileAccess.Write)
+        output = New StreamWriter(fs, System.Text.Encoding.Default)
         output.WriteLine(tempHTML)
         output.Close()
 
@@ -569,9 +569,9 @@ Module ScheduleD
 
         ' The browser that shows the page must match the one that fromExplorer selected above.
         If Not fromExplorer Then
-            frmhtml.WebBrowser.Navigate(strstyle1)
+            frmhtml.WebBrowser.Navigate(strFileName)
         Else
-            frmExplorer.WebBrowser.Navigate(strstyle1)
+            frmExplorer.WebBrowser.Navigate(strFileName)
         End If
     End Sub
 

@@ -101,8 +101,8 @@ Module ScheduleE
         Dim rs As New Recordset
         'declare index
         Dim i As Integer
-        Dim low As Long
-        Dim high As Integer
+        Dim row As Long
+        Dim pageNo As Integer
 
         ' For each PID this keeps the rows that hold the highest non-zero GID. A PID whose GIDs
         ' add up to zero shows only its highest ID instead. Sorting on Val(pid) orders PIDs as
@@ -290,7 +290,7 @@ Module ScheduleE
 
         ' Reads exactly recCount rows from the page's first record. recCount must never run past
         ' the last record of the recordset.
-        For low = 0 To recCount - 1
+        For row = 0 To recCount - 1
             ' Row shading alternates and restarts on the light class on every page.
             If firstFlag = 0 Then
                 res = res & " <tr class=altLight>"
@@ -347,11 +347,11 @@ Module ScheduleE
                 res = res & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
             End If
             ' Numbers
-            For high = 1 To rs.PageCount
-                If high <> pg Then
-                    res = res & " <font class=smallfont><b><a class=pgnolnk href=" & hrefnmeStr & "?pg=" & high & "&searchtype=scheduleE>" & high & "</a></b></font>"
+            For pageNo = 1 To rs.PageCount
+                If pageNo <> pg Then
+                    res = res & " <font class=smallfont><b><a class=pgnolnk href=" & hrefnmeStr & "?pg=" & pageNo & "&searchtype=scheduleE>" & pageNo & "</a></b></font>"
                 Else
-                    res = res & " <font class=smallfont><b>" & high & "</b></font>"
+                    res = res & " <font class=smallfont><b>" & pageNo & "</b></font>"
                 End If
             Next
             'next pointer
@@ -381,18 +381,18 @@ Module ScheduleE
     Public Sub ShowScheduleE(ByVal idName As Long, Optional ByVal fromExplorer As Boolean = False)
 
         Dim n As Long
-        Dim tmpnetName As String
-        Dim chWindowsFolder As String
+        Dim fileName As String
+        Dim strFileName As String
         Dim rsLoop As Recordset = New Recordset
         Dim rsMain As Recordset = New Recordset
 
-        tmpnetName = "Schedule-E.html"
+        fileName = "Schedule-E.html"
 
         ' "html" and "HTML" name the same folder, because Windows paths are not case-sensitive.
         If Application.StartupPath.Length = 3 Then
-            chWindowsFolder = Application.StartupPath & "html\" & idName & tmpnetName
+            strFileName = Application.StartupPath & "html\" & idName & fileName
         Else
-            chWindowsFolder = Application.StartupPath & "\html\" & idName & tmpnetName
+            strFileName = Application.StartupPath & "\html\" & idName & fileName
         End If
 
 
@@ -612,7 +612,7 @@ Module ScheduleE
         End If
 
         ' Write the page of this schedule entry to its file
-        objFs = New FileStream(chWindowsFolder, FileMode.Create, FileAccess.Write)
+        objFs = New FileStream(strFileName, FileMode.Create, FileAccess.Write)
         'Open the HTML document. 
         objStr = New StreamWriter(objFs, System.Text.Encoding.Default)
         'write HTML code to the web page. 
@@ -628,9 +628,9 @@ Module ScheduleE
 
         ' Navigates to the file path just written, not to the id link used in the list.
         If Not fromExplorer Then
-            frmhtml.WebBrowser.Navigate(chWindowsFolder)
+            frmhtml.WebBrowser.Navigate(strFileName)
         Else
-            frmExplorer.WebBrowser.Navigate(chWindowsFolder)
+            frmExplorer.WebBrowser.Navigate(strFileName)
         End If
 
     End Sub
