@@ -56,7 +56,7 @@ Module DDQs
         Try
             Dim strHtml As String
             Dim rs As New Recordset
-            Dim bookmark As Object
+            Dim strFileName As Object
             ' For each PID this picks one row. If any row in the group has a nonzero gid, it picks
             ' the row with the group's largest gid. If every gid in the group sums to 0, it picks
             ' the row with the highest ID instead. Example: PID 7 with gids 0, 1, 2 gives the
@@ -82,10 +82,10 @@ Module DDQs
                 ' For 1, no html or head block is written here, and the page starts at the heading
                 ' table.
                 rs = rsDDQs
-                bookmark = "Searchlist.html"
+                strFileName = "Searchlist.html"
             ElseIf fromSearch = 2 Then
                 rs = rsMegaSearch
-                bookmark = "MegaList.html"
+                strFileName = "MegaList.html"
                 ' For 2, strHtml starts unassigned. VB concatenates Nothing as an empty string.
                 strHtml = strHtml & " <html> "
                 strHtml = strHtml & " <Head>"
@@ -101,7 +101,7 @@ Module DDQs
 
 
             ElseIf fromSearch = 0 Then
-                bookmark = "DDQHome.html"
+                strFileName = "DDQHome.html"
                 strHtml = ""
                 strHtml = strHtml & " <html> "
                 strHtml = strHtml & " <Head>"
@@ -170,9 +170,9 @@ Module DDQs
                       " of <font class=smallfont><b>" & rs.RecordCount & "  </b></font>|" & "<br>"
                 If glPageSize <> 0 Then
                     If pg > 1 Then
-                        ' bookmark decides which list file the Prev, Next and page-number links
+                        ' strFileName decides which list file the Prev, Next and page-number links
                         ' load, with the target page passed as pg.
-                        strHtml = strHtml & " <a class=pgnolnk href=" & bookmark & "?pg=" & pg - 1 & "&searchtype=DDQs><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
+                        strHtml = strHtml & " <a class=pgnolnk href=" & strFileName & "?pg=" & pg - 1 & "&searchtype=DDQs><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
                     Else
                         strHtml = strHtml & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
                     End If
@@ -181,13 +181,13 @@ Module DDQs
                     ' text.
                     For i = 1 To rs.PageCount
                         If i <> pg Then
-                            strHtml = strHtml & " <font class=smallfont><b><a class=pgnolnk href=" & bookmark & "?pg=" & i & "&searchtype=DDqs>" & i & "</a></b></font>"
+                            strHtml = strHtml & " <font class=smallfont><b><a class=pgnolnk href=" & strFileName & "?pg=" & i & "&searchtype=DDqs>" & i & "</a></b></font>"
                         Else
                             strHtml = strHtml & " <font class=smallfont><b>" & i & "</b></font>"
                         End If
                     Next
                     If pg < rs.PageCount Then
-                        strHtml = strHtml & " | <a class=pgnolnk href=" & bookmark & "?pg=" & pg + 1 & "&searchtype=ddqs>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
+                        strHtml = strHtml & " | <a class=pgnolnk href=" & strFileName & "?pg=" & pg + 1 & "&searchtype=ddqs>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
                     Else
                         strHtml = strHtml & " | Next <img src='nexentry.gif'  border='0' align='absmiddle'>"
                     End If
@@ -262,20 +262,20 @@ Module DDQs
             strHtml = strHtml & " <td class=listnos>"
             If glPageSize <> 0 Then
                 If pg > 1 Then
-                    strHtml = strHtml & " <a class=pgnolnk href=" & bookmark & "?pg=" & pg - 1 & "&searchtype=DDQs><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
+                    strHtml = strHtml & " <a class=pgnolnk href=" & strFileName & "?pg=" & pg - 1 & "&searchtype=DDQs><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
                 Else
                     strHtml = strHtml & " <img src='prentry.gif'  border='0' align='absmiddle'>Prev | "
                 End If
                 Dim i As Integer
                 For i = 1 To rs.PageCount
                     If i <> pg Then
-                        strHtml = strHtml & " <font class=smallfont><b><a class=pgnolnk href=" & bookmark & "?pg=" & i & "&searchtype=DDqs>" & i & "</a></b></font>"
+                        strHtml = strHtml & " <font class=smallfont><b><a class=pgnolnk href=" & strFileName & "?pg=" & i & "&searchtype=DDqs>" & i & "</a></b></font>"
                     Else
                         strHtml = strHtml & " <font class=smallfont><b>" & i & "</b></font>"
                     End If
                 Next
                 If pg < rs.PageCount Then
-                    strHtml = strHtml & " | <a class=pgnolnk href=" & bookmark & "?pg=" & pg + 1 & "&searchtype=ddqs>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
+                    strHtml = strHtml & " | <a class=pgnolnk href=" & strFileName & "?pg=" & pg + 1 & "&searchtype=ddqs>Next<img src='nexentry.gif'  border='0' align='absmiddle'></a>"
                 Else
                     strHtml = strHtml & " | Next <img src='nexentry.gif'  border='0' align='absmiddle'>"
                 End If
@@ -341,8 +341,8 @@ Module DDQs
                 filepath = Application.StartupPath & "\html\" & idName & "DDQs.html"
             End If
             Dim rs As New ADODB.Recordset
-            Dim rsSchedule As New ADODB.Recordset
-            Dim strSQLSchd As String
+            Dim rsOthers As New ADODB.Recordset
+            Dim strOtherSQL As String
             ' idName is a Long, so only a number can enter this SQL.
             strSQL = "SELECT DDQ.ID,DDQ.DDQREFNo,DDQ.PID, DDQ.ODate, DDQ.OtherLink, DDQ.Heading, DDQ.Commodity, Schedule.ID,Schedule.ScheduleID,Schedule.Heading,Schedule.ScheduleType, DDQ.Applicants, DDQ.BriefFacts,DDQ.MoreBriefFacts,DDQ.BriefFacts1,DDQ.BriefFacts2, DDQ.OrderText, DDQ.DateFrom, DDQ.DateTo, DDQ.Tilldate, DDQ.References, DDQ.Comments FROM DDQ LEFT JOIN Schedule ON DDQ.ScheduleID = Schedule.ID where DDQ.ID=" & idName
             cn.Open()
@@ -492,18 +492,18 @@ Module DDQs
             strHTMLString = strHTMLString & "<img src='transparent.gif' width='1' height='10'>"
 
             ' Other rulings with the same PID, excluding this one, ordered by gid and then by ID.
-            strSQLSchd = "select id ,datefrom,dateto,tilldate from DDQ where PID= " & rs.Fields("PID").Value & " and id <> " & rs.Fields("DDQ.ID").Value & " order by gid,id"
+            strOtherSQL = "select id ,datefrom,dateto,tilldate from DDQ where PID= " & rs.Fields("PID").Value & " and id <> " & rs.Fields("DDQ.ID").Value & " order by gid,id"
             cn.Open()
-            rsSchedule.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            rsSchedule.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
-            rsSchedule.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            rsSchedule.Open(strSQLSchd, cn)
-            rsSchedule.ActiveConnection = Nothing
+            rsOthers.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            rsOthers.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
+            rsOthers.LockType = ADODB.LockTypeEnum.adLockOptimistic
+            rsOthers.Open(strOtherSQL, cn)
+            rsOthers.ActiveConnection = Nothing
             cn.Close()
             ' Clearing it here keeps the main ruling's period out of the first related entry.
             POO = ""
             ' The "Other" heading is added only when related rulings exist.
-            If (rsSchedule.RecordCount > 0) Then
+            If (rsOthers.RecordCount > 0) Then
                 strHTMLString = strHTMLString & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
                 strHTMLString = strHTMLString & " <tr>"
                 strHTMLString = strHTMLString & "<td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>Other</font>"
@@ -517,18 +517,18 @@ Module DDQs
             Dim i As Long
             ' This runs once per related ruling. POO starts empty for a row whose DateFrom is
             ' empty.
-            For i = 0 To rsSchedule.RecordCount - 1
-                If rsSchedule.Fields("DateFrom").Value.ToString <> "" Then
-                    POO = rsSchedule.Fields("DateFrom").Value
+            For i = 0 To rsOthers.RecordCount - 1
+                If rsOthers.Fields("DateFrom").Value.ToString <> "" Then
+                    POO = rsOthers.Fields("DateFrom").Value
                 Else
                     POO = ""
                 End If
                 ' TillDate is read as a Boolean here. False appends DateTo, and True appends "Till
                 ' Date".
-                If (rsSchedule.Fields("TillDate").Value = False) Then
-                    POO = POO & " - " & rsSchedule.Fields("DateTo").Value
+                If (rsOthers.Fields("TillDate").Value = False) Then
+                    POO = POO & " - " & rsOthers.Fields("DateTo").Value
                 Else
-                    If (rsSchedule.Fields("TillDate").Value = True) Then
+                    If (rsOthers.Fields("TillDate").Value = True) Then
                         POO = POO & " - Till Date"
                     End If
                 End If
@@ -538,9 +538,9 @@ Module DDQs
                 strHTMLString = strHTMLString & "<img src='transbullet.gif' align='absmiddle' width='18' height='13'>&nbsp;"
                 ' Each related ruling is listed under its period text and links to its own detail
                 ' page.
-                strHTMLString = strHTMLString & "<a href=DDQs.html?id=" & rsSchedule.Fields("ID").Value & ">" & POO & "</a></p>"
+                strHTMLString = strHTMLString & "<a href=DDQs.html?id=" & rsOthers.Fields("ID").Value & ">" & POO & "</a></p>"
                 strHTMLString = strHTMLString & "</td>"
-                rsSchedule.MoveNext()
+                rsOthers.MoveNext()
                 strHTMLString = strHTMLString & " </tr>"
             Next
 
@@ -566,15 +566,15 @@ Module DDQs
 
             ' The file is written and closed before navigation so the browser reads the complete
             ' page.
-            Dim myFile As New IO.StreamWriter(file, System.Text.Encoding.Default)
-            myFile.WriteLine(strHTMLString)
-            myFile.Close()
+            Dim writer As New IO.StreamWriter(file, System.Text.Encoding.Default)
+            writer.WriteLine(strHTMLString)
+            writer.Close()
             ' The recordsets are closed only after the page is saved. Their field values are no
             ' longer needed.
             rs.Close()
             rs = Nothing
-            rsSchedule.Close()
-            rsSchedule = Nothing
+            rsOthers.Close()
+            rsOthers = Nothing
             ' The page opens in the window the call came from.
             If fromExplorer = False Then
                 frmhtml.WebBrowser.Navigate(filepath)
