@@ -74,10 +74,10 @@ Module Alpha
     Function makeHTMLalphabetical(ByVal pg As Long, Optional ByVal fromSearch As Integer = 0, Optional ByVal character As String = "0") As String
 
 
-        Dim PG1 As Long
+        Dim numRecords As Long
         Dim Data As String
-        Dim strListType As String
-        Dim strListtable As String
+        Dim strDateTo As String
+        Dim strListLink As String
         Dim strfilename As String
         Dim rs As New ADODB.Recordset
         Try
@@ -158,12 +158,12 @@ Module Alpha
                 ' cursor position; with 45 records and a page size of 20, page 3 starts at
                 ' position 41, giving 45 - 41 + 1 = 5 rows. Every other page is full. With
                 ' glPageSize 0 there is one page, so this yields RecordCount.
-                PG1 = rs.RecordCount - rs.AbsolutePosition + 1
+                numRecords = rs.RecordCount - rs.AbsolutePosition + 1
             Else
-                PG1 = glPageSize
+                numRecords = glPageSize
             End If
             Else
-                PG1 = 0
+                numRecords = 0
             End If
 
             Data = Data & " <table width='100%' border='0' cellspacing='5' cellpadding='0'>"
@@ -222,7 +222,7 @@ Module Alpha
                 Data = Data & " <td class=listnos>"
                 ' Example with page size 20 on page 3 holding 5 rows: 2 * 20 + 1 = 41 to 40 + 5 =
                 ' 45.
-                Data = Data & " | Page <font class=smallfont><b>" & pg & "</b></font> of <font class=smallfont><b>" & rs.PageCount & "</b></font> |Showing records <font class=smallfont><b> " & ((pg - 1) * glPageSize + 1) & " - " & (((pg - 1) * glPageSize) + PG1) & "</b></font> of <font class=smallfont><b>" & rs.RecordCount & "  </b></font>|<br>"
+                Data = Data & " | Page <font class=smallfont><b>" & pg & "</b></font> of <font class=smallfont><b>" & rs.PageCount & "</b></font> |Showing records <font class=smallfont><b> " & ((pg - 1) * glPageSize + 1) & " - " & (((pg - 1) * glPageSize) + numRecords) & "</b></font> of <font class=smallfont><b>" & rs.RecordCount & "  </b></font>|<br>"
                 If glPageSize <> 0 Then
                     If pg > 1 Then
                         ' Page links carry the current character so paging stays within the chosen
@@ -274,8 +274,8 @@ Module Alpha
 
             ' X alternates the light and dark row classes, starting light on every page.
             Dim X As Integer = 0
-            ' Reads PG1 rows onward from the position set by AbsolutePage.
-            For i = 0 To PG1 - 1
+            ' Reads numRecords rows onward from the position set by AbsolutePage.
+            For i = 0 To numRecords - 1
                 If X = 0 Then
                     Data = Data & " <tr class=altLight>"
                     X = 1
@@ -287,29 +287,29 @@ Module Alpha
                 ' A DateTo that is not a date, such as null, marks an open-ended period. The
                 ' printable version prints the raw value instead.
                 If IsDate(rs.Fields("DateTo").Value) Then
-                    strListType = rs.Fields("DateTo").Value
+                    strDateTo = rs.Fields("DateTo").Value
                 Else
-                    strListType = "Till Date"
+                    strDateTo = "Till Date"
                 End If
 
                 ' No list link is added when ListID is null or empty.
                 If IsDBNull(rs.Fields("ListID").Value) Then
-                    strListtable = ""
+                    strListLink = ""
                 Else
                     If Len(rs.Fields("ListID").Value) <> 0 Then
-                        strListtable = "<br><a class=pgnolnk href=PrintableList.html?id=" & rs.Fields("Listid").Value & ">List - " & rs.Fields("ListID").Value & "</a>"
+                        strListLink = "<br><a class=pgnolnk href=PrintableList.html?id=" & rs.Fields("Listid").Value & ">List - " & rs.Fields("ListID").Value & "</a>"
                     Else
-                        strListtable = ""
+                        strListLink = ""
                     End If
                 End If
 
                 Data = Data & " <td width='30%' class=left valign=top>" & rs.Fields("Heading").Value & "</td>"
-                Data = Data & " <td width='12%' valign=top class=center>" & rs.Fields("DateFrom").Value & "<br>" & strListType & "</td>"
+                Data = Data & " <td width='12%' valign=top class=center>" & rs.Fields("DateFrom").Value & "<br>" & strDateTo & "</td>"
                 ' The SELECT returns four columns named ID, so these are read by table-qualified
                 ' name. The second notification short number and the list id are aliased as
                 ' ShortNo1 and ListID. Renaming or re-aliasing them in the query breaks these
                 ' lookups.
-                Data = Data & " <td width='10%' valign=top class=center><a class=pgnolnk href=Schedule-" & rs.Fields("ScheduleType").Value & ".html?id=" & rs.Fields("schedule.id").Value & ">" & rs.Fields("ScheduleID").Value & strListtable & "</a></td>"
+                Data = Data & " <td width='10%' valign=top class=center><a class=pgnolnk href=Schedule-" & rs.Fields("ScheduleType").Value & ".html?id=" & rs.Fields("schedule.id").Value & ">" & rs.Fields("ScheduleID").Value & strListLink & "</a></td>"
                 Data = Data & " <td width='10%' valign=top class=center>" & rs.Fields("RateOFSalesTax").Value & "</td>"
                 Data = Data & " <td width='10%' valign=top class=center><a class=pgnolnk href=Notifications.html?id=" & rs.Fields("Notifications.id").Value & ">" & rs.Fields("ShortNo").Value & "</a>"
                 ' A second notification is appended after a comma only when its short number is

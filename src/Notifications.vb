@@ -205,7 +205,7 @@ Module Notifications
         Dim page As String
         Dim addParam As String
         Dim parityColor As Integer
-        Dim qpg As Long
+        Dim numRecords As Long
 
         Try
             ' Modes 1 and 2 reuse recordsets that were filled elsewhere. Setting AbsolutePage and
@@ -326,11 +326,11 @@ Module Notifications
                 If pg = rsList.PageCount Then
                     ' On the last page, AbsolutePosition is the first record of the page, so this
                     ' counts the records that remain. For example, 23 records with a page size of
-                    ' 10 on page 3 give AbsolutePosition 21 and qpg = 23 - 21 + 1 = 3. When
-                    ' glPageSize is 0 there is one page, and qpg comes out as RecordCount.
-                    qpg = CInt(rsList.RecordCount - CInt(rsList.AbsolutePosition) + 1)
+                    ' 10 on page 3 give AbsolutePosition 21 and numRecords = 23 - 21 + 1 = 3. When
+                    ' glPageSize is 0 there is one page, and numRecords comes out as RecordCount.
+                    numRecords = CInt(rsList.RecordCount - CInt(rsList.AbsolutePosition) + 1)
                 Else
-                    qpg = glPageSize
+                    numRecords = glPageSize
                 End If
 
                 If glPageSize <> 0 Then
@@ -340,7 +340,7 @@ Module Notifications
                                     & "Showing records <font class=smallfont><b> " _
                                     & ((pg - 1) * glPageSize + 1) _
                                     & " - " _
-                                    & ((pg - 1) * glPageSize + qpg) _
+                                    & ((pg - 1) * glPageSize + numRecords) _
                                     & "</b></font> of <font class=smallfont><b>" _
                                     & (rsList.RecordCount) _
                                     & "  </b></font>|"
@@ -391,9 +391,9 @@ Module Notifications
                 list += " </tr>"
 
                 parityColor = 0
-                ' qpg rows are read from the current position, and MoveNext is called once per
+                ' numRecords rows are read from the current position, and MoveNext is called once per
                 ' row.
-                For r = 0 To qpg - 1
+                For r = 0 To numRecords - 1
                     If parityColor = 0 Then
                         list += " <tr class=altLight>"
                         parityColor = 1

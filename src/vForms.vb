@@ -80,7 +80,7 @@ Module vForms
     Public Function makeHTMLVForms(ByVal pg As String, Optional ByVal fromSearch As Integer = 0, Optional ByVal character As String = "0") As String
         Dim strHTML As String = ""
         Dim rs As New ADODB.Recordset
-        Dim pageSize As Long
+        Dim numRecords As Long
         Dim bAlt As Integer
         Dim pgcntr As Integer
         Dim itmcntr As Integer
@@ -159,15 +159,15 @@ Module vForms
             ' below, under Option Strict Off.
             rs.AbsolutePage = pg
             ' On the last page only the remaining rows are shown. Example: 23 records, page size
-            ' 10, pg 3. AbsolutePage 3 puts AbsolutePosition at 21, so pageSize is 23 - 21 + 1 =
+            ' 10, pg 3. AbsolutePage 3 puts AbsolutePosition at 21, so numRecords is 23 - 21 + 1 =
             ' 3.
             If CDbl(pg) = rs.PageCount Then
-                pageSize = (rs.RecordCount) - (rs.AbsolutePosition) + 1
+                numRecords = (rs.RecordCount) - (rs.AbsolutePosition) + 1
             Else
-                pageSize = glPageSize
+                numRecords = glPageSize
             End If
             Else
-                pageSize = 0
+                numRecords = 0
             End If
 
             strHTML &= " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
@@ -203,9 +203,9 @@ Module vForms
                 strHTML &= " <tr>"
                 strHTML &= " <td class=listnos>"
                 ' The shown range is computed from pg and glPageSize. Example: pg 2, glPageSize
-                ' 10, pageSize 10 gives "11 - 20". On a short last page the upper bound uses
-                ' pageSize instead.
-                strHTML &= " | Page <b>" & (pg) & "</b> of <b>" & (rs.PageCount) & "</b> |Showing records <b> " & (((pg) - 1) * glPageSize) + 1 & " - " & ((pg - 1) * glPageSize) + pageSize & "</b> of <b>" & rs.RecordCount & "  </b>|<br>"
+                ' 10, numRecords 10 gives "11 - 20". On a short last page the upper bound uses
+                ' numRecords instead.
+                strHTML &= " | Page <b>" & (pg) & "</b> of <b>" & (rs.PageCount) & "</b> |Showing records <b> " & (((pg) - 1) * glPageSize) + 1 & " - " & ((pg - 1) * glPageSize) + numRecords & "</b> of <b>" & rs.RecordCount & "  </b>|<br>"
                 If Not glPageSize = 0 Then
                     If (pg) > 1 Then
                         strHTML &= " <a class=pgnolnk href=" & PageName & "?pg=" & (pg) - 1 & "&searchtype=vForms><img src='prentry.gif'  border='0' align='absmiddle'>Prev</a> | "
@@ -251,9 +251,9 @@ Module vForms
             strHTML &= " </tr>"
 
             bAlt = 0
-            ' Exactly pageSize rows are read from the current position. This relies on pageSize
+            ' Exactly numRecords rows are read from the current position. This relies on numRecords
             ' never exceeding the records left after AbsolutePage.
-            For itmcntr = 0 To pageSize - 1
+            For itmcntr = 0 To numRecords - 1
                 ' bAlt toggles between 0 and 1 so successive rows alternate between the light and
                 ' dark classes.
                 If bAlt = 0 Then
