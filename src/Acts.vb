@@ -329,7 +329,7 @@ End Try
         Dim rsAmnds As New Recordset()
         Dim rsDetails As New Recordset()
         Dim inlp As Long
-        Dim theGlobalID As String
+        Dim sectionName As String
         Dim filename As String
         Dim amndSQL As String
         Dim strHTML, tempch As String
@@ -505,10 +505,10 @@ End Try
                     amndSQL = "select id, Actid + ' - ' + heading  as Amendements from Acts where PID= " & rsDetails.Fields("PID").Value & " and id <> " & rsDetails.Fields("ID").Value & " and individual=false order by gid,id"
                     ' This is the header text shown above the related links, and it differs for
                     ' the two kinds of row.
-                    theGlobalID = "Other Details"
+                    sectionName = "Other Details"
                 Else
                     amndSQL = "select id, Actid + ' - ' + heading  as Amendements from Acts where iD= " & rsDetails.Fields("ParentID").Value & " and id <> " & rsDetails.Fields("ID").Value & " and individual=false order by gid,id"
-                    theGlobalID = "See Detail Section"
+                    sectionName = "See Detail Section"
                 End If
 
                 cn.open()
@@ -524,7 +524,7 @@ End Try
                     strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
                     strHTML = strHTML & " <tr>"
                     ' The header row is written only when related rows exist.
-                    strHTML = strHTML & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & theGlobalID & "</font>"
+                    strHTML = strHTML & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & sectionName & "</font>"
                     strHTML = strHTML & "</b></td>"
                     strHTML = strHTML & " </tr>"
                     strHTML = strHTML & " <tr>"

@@ -69,7 +69,7 @@ Module Notifications
     End Function
     'Builds the list query for the selected menu
     Public Function setNotificationstr() As String
-        Dim m_temp As String = ""
+        Dim strQuery As String = ""
         ' A menu name not listed here leaves the query as an empty string.
         Select Case frmhtml.mnuName
 
@@ -80,7 +80,7 @@ Module Notifications
                 ' val(pid) sorts pid as a number, so "10" comes before "9" in this descending
                 ' order. Every other menu case repeats this filter after its own category flag, so
                 ' a change here must be made in all of them.
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                                 & " WHERE (((m.ID) In" _
                                 & " (select id from Notifications a " _
                                 & " where gid = " _
@@ -92,7 +92,7 @@ Module Notifications
 
 
             Case "NotificationAct"
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                          & " WHERE (Actwise =true) and (((m.ID) In" _
                          & " (select id from Notifications a " _
                          & " where gid = " _
@@ -103,7 +103,7 @@ Module Notifications
                          & " having sum(gid)=0 ))) order by val(pid) desc,gid desc,id desc"
 
             Case "NotificationRule"
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                                & " WHERE (Rulewise =true) and (((m.ID) In" _
                                & " (select id from Notifications a " _
                                & " where gid = " _
@@ -114,7 +114,7 @@ Module Notifications
                                & " having sum(gid)=0 ))) order by val(pid) desc,gid desc,id desc"
 
             Case "NotificationCircular"
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                                 & " WHERE (Circularwise =true) and (((m.ID) In" _
                                 & " (select id from Notifications a " _
                                 & " where gid = " _
@@ -124,7 +124,7 @@ Module Notifications
                                 & " where sub.pid=m.pid " _
                                 & " having sum(gid)=0 ))) order by val(pid) desc,gid desc,id desc"
             Case "NotificationSchedule"
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                                  & " WHERE (Schedulewise =true) and (((m.ID) In" _
                                  & " (select id from Notifications a " _
                                  & " where gid = " _
@@ -135,7 +135,7 @@ Module Notifications
                                  & " having sum(gid)=0 ))) order by val(pid) desc,gid desc,id desc"
 
             Case "NotificationmyList"
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                                   & " WHERE (Listwise =true) and (((m.ID) In" _
                                   & " (select id from Notifications a " _
                                   & " where gid = " _
@@ -145,7 +145,7 @@ Module Notifications
                                   & " where sub.pid=m.pid " _
                                   & " having sum(gid)=0 ))) order by val(pid) desc,gid desc,id desc"
             Case "NotificationDDQ"
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                                    & " WHERE (ddqwise =true) and (((m.ID) In" _
                                    & " (select id from Notifications a " _
                                    & " where gid = " _
@@ -155,7 +155,7 @@ Module Notifications
                                    & " where sub.pid=m.pid " _
                                    & " having sum(gid)=0 ))) order by val(pid) desc,gid desc,id desc"
             Case "NotificationForm"
-                m_temp = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
+                strQuery = "SELECT ID,NotificationID,Authority,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption From Notifications m" _
                                    & " WHERE (Formwise =true) and (((m.ID) In" _
                                    & " (select id from Notifications a " _
                                    & " where gid = " _
@@ -165,7 +165,7 @@ Module Notifications
                                    & " where sub.pid=m.pid " _
                                    & " having sum(gid)=0 ))) order by val(pid) desc,gid desc,id desc"
         End Select
-        setNotificationstr = m_temp
+        setNotificationstr = strQuery
     End Function
 
     'Show list page if it is selected from other document

@@ -299,7 +299,7 @@ Module Rules
     ''' </summary>
     Public Sub ShowRule(ByVal idName As Long, Optional ByVal fromExplorer As Boolean = False)
         Dim rsTmp As Recordset, rstmp2 As Recordset
-        Dim strAttach, s1, cString, strRem As String
+        Dim strAttach, sectionName, strOtherSQL, strRem As String
         Dim brk As Long
         rstmp2 = New ADODB.Recordset
         Dim fname As String
@@ -466,11 +466,11 @@ Module Rules
             If rstmp2.Fields("Individual").Value = False Then
                 ' In Access SQL, + with a null operand gives null. A null RuleID or Heading
                 ' therefore leaves that link's text empty.
-                cString = "select id ,Ruleid + ' - ' + Heading as Amendements from Rules where PID= " & rstmp2.Fields("PID").Value & " and id <> " & rstmp2.Fields("ID").Value & " and individual=false order by gid,id"
-                s1 = "Other Details"
+                strOtherSQL = "select id ,Ruleid + ' - ' + Heading as Amendements from Rules where PID= " & rstmp2.Fields("PID").Value & " and id <> " & rstmp2.Fields("ID").Value & " and individual=false order by gid,id"
+                sectionName = "Other Details"
             Else
-                cString = "select id ,Ruleid + ' - ' + Heading as Amendements from Rules where ID= " & rstmp2.Fields("ParentID").Value & " and id <> " & rstmp2.Fields("ID").Value & " and individual=false order by gid,id"
-                s1 = "See Detail Section"
+                strOtherSQL = "select id ,Ruleid + ' - ' + Heading as Amendements from Rules where ID= " & rstmp2.Fields("ParentID").Value & " and id <> " & rstmp2.Fields("ID").Value & " and individual=false order by gid,id"
+                sectionName = "See Detail Section"
             End If
 
             cn.Open()
@@ -478,7 +478,7 @@ Module Rules
             rsTmp.CursorLocation = CursorLocationEnum.adUseClient
             rsTmp.CursorType = CursorTypeEnum.adOpenStatic
             rsTmp.LockType = LockTypeEnum.adLockBatchOptimistic
-            rsTmp.Open(cString, cn)
+            rsTmp.Open(strOtherSQL, cn)
             rsTmp.ActiveConnection = Nothing
             Finally
                 cn.Close()
@@ -488,7 +488,7 @@ Module Rules
             If rsTmp.RecordCount > 0 Then
                 strAttach = strAttach & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
                 strAttach = strAttach & " <tr>"
-                strAttach = strAttach & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & s1 & "</font>"
+                strAttach = strAttach & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & sectionName & "</font>"
                 strAttach = strAttach & "</b></td>"
                 strAttach = strAttach & " </tr>"
                 strAttach = strAttach & " <tr>"
@@ -587,10 +587,10 @@ Module Rules
         strAttach = ""
         Dim rstmp2 As Recordset
         rstmp2 = New Recordset
-        Dim strHeader As String
+        Dim strQuery As String
         ' This is the same pid, gid, id order as the default list, but without the filter for one
         ' current row per pid.
-        strHeader = "select * FROM Rules where individual=false order by val(pid),gid,id"
+        strQuery = "select * FROM Rules where individual=false order by val(pid),gid,id"
 
 
         Try
@@ -601,7 +601,7 @@ Module Rules
             rstmp2.CursorLocation = CursorLocationEnum.adUseClient
             rstmp2.CursorType = CursorTypeEnum.adOpenStatic
             rstmp2.LockType = LockTypeEnum.adLockBatchOptimistic
-            rstmp2.Open(strHeader, cn)
+            rstmp2.Open(strQuery, cn)
             rstmp2.ActiveConnection = Nothing
             cn.Close()
 

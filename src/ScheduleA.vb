@@ -314,7 +314,7 @@ Module ScheduleA
             Dim file As String
             Dim i As Long
             Dim fs As FileStream
-            Dim msg As String
+            Dim strHTML As String
             ' Same drive-root rule as ScheduleALoad. Example: id 12 gives
             ' "html\12Schedule-A.html".
             If Len(Application.StartupPath) = 3 Then
@@ -347,84 +347,84 @@ Module ScheduleA
                 POO = POO & " - Till Date"
             End If
 
-            msg = " <html>"
-            msg = msg & " <Head>"
-            msg = msg & " <Title>" & xRs.Fields("ScheduleID").Value & " " & xRs.Fields("Heading").Value & " " & POO & "</title>"
-            msg = msg & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-            msg = msg & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-            msg = msg & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-            msg = msg & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-            msg = msg & " </Head>"
-            msg = msg & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
-            msg = msg & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
-            msg = msg & " <tr>"
-            msg = msg & " <td class=listheading align='center'>"
-            msg = msg & " <b>MVat Schedule - 'A' </b>"
-            msg = msg & " </td>"
-            msg = msg & " </tr>"
-            msg = msg & " </table><img src='transparent.gif' width='1' height='10'>"
-            msg = msg & "<table width='100%' border='0' cellspacing='0' class=midtable>"
+            strHTML = " <html>"
+            strHTML = strHTML & " <Head>"
+            strHTML = strHTML & " <Title>" & xRs.Fields("ScheduleID").Value & " " & xRs.Fields("Heading").Value & " " & POO & "</title>"
+            strHTML = strHTML & "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+            strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
+            strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
+            strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
+            strHTML = strHTML & " </Head>"
+            strHTML = strHTML & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' >"
+            strHTML = strHTML & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td class=listheading align='center'>"
+            strHTML = strHTML & " <b>MVat Schedule - 'A' </b>"
+            strHTML = strHTML & " </td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table><img src='transparent.gif' width='1' height='10'>"
+            strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' class=midtable>"
             ' Each field row appears only when its trimmed text is non-empty. Period of operation
             ' is always shown.
             If Len(Trim(xRs.Fields("ScheduleID").Value & "")) <> 0 Then
-                msg = msg & " <tr>"
-                msg = msg & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
-                msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
-                msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("ScheduleID").Value & "</td>"
-                msg = msg & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & xRs.Fields("ScheduleID").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Len(Trim(xRs.Fields("Heading").Value & "")) <> 0 Then
-                msg = msg & " <tr class=highlight>"
-                msg = msg & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
-                msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
-                msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Heading").Value & "</td>"
-                msg = msg & " </tr>"
+                strHTML = strHTML & " <tr class=highlight>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & xRs.Fields("Heading").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Len(Trim(xRs.Fields("Description").Value & "")) <> 0 Then
-                msg = msg & " <tr>"
-                msg = msg & " <td width='25%' class=left valign='top'><b>Description</b></td>"
-                msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
-                msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Description").Value & "</td>"
-                msg = msg & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & xRs.Fields("Description").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Len(Trim(xRs.Fields("Conditions").Value & "")) <> 0 Then
-                msg = msg & " <tr>"
-                msg = msg & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
-                msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
-                msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Conditions").Value & "</td>"
-                msg = msg & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Conditions and Exemptions</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & xRs.Fields("Conditions").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
-            msg = msg & " <tr>"
-            msg = msg & " <td width='25%' class=left valign='top'><b>Period of operation</b></td>"
-            msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
-            msg = msg & " <td width='73%' valign='top'>" & POO & "</td>"
-            msg = msg & " </tr>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Period of operation</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & POO & "</td>"
+            strHTML = strHTML & " </tr>"
             If Len(Trim(xRs.Fields("Notification").Value & "")) <> 0 Then
-                msg = msg & " <tr>"
-                msg = msg & " <td width='25%' class=left valign='top'><b>References</b></td>"
-                msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
-                msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Notification").Value & "</td>"
-                msg = msg & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & xRs.Fields("Notification").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
             If Len(Trim(xRs.Fields("Comments").Value & "")) <> 0 Then
-                msg = msg & " <tr>"
-                msg = msg & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
-                msg = msg & " <td width='2%' valign='top'><b>:</b></td>"
-                msg = msg & " <td width='73%' valign='top'>" & xRs.Fields("Comments").Value & "</td>"
-                msg = msg & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
+                strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+                strHTML = strHTML & " <td width='73%' valign='top'>" & xRs.Fields("Comments").Value & "</td>"
+                strHTML = strHTML & " </tr>"
             End If
-            msg = msg & " </table>"
-            msg = msg & "<img src='transparent.gif' width='1' height='10'>"
-            Dim msg1 As String
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
+            Dim strOtherSQL As String
             Dim sectionName As String
             ' The "other periods" section differs by entry kind. A non-individual entry lists the
             ' other non-individual rows with the same PID. An individual entry lists the row named
             ' by its ParentID. The current ID is excluded in both cases.
             If xRs.Fields("Individual").Value = False Then
-                msg1 = "select id,datefrom,dateto,tilldate from schedule  where scheduletype='A' and  PID= " & xRs.Fields("PID").Value & " and id <> " & xRs.Fields("ID").Value & " and individual=false order by gid,id"
+                strOtherSQL = "select id,datefrom,dateto,tilldate from schedule  where scheduletype='A' and  PID= " & xRs.Fields("PID").Value & " and id <> " & xRs.Fields("ID").Value & " and individual=false order by gid,id"
                 sectionName = "Other Details"
             Else
-                msg1 = "select id,datefrom,dateto,tilldate from schedule where scheduletype='A' and ID= " & xRs.Fields("ParentID").Value & " and id <> " & xRs.Fields("ID").Value & " and individual=false order by gid,id"
+                strOtherSQL = "select id,datefrom,dateto,tilldate from schedule where scheduletype='A' and ID= " & xRs.Fields("ParentID").Value & " and id <> " & xRs.Fields("ID").Value & " and individual=false order by gid,id"
                 sectionName = "See Detail Section"
             End If
             cn.Open()
@@ -432,27 +432,27 @@ Module ScheduleA
                 .CursorLocation = CursorLocationEnum.adUseClient
                 .CursorType = CursorTypeEnum.adOpenStatic
                 .LockType = LockTypeEnum.adLockOptimistic
-                .Open(msg1, cn)
+                .Open(strOtherSQL, cn)
                 .ActiveConnection = Nothing
             End With
             cn.Close()
             POO = ""
             ' The section heading is added only when there is at least one other period.
             If xRs1.RecordCount > 0 Then
-                msg = msg & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
-                msg = msg & " <tr>"
-                msg = msg & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & sectionName & "</font>"
-                msg = msg & "</b></td>"
-                msg = msg & " </tr>"
-                msg = msg & " <tr>"
-                msg = msg & " <td><img src='transparent.gif' width='1' height='5'></td>"
-                msg = msg & " </tr>"
+                strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & sectionName & "</font>"
+                strHTML = strHTML & "</b></td>"
+                strHTML = strHTML & " </tr>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td><img src='transparent.gif' width='1' height='5'></td>"
+                strHTML = strHTML & " </tr>"
             End If
             ' Each other period links to that row's own detail page by ID. The link text is its
             ' period, built the same way as above.
             For i = 0 To xRs1.RecordCount - 1
                 POO = ""
-                msg = msg & " <tr>"
+                strHTML = strHTML & " <tr>"
                 If xRs1.Fields("DateFrom").Value.ToString <> "" Then
                     POO = xRs1.Fields("DateFrom").Value
                 End If
@@ -461,34 +461,34 @@ Module ScheduleA
                 ElseIf xRs1.Fields("TillDate").Value.ToString Then
                     POO = POO & " - Till Date"
                 End If
-                msg = msg & "<td>"
-                msg = msg & "<p style='padding-left: 10'>"
-                msg = msg & "<img src='transbullet.gif' align='absmiddle' width='18' height='13'>&nbsp;"
-                msg = msg & "<a href=Schedule-A.html?id=" & xRs1.Fields("ID").Value & ">" & POO & "</a></p>"
-                msg = msg & "</td>"
+                strHTML = strHTML & "<td>"
+                strHTML = strHTML & "<p style='padding-left: 10'>"
+                strHTML = strHTML & "<img src='transbullet.gif' align='absmiddle' width='18' height='13'>&nbsp;"
+                strHTML = strHTML & "<a href=Schedule-A.html?id=" & xRs1.Fields("ID").Value & ">" & POO & "</a></p>"
+                strHTML = strHTML & "</td>"
                 xRs1.MoveNext()
-                msg = msg & " </tr>"
+                strHTML = strHTML & " </tr>"
             Next
-            msg = msg & " <tr>"
-            msg = msg & " <td><img src='transparent.gif' width='1' height='5'></td>"
-            msg = msg & " </tr>"
-            msg = msg & " </table>"
-            msg = msg & "<img src='transparent.gif' width='1' height='10'>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td><img src='transparent.gif' width='1' height='5'></td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table>"
+            strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
             ' The link back to the list is omitted when shown in frmExplorer.
             If Not fromExplorer Then
-                msg = msg & " <table width=100% class=listnos>"
-                msg = msg & " <tr>"
-                msg = msg & " <td class=center>"
-                msg = msg & "<a href='ScheduleAHome.html'>Show Schedule A List</a>"
-                msg = msg & " </td>"
-                msg = msg & " </tr>"
-                msg = msg & " </table>"
+                strHTML = strHTML & " <table width=100% class=listnos>"
+                strHTML = strHTML & " <tr>"
+                strHTML = strHTML & " <td class=center>"
+                strHTML = strHTML & "<a href='ScheduleAHome.html'>Show Schedule A List</a>"
+                strHTML = strHTML & " </td>"
+                strHTML = strHTML & " </tr>"
+                strHTML = strHTML & " </table>"
             End If
             ' FileMode.Create overwrites the entry's earlier file. The file is written and closed
             ' before Navigate, so the browser reads the complete page.
             fs = New FileStream(file, FileMode.Create, FileAccess.Write)
             Dim sw As New StreamWriter(fs, System.Text.Encoding.Default)
-            sw.WriteLine(msg)
+            sw.WriteLine(strHTML)
             sw.Close()
             xRs.Close()
             xRs = Nothing

@@ -321,7 +321,7 @@ Module ScheduleB
         Dim rs, rs1 As New Recordset
         Dim HtmlFile As String
         Dim HtmlDESC As String
-        Dim otherdetails As String
+        Dim strOtherSQL As String
         Dim fs As FileStream
         Dim r As Long
         Dim othercaption As String
@@ -445,10 +445,10 @@ Module ScheduleB
             ' instead links to its ParentID row. Both queries exclude the entry itself, return
             ' only non-individual rows, and order by gid then id.
             If rs1.Fields("Individual").Value = False Then
-                otherdetails = "select id,datefrom,dateto,tilldate from schedule  where scheduletype='B' and  PID= " & rs1.Fields("PID").Value & " and id <> " & rs1.Fields("ID").Value & " and individual=false order by gid,id"
+                strOtherSQL = "select id,datefrom,dateto,tilldate from schedule  where scheduletype='B' and  PID= " & rs1.Fields("PID").Value & " and id <> " & rs1.Fields("ID").Value & " and individual=false order by gid,id"
                 othercaption = "Other Details"
             Else
-                otherdetails = "select id,datefrom,dateto,tilldate from schedule where scheduletype='B' and ID= " & rs1.Fields("ParentID").Value & " and id <> " & rs1.Fields("ID").Value & " and individual=false order by gid,id"
+                strOtherSQL = "select id,datefrom,dateto,tilldate from schedule where scheduletype='B' and ID= " & rs1.Fields("ParentID").Value & " and id <> " & rs1.Fields("ID").Value & " and individual=false order by gid,id"
                 othercaption = "See Detail Section"
             End If
 
@@ -456,7 +456,7 @@ Module ScheduleB
             rs.CursorLocation = 3 'adUseClient
             rs.CursorType = 3 'adOpenStatic
             rs.LockType = 4 'adLockBatchOptimistic
-            rs.Open(otherdetails, cn)
+            rs.Open(strOtherSQL, cn)
             rs.ActiveConnection = Nothing
             cn.Close()
             POO = ""

@@ -357,9 +357,9 @@ Module ScheduleC
         Dim fhandle As FileStream
         Dim i As Long
         Dim strPath As String
-        Dim strQuestions As String
+        Dim strHTML As String
         Dim RsOther As New Recordset
-        Dim RsParent As New Recordset
+        Dim rsEntry As New Recordset
 
 
         strPath = "Schedule-C.html"
@@ -373,131 +373,131 @@ Module ScheduleC
         strSQL = "select * from Schedule where ID=" & idName & " and scheduleType='C'"
 
         cn.Open()
-        RsParent.CursorLocation = CursorLocationEnum.adUseClient
-        RsParent.CursorType = CursorTypeEnum.adOpenDynamic
-        RsParent.LockType = LockTypeEnum.adLockOptimistic
+        rsEntry.CursorLocation = CursorLocationEnum.adUseClient
+        rsEntry.CursorType = CursorTypeEnum.adOpenDynamic
+        rsEntry.LockType = LockTypeEnum.adLockOptimistic
         Try
-            RsParent.Open(strSQL, cn)
+            rsEntry.Open(strSQL, cn)
         Catch
             cn.Close()
             Throw
         End Try
-        RsParent.ActiveConnection = Nothing
+        rsEntry.ActiveConnection = Nothing
         cn.Close()
 
         POO = ""
-        ' An ID with no type-C row leaves RsParent at end of file, and the field reads here raise
+        ' An ID with no type-C row leaves rsEntry at end of file, and the field reads here raise
         ' an error.
-        If Not RsParent.Fields("DateFrom").Value.ToString = "" Then
-            POO = RsParent.Fields("DateFrom").Value
+        If Not rsEntry.Fields("DateFrom").Value.ToString = "" Then
+            POO = rsEntry.Fields("DateFrom").Value
         End If
 
-        If RsParent.Fields("TillDate").Value = False Then
-            POO = POO & " - " & RsParent.Fields("DateTo").Value
-        ElseIf RsParent.Fields("TillDate").Value = True Then
+        If rsEntry.Fields("TillDate").Value = False Then
+            POO = POO & " - " & rsEntry.Fields("DateTo").Value
+        ElseIf rsEntry.Fields("TillDate").Value = True Then
             POO = POO & " - Till Date"
         End If
 
 
-        strQuestions = " <html>"
-        strQuestions = strQuestions & " <Head>"
-        strQuestions = strQuestions & " <Title>" & RsParent.Fields("ScheduleID").Value & " " & RsParent.Fields("Heading").Value & " " & POO & "</title>"
-        strQuestions = strQuestions + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
-        strQuestions = strQuestions & " <link rel='stylesheet' href='ss.css' type='text/css'>"
-        strQuestions = strQuestions & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
-        strQuestions = strQuestions & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
-        strQuestions = strQuestions & " </Head>"
+        strHTML = " <html>"
+        strHTML = strHTML & " <Head>"
+        strHTML = strHTML & " <Title>" & rsEntry.Fields("ScheduleID").Value & " " & rsEntry.Fields("Heading").Value & " " & POO & "</title>"
+        strHTML = strHTML + "<div id='overDiv' style='position:absolute; visibility:hidden; z-index:1000;'></div><script language='JavaScript' src='overlib.js'></script>"
+        strHTML = strHTML & " <link rel='stylesheet' href='ss.css' type='text/css'>"
+        strHTML = strHTML & " <META http-equiv=Content-Type content='text/html; charset=windows-1252'>"
+        strHTML = strHTML & " <META http-equiv='Content Type' content=text/html;charset=iso-8859-1>"
+        strHTML = strHTML & " </Head>"
         ' The right-click menu is suppressed on detail pages.
-        strQuestions = strQuestions & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' oncontextmenu='return false;'> "
+        strHTML = strHTML & " <body leftmargin='10' topmargin='10' marginwidth='10' marginheight='10' oncontextmenu='return false;'> "
 
 
-        strQuestions = strQuestions & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
-        strQuestions = strQuestions & " <tr>"
-        strQuestions = strQuestions & " <td align='center' class=listheading>"
-        strQuestions = strQuestions & " <b>Schedule - 'C' </b>"
-        strQuestions = strQuestions & " </td>"
-        strQuestions = strQuestions & " </tr>"
-        strQuestions = strQuestions & " </table><img src='transparent.gif' width='1' height='10'>"
+        strHTML = strHTML & " <table width='100%' border='0' cellspacing='0' cellpadding='0'>"
+        strHTML = strHTML & " <tr>"
+        strHTML = strHTML & " <td align='center' class=listheading>"
+        strHTML = strHTML & " <b>Schedule - 'C' </b>"
+        strHTML = strHTML & " </td>"
+        strHTML = strHTML & " </tr>"
+        strHTML = strHTML & " </table><img src='transparent.gif' width='1' height='10'>"
 
         'Add Header Section
-        strQuestions = strQuestions & "<table width='100%' border='0' cellspacing='0' class=midtable>"
+        strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' class=midtable>"
 
-        If Not Len(Trim(RsParent.Fields("ScheduleID").Value & "")) = 0 Then
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
-            strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-            strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("ScheduleID").Value & "</td>"
-            strQuestions = strQuestions & " </tr>"
+        If Not Len(Trim(rsEntry.Fields("ScheduleID").Value & "")) = 0 Then
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Schedule Entry No</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & rsEntry.Fields("ScheduleID").Value & "</td>"
+            strHTML = strHTML & " </tr>"
         End If
-        If Not Len(Trim(RsParent.Fields("Heading").Value & "")) = 0 Then
-            strQuestions = strQuestions & " <tr class=highlight>"
-            strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
-            strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-            strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("Heading").Value & "</td>"
-            strQuestions = strQuestions & " </tr>"
+        If Not Len(Trim(rsEntry.Fields("Heading").Value & "")) = 0 Then
+            strHTML = strHTML & " <tr class=highlight>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Commodity</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & rsEntry.Fields("Heading").Value & "</td>"
+            strHTML = strHTML & " </tr>"
         End If
-        If Not Len(Trim(RsParent.Fields("Description").Value & "")) = 0 Then
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Description</b></td>"
-            strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-            strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("Description").Value & "</td>"
-            strQuestions = strQuestions & " </tr>"
-        End If
-
-
-        If Not Len(Trim(RsParent.Fields("RateOFSalesTAx").Value & "")) = 0 Then
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
-            strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-            strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("RateOFSalesTAx").Value & "</td>"
-            strQuestions = strQuestions & " </tr>"
+        If Not Len(Trim(rsEntry.Fields("Description").Value & "")) = 0 Then
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & rsEntry.Fields("Description").Value & "</td>"
+            strHTML = strHTML & " </tr>"
         End If
 
-        If Not Len(Trim(RsParent.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
-            strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-            strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("RateOFPurchaseTAx").Value & "</td>"
-            strQuestions = strQuestions & " </tr>"
+
+        If Not Len(Trim(rsEntry.Fields("RateOFSalesTAx").Value & "")) = 0 Then
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Rate of Tax</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & rsEntry.Fields("RateOFSalesTAx").Value & "</td>"
+            strHTML = strHTML & " </tr>"
+        End If
+
+        If Not Len(Trim(rsEntry.Fields("RateOFPurchaseTAx").Value & "")) = 0 Then
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Notification Rate</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & rsEntry.Fields("RateOFPurchaseTAx").Value & "</td>"
+            strHTML = strHTML & " </tr>"
         End If
 
         ' The period row is always written, even when POO is empty. The other rows appear only
         ' when their field has text.
-        strQuestions = strQuestions & " <tr>"
-        strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Period of operation</b></td>"
-        strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-        strQuestions = strQuestions & " <td width='73%' valign='top'>" & POO & "</td>"
-        strQuestions = strQuestions & " </tr>"
+        strHTML = strHTML & " <tr>"
+        strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Period of operation</b></td>"
+        strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+        strHTML = strHTML & " <td width='73%' valign='top'>" & POO & "</td>"
+        strHTML = strHTML & " </tr>"
 
 
-        If Not Len(Trim(RsParent.Fields("Notification").Value & "")) = 0 Then
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>References</b></td>"
-            strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-            strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("Notification").Value & "</td>"
-            strQuestions = strQuestions & " </tr>"
+        If Not Len(Trim(rsEntry.Fields("Notification").Value & "")) = 0 Then
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & rsEntry.Fields("Notification").Value & "</td>"
+            strHTML = strHTML & " </tr>"
         End If
 
-        If Not Len(Trim(RsParent.Fields("Comments").Value & "")) = 0 Then
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
-            strQuestions = strQuestions & " <td width='2%' valign='top'><b>:</b></td>"
-            strQuestions = strQuestions & " <td width='73%' valign='top'>" & RsParent.Fields("Comments").Value & "</td>"
-            strQuestions = strQuestions & " </tr>"
+        If Not Len(Trim(rsEntry.Fields("Comments").Value & "")) = 0 Then
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
+            strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
+            strHTML = strHTML & " <td width='73%' valign='top'>" & rsEntry.Fields("Comments").Value & "</td>"
+            strHTML = strHTML & " </tr>"
         End If
 
-        strQuestions = strQuestions & " </table>"
-        strQuestions = strQuestions & "<img src='transparent.gif' width='1' height='10'>"
+        strHTML = strHTML & " </table>"
+        strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
 
-        Dim str, strTitle As String
+        Dim strOtherSQL, strTitle As String
         ' A non-individual entry lists the other periods that share its PID, excluding itself. An
         ' individual entry instead points to the single row named by its ParentID.
-        If RsParent.Fields("Individual").Value = False Then
-            str = "select id,datefrom,dateto,tilldate from schedule  where scheduletype='c' and  PID= " & RsParent.Fields("PID").Value & " and id <> " & RsParent.Fields("ID").Value & " and individual=false order by gid,id"
+        If rsEntry.Fields("Individual").Value = False Then
+            strOtherSQL = "select id,datefrom,dateto,tilldate from schedule  where scheduletype='c' and  PID= " & rsEntry.Fields("PID").Value & " and id <> " & rsEntry.Fields("ID").Value & " and individual=false order by gid,id"
             strTitle = "Other Details"
 
         Else  'Only Subcategory Of Another Category
-            str = "select id,datefrom,dateto,tilldate from schedule where scheduletype='c' and ID= " & RsParent.Fields("ParentID").Value & " and id <> " & RsParent.Fields("ID").Value & " and individual=false order by gid,id"
+            strOtherSQL = "select id,datefrom,dateto,tilldate from schedule where scheduletype='c' and ID= " & rsEntry.Fields("ParentID").Value & " and id <> " & rsEntry.Fields("ID").Value & " and individual=false order by gid,id"
             strTitle = "See Detail Section"
         End If
 
@@ -506,7 +506,7 @@ Module ScheduleC
         RsOther.CursorType = CursorTypeEnum.adOpenDynamic
         RsOther.LockType = LockTypeEnum.adLockOptimistic
         Try
-            RsOther.Open(str, cn)
+            RsOther.Open(strOtherSQL, cn)
         Catch
             cn.Close()
             Throw
@@ -518,18 +518,18 @@ Module ScheduleC
         ' The heading block is written only when there are related rows. With none, the section
         ' adds no heading.
         If RsOther.RecordCount > 0 Then
-            strQuestions = strQuestions & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & strTitle & "</font>"
-            strQuestions = strQuestions & "</b></td>"
-            strQuestions = strQuestions & " </tr>"
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td><img src='transparent.gif' width='1' height='5'></td>"
-            strQuestions = strQuestions & " </tr>"
+            strHTML = strHTML & "<table width='100%' border='0' cellspacing='0' cellpadding='0' class=othertable>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td class=maintd><b>&nbsp;&nbsp;<font color='#FFFFFF'>" & strTitle & "</font>"
+            strHTML = strHTML & "</b></td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td><img src='transparent.gif' width='1' height='5'></td>"
+            strHTML = strHTML & " </tr>"
         End If
 
         For i = 0 To RsOther.RecordCount - 1
-            strQuestions = strQuestions & " <tr>"
+            strHTML = strHTML & " <tr>"
 
             POO = ""
             If Not RsOther.Fields("DateFrom").Value.ToString = "" Then
@@ -542,51 +542,51 @@ Module ScheduleC
                 POO = POO & " - Till Date"
             End If
 
-            strQuestions = strQuestions & "<td>"
-            strQuestions = strQuestions & "<p style='padding-left: 10'>"
-            strQuestions = strQuestions & "<img src='transbullet.gif' align='absmiddle' width='18' height='13'>&nbsp;"
+            strHTML = strHTML & "<td>"
+            strHTML = strHTML & "<p style='padding-left: 10'>"
+            strHTML = strHTML & "<img src='transbullet.gif' align='absmiddle' width='18' height='13'>&nbsp;"
             ' Each related period links to its own detail page by ID, with the period text as the
             ' label.
-            strQuestions = strQuestions & "<a href=Schedule-C.html?id=" & RsOther.Fields("ID").Value & ">" & POO & "</a></p>"
-            strQuestions = strQuestions & "</td>"
+            strHTML = strHTML & "<a href=Schedule-C.html?id=" & RsOther.Fields("ID").Value & ">" & POO & "</a></p>"
+            strHTML = strHTML & "</td>"
 
             RsOther.MoveNext()
-            strQuestions = strQuestions & " </tr>"
+            strHTML = strHTML & " </tr>"
         Next
         If RsOther.RecordCount > 0 Then
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td><img src='transparent.gif' width='1' height='5'></td>"
-            strQuestions = strQuestions & " </tr>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td><img src='transparent.gif' width='1' height='5'></td>"
+            strHTML = strHTML & " </tr>"
 
-            strQuestions = strQuestions & " </table>"
+            strHTML = strHTML & " </table>"
         End If
 
         'Print out nav bar on bottom if needed
-        strQuestions = strQuestions & "<img src='transparent.gif' width='1' height='10'>"
+        strHTML = strHTML & "<img src='transparent.gif' width='1' height='10'>"
         ' The link back to the list appears only when the page is not shown inside the explorer
         ' form.
         If Not fromExplorer Then
-            strQuestions = strQuestions & " <table width=100% class=listnos>"
-            strQuestions = strQuestions & " <tr>"
-            strQuestions = strQuestions & " <td class=center>"
+            strHTML = strHTML & " <table width=100% class=listnos>"
+            strHTML = strHTML & " <tr>"
+            strHTML = strHTML & " <td class=center>"
 
-            strQuestions = strQuestions & "<a href='ScheduleCHome.html'>Show Schedule C List</a>"
+            strHTML = strHTML & "<a href='ScheduleCHome.html'>Show Schedule C List</a>"
 
 
-            strQuestions = strQuestions & " </td>"
-            strQuestions = strQuestions & " </tr>"
-            strQuestions = strQuestions & " </table>"
+            strHTML = strHTML & " </td>"
+            strHTML = strHTML & " </tr>"
+            strHTML = strHTML & " </table>"
         End If
 
         ' The file is rewritten on every call, replacing any earlier page for the same ID.
         fhandle = New FileStream(strPath, FileMode.Create, FileAccess.Write)
         Dim sw As StreamWriter
         sw = New StreamWriter(fhandle, System.Text.Encoding.Default)
-        sw.WriteLine(strQuestions)
+        sw.WriteLine(strHTML)
         sw.Close()
 
-        RsParent.Close()
-        RsParent = Nothing
+        rsEntry.Close()
+        rsEntry = Nothing
         RsOther.Close()
         RsOther = Nothing
 
