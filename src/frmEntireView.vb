@@ -5,7 +5,7 @@ Public Class frmEntireView
     ''' save, points at the saved copy. Before any button is used it is Nothing, which VB compares
     ''' equal to "".
     ''' </summary>
-    Dim gsLogFile As String
+    Dim currentFile As String
 
     Private Sub btnSchA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSchA.Click
         Dim frm As loadanimated
@@ -19,16 +19,16 @@ Public Class frmEntireView
             ' and "C:\App" gives "C:\App\html\PrintScheduleA.html". Every button below repeats
             ' this rule.
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
             ' ShowDialog returns a DialogResult, whose ToString for OK is "OK". The page is loaded
-            ' only when the dialog ends with OK. gsLogFile is set before this check either way, so
+            ' only when the dialog ends with OK. currentFile is set before this check either way, so
             ' a cancelled dialog still changes what Save copies.
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             Throw ex
@@ -61,14 +61,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintScheduleB.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -82,14 +82,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintScheduleE.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -103,14 +103,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintScheduleD.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -124,14 +124,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintScheduleC.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             Throw ex
@@ -145,14 +145,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintNotifications.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -166,14 +166,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintRules.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -187,14 +187,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintDDQs.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -208,14 +208,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintInternalCirculars.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -229,14 +229,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintCirculars.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -250,14 +250,14 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintActs.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
 
         Catch ex As Exception
@@ -277,10 +277,10 @@ Public Class frmEntireView
         SaveFileDialog1.Filter = "HTML (*.html) |*.html;*.rtf|(*.txt) |*.txt|(*.*) |*.*"
         ' A copy is made only when the dialog is answered OK, a page has been chosen and the dialog
         ' holds a file name. Save copies the HTML file on disk, not the page as rendered or zoomed.
-        If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK And gsLogFile <> "" And SaveFileDialog1.FileName <> "" Then
-            FileCopy(gsLogFile, SaveFileDialog1.FileName)
+        If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK And currentFile <> "" And SaveFileDialog1.FileName <> "" Then
+            FileCopy(currentFile, SaveFileDialog1.FileName)
             ' Later saves copy from this saved file, not from the html folder.
-            gsLogFile = SaveFileDialog1.FileName
+            currentFile = SaveFileDialog1.FileName
         End If
     End Sub
 
@@ -305,14 +305,14 @@ Public Class frmEntireView
             ' only in CommFlag, True here and False there.
             CommFlag = True
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -326,13 +326,13 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintFormsP.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -346,13 +346,13 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintFormsN.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -366,13 +366,13 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintFormsR.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -386,13 +386,13 @@ Public Class frmEntireView
             frm = New loadanimated
             glpagename = "PrintPrintableList.html"
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -408,14 +408,14 @@ Public Class frmEntireView
             ' Same page as BtnAlpComm, but with CommFlag False.
             CommFlag = False
             If (Application.StartupPath.Length = 3) Then
-                gsLogFile = Application.StartupPath & "html\" & glpagename
+                currentFile = Application.StartupPath & "html\" & glpagename
             Else
-                gsLogFile = Application.StartupPath & "\html\" & glpagename
+                currentFile = Application.StartupPath & "\html\" & glpagename
             End If
             resfrm = frm.ShowDialog()
 
             If (resfrm.ToString = "OK") Then
-                Me.WebBrowser.Navigate(gsLogFile)
+                Me.WebBrowser.Navigate(currentFile)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)

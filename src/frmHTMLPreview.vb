@@ -2,7 +2,7 @@ Public Class frmHTMLPreview
     ''' <summary>
     ''' Path of the page currently shown; Save copies from it.
     ''' </summary>
-    Dim gsLogFile As String
+    Dim currentFile As String
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         ' The result of ShowDialog is never checked, so clearing FileName first is what lets a
         ' cancelled dialog show up as an empty name below.
@@ -19,8 +19,8 @@ Public Class frmHTMLPreview
         End If
         OpenFileDialog1.ShowDialog()
         If OpenFileDialog1.FileName <> "" Then
-            gsLogFile = OpenFileDialog1.FileName
-            WebBrowser1.Navigate(gsLogFile)
+            currentFile = OpenFileDialog1.FileName
+            WebBrowser1.Navigate(currentFile)
         End If
     End Sub
 
@@ -37,10 +37,10 @@ Public Class frmHTMLPreview
         If SaveFileDialog1.FileName <> "" Then
             ' This copies whatever page is currently shown, the generated temp page after load,
             ' and then treats the new copy as the current page for later saves.
-            If String.Compare(System.IO.Path.GetFullPath(gsLogFile), System.IO.Path.GetFullPath(SaveFileDialog1.FileName), True) <> 0 Then
-                FileCopy(gsLogFile, SaveFileDialog1.FileName)
+            If String.Compare(System.IO.Path.GetFullPath(currentFile), System.IO.Path.GetFullPath(SaveFileDialog1.FileName), True) <> 0 Then
+                FileCopy(currentFile, SaveFileDialog1.FileName)
             End If
-            gsLogFile = SaveFileDialog1.FileName
+            currentFile = SaveFileDialog1.FileName
         End If
     End Sub
 
@@ -56,23 +56,20 @@ Public Class frmHTMLPreview
     ''' folder and shows it.
     ''' </summary>
     Public Sub showHistory()
-        Dim gsTemp As String
         Dim llCount As Long
         Dim lsFile As String
         Dim lsHistory As String
-        Dim llFileNo As System.IO.FileStream
-        Dim lsGarb As String
+        Dim fs As System.IO.FileStream
+        Dim lsID As String
         lsHistory = ""
         ' Every call writes to the same fixed file name, replacing the previous page.
-        gsTemp = "TempPrn$.html"
-
-        gsLogFile = gsTemp
+        currentFile = "TempPrn$.html"
 
         Try
             If Len(Application.StartupPath) = 3 Then
-                gsLogFile = Application.StartupPath & "Stored\" & gsLogFile
+                currentFile = Application.StartupPath & "Stored\" & currentFile
             Else
-                gsLogFile = Application.StartupPath & "\Stored\" & gsLogFile
+                currentFile = Application.StartupPath & "\Stored\" & currentFile
             End If
             lsHistory = lsHistory & "<html>"
             lsHistory = lsHistory & "<Head>"
@@ -108,38 +105,38 @@ Public Class frmHTMLPreview
                 If InStr(1, lsFile, "?") <> 0 Then
                     ' The argument is everything after the first "=", e.g. "Acts.html?id=12" gives
                     ' "12". If there is no "=", InStr returns 0 and the whole entry is passed.
-                    lsGarb = Mid(lsFile, InStr(1, lsFile, "=") + 1)
+                    lsID = Mid(lsFile, InStr(1, lsFile, "=") + 1)
                     ' Matching is a case-insensitive substring test, and the first name that
                     ' matches wins. Entries whose page is not listed are silently left out of the
                     ' page.
                     If InStr(1, UCase(lsFile), UCase("Schedule-A.html")) <> 0 Then
-                        lsHistory = lsHistory & ScheduleA.ScheduleAHistory(lsGarb)
+                        lsHistory = lsHistory & ScheduleA.ScheduleAHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Schedule-B.html")) <> 0 Then
-                        lsHistory = lsHistory & ScheduleB.ScheduleBHistory(lsGarb)
+                        lsHistory = lsHistory & ScheduleB.ScheduleBHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Schedule-C.html")) <> 0 Then
-                        lsHistory = lsHistory & ScheduleC.ScheduleCHistory(lsGarb)
+                        lsHistory = lsHistory & ScheduleC.ScheduleCHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Schedule-D.html")) <> 0 Then
-                        lsHistory = lsHistory & ScheduleD.ScheduleDHistory(lsGarb)
+                        lsHistory = lsHistory & ScheduleD.ScheduleDHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Schedule-E.html")) <> 0 Then
-                        lsHistory = lsHistory & ScheduleE.ScheduleEHistory(lsGarb)
+                        lsHistory = lsHistory & ScheduleE.ScheduleEHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Notifications.html")) <> 0 Then
-                        lsHistory = lsHistory & Notifications.NotificationHistory(lsGarb)
+                        lsHistory = lsHistory & Notifications.NotificationHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Acts.html")) <> 0 Then
-                        lsHistory = lsHistory & Acts.ActsHistory(lsGarb)
+                        lsHistory = lsHistory & Acts.ActsHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Rules.html")) <> 0 Then
-                        lsHistory = lsHistory & Rules.RulesHistory(lsGarb)
+                        lsHistory = lsHistory & Rules.RulesHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("Circulars.html")) <> 0 Then
-                        lsHistory = lsHistory & Circulars.CircularHistory(lsGarb)
+                        lsHistory = lsHistory & Circulars.CircularHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("DDQs.html")) <> 0 Then
-                        lsHistory = lsHistory & DDQs.DDQHistory(lsGarb)
+                        lsHistory = lsHistory & DDQs.DDQHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("PrintableList.html")) <> 0 Then
-                        lsHistory = lsHistory & List.PrintableListHistory(lsGarb)
+                        lsHistory = lsHistory & List.PrintableListHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("vForms.html")) <> 0 Then
-                        lsHistory = lsHistory & vForms.vFormsHistory(lsGarb)
+                        lsHistory = lsHistory & vForms.vFormsHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("vFormsN.html")) <> 0 Then
-                        lsHistory = lsHistory & NForms.vFormsNHistory(lsGarb)
+                        lsHistory = lsHistory & NForms.vFormsNHistory(lsID)
                     ElseIf InStr(1, UCase(lsFile), UCase("vFormsP.html")) <> 0 Then
-                        lsHistory = lsHistory & PForms.VFormsPHistory(lsGarb)
+                        lsHistory = lsHistory & PForms.VFormsPHistory(lsID)
                     End If
                 End If
             Next llCount
@@ -150,12 +147,12 @@ Public Class frmHTMLPreview
 
             ' FileMode.Create truncates an existing file. Closing the writer also closes the
             ' stream, and it must happen before Navigate so the browser reads the complete file.
-            llFileNo = New System.IO.FileStream(gsLogFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+            fs = New System.IO.FileStream(currentFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
             ' Encoding.Default is the system ANSI code page.
-            Dim sw As New System.IO.StreamWriter(llFileNo, System.Text.Encoding.Default)
+            Dim sw As New System.IO.StreamWriter(fs, System.Text.Encoding.Default)
             sw.WriteLine(lsHistory)
             sw.Close()
-            WebBrowser1.Navigate(gsLogFile)
+            WebBrowser1.Navigate(currentFile)
         Catch ex As Exception
             Throw ex
         End Try
