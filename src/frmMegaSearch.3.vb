@@ -408,14 +408,14 @@ Partial Public Class frmMegaSearch
                 cn.Close()
             End If
 
-            Dim startupPath As String = "SearchList.html"
+            Dim strFile As String = "SearchList.html"
             ' A StartupPath of length 3 is a drive root such as C:\ that already ends in a
             ' backslash. C:\ gives C:\HTML\SearchList.html, while C:\App gives
             ' C:\App\HTML\SearchList.html.
             If Application.StartupPath.Length = 3 Then
-                startupPath = System.Windows.Forms.Application.StartupPath & "HTML\" & startupPath
+                strFile = System.Windows.Forms.Application.StartupPath & "HTML\" & strFile
             Else
-                startupPath = System.Windows.Forms.Application.StartupPath & "\HTML\" & startupPath
+                strFile = System.Windows.Forms.Application.StartupPath & "\HTML\" & strFile
             End If
             Dim html = ""
             html &= "<html>"
@@ -555,7 +555,7 @@ Partial Public Class frmMegaSearch
             Dim writer As System.IO.StreamWriter
             ' FileMode.Create truncates or creates the file, so every search replaces the previous
             ' results page at the same path.
-            Dim ostrm As FileStream = New FileStream(startupPath, FileMode.Create, FileAccess.Write)
+            Dim ostrm As FileStream = New FileStream(strFile, FileMode.Create, FileAccess.Write)
             ' Encoding.Default writes in the system ANSI code page. The page's windows-1252 meta
             ' tag matches this only on systems whose ANSI code page is 1252.
             writer = New StreamWriter(ostrm, System.Text.Encoding.Default)
@@ -567,7 +567,7 @@ Partial Public Class frmMegaSearch
             frmhtml.MdiParent = frmMainMDI
             frmhtml.WindowState = FormWindowState.Maximized
             frmhtml.Show()
-            frmhtml.WebBrowser.Navigate(startupPath)
+            frmhtml.WebBrowser.Navigate(strFile)
         Catch ex As Exception
             ' Any failure, from a query to the file write, is reported in a message box, and the
             ' results window is not updated for this call.

@@ -10,7 +10,7 @@ Partial Public Class frmMegaSearch
     Public Sub AlphaSearchList(ByVal pg As Integer, ByVal fromMenu As Boolean, ByVal matchtype As Integer) 'matchtype 1-contains 2-extact 3-starts
         Dim strFile As String
         Dim sql As String
-        Dim hl As String = ""
+        Dim strWhere As String = ""
         Dim html As String
         Try
             If fromMenu Then
@@ -20,14 +20,14 @@ Partial Public Class frmMegaSearch
                 Dim boxes As New Dictionary(Of String, TextBox) From {{"Alphabetical.Heading", Heading}, {"Schedule.ScheduleID", ScheduleID}, {"Alphabetical.RateofSalesTax", RateofSalesTax}, {"Alphabetical.RateOFPurchaseTax", RateofPurchaseTax}, {"Notifications.ShortNo", NotificationID}}
                 For Each b As KeyValuePair(Of String, TextBox) In boxes
                     If Len(Trim(b.Value.Text)) <> 0 Then
-                        hl = hl & IIf(hl = "", "", " and ") & b.Key & " like ?"
+                        strWhere = strWhere & IIf(strWhere = "", "", " and ") & b.Key & " like ?"
                         cmd.Parameters.Append(cmd.CreateParameter(b.Key, DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, String.Format(pattern, b.Value.Text)))
                     End If
                 Next
                 ' A Search Year ("01/04/2005 - 31/03/2006") keeps the entries in force in it: from
                 ' on or before its 31 March, to on or after its 1 April or till date (empty).
                 If Len(Trim(YearID.Text)) <> 0 Then
-                    hl = hl & IIf(hl = "", "", " and ") & "Alphabetical.DateFrom <= ? and (Alphabetical.DateTo >= ? or Alphabetical.DateTo is null)"
+                    strWhere = strWhere & IIf(strWhere = "", "", " and ") & "Alphabetical.DateFrom <= ? and (Alphabetical.DateTo >= ? or Alphabetical.DateTo is null)"
                     cmd.Parameters.Append(cmd.CreateParameter("YearTo", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput, 0, Date.ParseExact(Split(YearID.Text, " - ")(1), "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)))
                     cmd.Parameters.Append(cmd.CreateParameter("YearFrom", DataTypeEnum.adDate, ParameterDirectionEnum.adParamInput, 0, Date.ParseExact(Split(YearID.Text, " - ")(0), "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)))
                 End If
@@ -35,7 +35,7 @@ Partial Public Class frmMegaSearch
                 ' schedule entry order.
                 sql = "SELECT Schedule.ID, Schedule.ScheduleID, Alphabetical.CompositionRate, Alphabetical.ID, Alphabetical.Heading, Alphabetical.SubHeading, Alphabetical.RateofSalesTax, Alphabetical.RateOFPurchaseTax, Alphabetical.PID, Alphabetical.GID, Alphabetical.References, Alphabetical.DateFrom, Alphabetical.DateTo, Schedule.ScheduleType, Notifications.ID,Notifications.ShortNo, Notifications_1.ID,Notifications_1.ShortNo as ShortNo1,List.Id as ListID"
                 sql = sql & " FROM (((Alphabetical LEFT JOIN Schedule ON Alphabetical.ScheduleID = Schedule.ID) LEFT JOIN Notifications ON Alphabetical.NotificationID = Notifications.ID) LEFT JOIN Notifications AS Notifications_1 ON Alphabetical.NotificationID1 = Notifications_1.ID) LEFT JOIN List ON Alphabetical.ListID = List.ID"
-                sql = sql & " where (" & hl & ") order by " & IIf(Option2.Checked, "Schedule.ScheduleID", "Alphabetical.Heading") & ",Alphabetical.DateTo"
+                sql = sql & " where (" & strWhere & ") order by " & IIf(Option2.Checked, "Schedule.ScheduleID", "Alphabetical.Heading") & ",Alphabetical.DateTo"
                 rsAlphaSearch = New ADODB.Recordset
                 cn.Open()
                 rsAlphaSearch.CursorLocation = CursorLocationEnum.adUseClient

@@ -25,10 +25,10 @@ Partial Public Class frmMegaSearch
         Dim strFile As String
         Dim x As Long
         Dim sql As String
-        Dim hl As String
+        Dim strWhere As String
         Dim html As String
         sql = ""
-        hl = ""
+        strWhere = ""
         html = ""
 
         Try
@@ -47,34 +47,34 @@ Partial Public Class frmMegaSearch
                                 ' Doubling the quote keeps the input inside the SQL literal, e.g.
                                 ' Dealer's becomes 'Dealer''s'. Match type 1 wraps the text in %
                                 ' so it matches anywhere in the field.
-                                hl = hl & obj.CFieldName(SearchField.Text) & " like '%" & Replace(strQ.Text, "'", "''") & "%'"
+                                strWhere = strWhere & obj.CFieldName(SearchField.Text) & " like '%" & Replace(strQ.Text, "'", "''") & "%'"
                             ElseIf matchtype = 2 Then
                                 ' Match type 2 has no wildcards, so the whole field must equal the
                                 ' text.
-                                hl = hl & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "'"
+                                strWhere = strWhere & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "'"
                             ElseIf matchtype = 3 Then
                                 ' Match type 3 puts % only at the end, so the field must start
                                 ' with the text.
-                                hl = hl & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "%'"
+                                strWhere = strWhere & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "%'"
                             End If
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.Dtdate Then
                             ' Both sides are formatted as MM/dd/yyyy before comparing. This drops
                             ' any time part, so only the calendar day has to match.
                             If IsDate(strQ.Text) Then
-                                hl = hl & "cdate(format(" & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                                strWhere = strWhere & "cdate(format(" & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
                             Else
-                                hl = hl & "1=2"
+                                strWhere = strWhere & "1=2"
                             End If
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.DtNumeric Then
                             If IsNumeric(strQ.Text) Then
                                 ' Str always uses a dot as the decimal point and adds a leading
                                 ' space for positive values, e.g. Str(CDbl("12.5")) is " 12.5". The
                                 ' space does no harm in SQL.
-                                hl = hl & obj.CFieldName(SearchField.Text) & "=" & Str(CDbl(strQ.Text))
+                                strWhere = strWhere & obj.CFieldName(SearchField.Text) & "=" & Str(CDbl(strQ.Text))
                             Else
                                 ' 1=2 keeps the WHERE clause valid but matches nothing when a
                                 ' numeric field is given text that is not a number.
-                                hl = hl & "1=2"
+                                strWhere = strWhere & "1=2"
                             End If
                         End If
 
@@ -84,36 +84,36 @@ Partial Public Class frmMegaSearch
                         SearchField_FillCombo()
                         For x = 0 To obj.mcDesc.Count - 1
                             ' The " or " goes between terms, never before the first one. Later the
-                            ' whole of hl is wrapped in parentheses, so these ORs cannot bind to
+                            ' whole of strWhere is wrapped in parentheses, so these ORs cannot bind to
                             ' the AND filters added after it.
                             If x <> 0 Then
-                                hl = hl & " or "
+                                strWhere = strWhere & " or "
                             End If
                             ' mcFieldType and mcFname are read from 1 while x starts at 0, hence x
                             ' + 1.
                             If obj.mcFieldType(x + 1) = CCollection.FDataType.DtString Then
 
                                 If matchtype = 1 Then
-                                    hl = hl & obj.mcFname(x + 1) & " like '%" & Replace(strQ.Text, "'", "''") & "%' "
+                                    strWhere = strWhere & obj.mcFname(x + 1) & " like '%" & Replace(strQ.Text, "'", "''") & "%' "
                                 ElseIf matchtype = 2 Then
-                                    hl = hl & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "' "
+                                    strWhere = strWhere & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "' "
                                 ElseIf matchtype = 3 Then
-                                    hl = hl & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "%' "
+                                    strWhere = strWhere & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "%' "
                                 End If
                             ElseIf obj.mcFieldType(x + 1) = CCollection.FDataType.Dtdate Then
                                 ' Input that is not a date adds 1=2 for this field. Because the
                                 ' terms are ORed, the other fields still decide the result.
                                 If IsDate(strQ.Text) = True Then
-                                    hl = hl & " cdate(format(" & obj.mcFname(x + 1) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                                    strWhere = strWhere & " cdate(format(" & obj.mcFname(x + 1) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
                                 Else
-                                    hl = hl & "1=2"
+                                    strWhere = strWhere & "1=2"
                                 End If
 
                             ElseIf obj.mcFieldType(x + 1) = CCollection.FDataType.DtNumeric Then
                                 If IsNumeric(strQ.Text) Then
-                                    hl = hl & obj.mcFname(x + 1) & " = " & Str(CDbl(strQ.Text))
+                                    strWhere = strWhere & obj.mcFname(x + 1) & " = " & Str(CDbl(strQ.Text))
                                 Else
-                                    hl = hl & "1=2"
+                                    strWhere = strWhere & "1=2"
                                 End If
                             End If
                         Next
@@ -123,23 +123,23 @@ Partial Public Class frmMegaSearch
                     If SearchField.SelectedIndex <> -1 And Len(SearchField.Text) <> 0 Then
                         If obj.CFieldType(SearchField.Text) = CCollection.FDataType.DtString Then
                             If matchtype = 1 Then
-                                hl = hl & "M." & obj.CFieldName(SearchField.Text) & " like '%" & Replace(strQ.Text, "'", "''") & "%'"
+                                strWhere = strWhere & "M." & obj.CFieldName(SearchField.Text) & " like '%" & Replace(strQ.Text, "'", "''") & "%'"
                             ElseIf matchtype = 2 Then
-                                hl = hl & "M." & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "'"
+                                strWhere = strWhere & "M." & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "'"
                             ElseIf matchtype = 3 Then
-                                hl = hl & "M." & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "%'"
+                                strWhere = strWhere & "M." & obj.CFieldName(SearchField.Text) & " like '" & Replace(strQ.Text, "'", "''") & "%'"
                             End If
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.Dtdate Then
                             If IsDate(strQ.Text) Then
-                                hl = hl & "cdate(format(M." & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                                strWhere = strWhere & "cdate(format(M." & obj.CFieldName(SearcHFIeld.Text) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
                             Else
-                                hl = hl & "1=2"
+                                strWhere = strWhere & "1=2"
                             End If
                         ElseIf obj.CFieldType(SearchField.Text) = CCollection.FDataType.DtNumeric Then
                             If IsNumeric(strQ.Text) Then
-                                hl = hl & "M." & obj.CFieldName(SearchField.Text) & "=" & Str(CDbl(strQ.Text))
+                                strWhere = strWhere & "M." & obj.CFieldName(SearchField.Text) & "=" & Str(CDbl(strQ.Text))
                             Else
-                                hl = hl & "1=2"
+                                strWhere = strWhere & "1=2"
                             End If
                         End If
 
@@ -147,28 +147,28 @@ Partial Public Class frmMegaSearch
                         SearchField_FillCombo()
                         For x = 0 To obj.mcDesc.Count - 1
                             If x <> 0 Then
-                                hl = hl & " or "
+                                strWhere = strWhere & " or "
                             End If
                             If obj.mcFieldType(x + 1) = CCollection.FDataType.DtString Then
 
                                 If matchtype = 1 Then
-                                    hl = hl & "M." & obj.mcFname(x + 1) & " like '%" & Replace(strQ.Text, "'", "''") & "%' "
+                                    strWhere = strWhere & "M." & obj.mcFname(x + 1) & " like '%" & Replace(strQ.Text, "'", "''") & "%' "
                                 ElseIf matchtype = 2 Then
-                                    hl = hl & "M." & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "' "
+                                    strWhere = strWhere & "M." & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "' "
                                 ElseIf matchtype = 3 Then
-                                    hl = hl & "M." & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "%' "
+                                    strWhere = strWhere & "M." & obj.mcFname(x + 1) & " like '" & Replace(strQ.Text, "'", "''") & "%' "
                                 End If
                             ElseIf obj.mcFieldType(x + 1) = CCollection.FDataType.Dtdate Then
                                 If IsDate(strQ.Text) = True Then
-                                    hl = hl & " cdate(format(" & "M." & obj.mcFname(x + 1) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
+                                    strWhere = strWhere & " cdate(format(" & "M." & obj.mcFname(x + 1) & ",'MM/dd/yyyy'))=cdate(format('" & Replace(strQ.Text, "'", "''") & "','MM/dd/yyyy'))"
                                 Else
-                                    hl = hl & "1=2"
+                                    strWhere = strWhere & "1=2"
                                 End If
                             ElseIf obj.mcFieldType(x + 1) = CCollection.FDataType.DtNumeric Then
                                 If IsNumeric(strQ.Text) Then
-                                    hl = hl & "M." & obj.mcFname(x + 1) & " = " & Str(CDbl(strQ.Text))
+                                    strWhere = strWhere & "M." & obj.mcFname(x + 1) & " = " & Str(CDbl(strQ.Text))
                                 Else
-                                    hl = hl & "1=2"
+                                    strWhere = strWhere & "1=2"
                                 End If
                             End If
                         Next
@@ -178,8 +178,8 @@ Partial Public Class frmMegaSearch
                 ' From here SearchType follows the chosen section. Some cases below rename it to
                 ' the key the renderer section checks.
                 SearchType = SearchIN.Text
-                Dim yh As String
-                yh = ""
+                Dim strYearFilter As String
+                strYearFilter = ""
 
 
                 ' Index 0 keeps records whose datefrom or dateto falls between 1 April 2005 and 31
@@ -188,60 +188,60 @@ Partial Public Class frmMegaSearch
                 ' always-true (1=1).
                 If YID.SelectedIndex <> -1 Then
                     If YID.SelectedIndex = 0 Then
-                        yh = yh & " ((datefrom>=#04/01/2005# and datefrom<=#03/31/2006#) or (dateto>=#04/01/2005# and dateto<=#03/31/2006#))"
+                        strYearFilter = strYearFilter & " ((datefrom>=#04/01/2005# and datefrom<=#03/31/2006#) or (dateto>=#04/01/2005# and dateto<=#03/31/2006#))"
                     ElseIf YID.SelectedIndex = 1 Then
-                        yh = yh & " ((datefrom>=#04/01/2006# and datefrom<=#03/31/2007#) or (dateto>=#04/01/2006# and dateto<=#03/31/2007#) or (tilldate=true))"
+                        strYearFilter = strYearFilter & " ((datefrom>=#04/01/2006# and datefrom<=#03/31/2007#) or (dateto>=#04/01/2006# and dateto<=#03/31/2007#) or (tilldate=true))"
                     End If
                 Else
-                    yh = "(1=1)"
+                    strYearFilter = "(1=1)"
                 End If
                 ' UCase makes the section name match regardless of case.
                 Select Case UCase(SearchIN.Text)
                     Case "ACTS"
                         ' val(pid) sorts pid by its numeric value, so 10 comes after 9. Ordering
                         ' then goes by gid and id.
-                        sql = "SELECT id,ActID,Heading,SubHeading,Chapter,SubSection From Acts where (" & hl & ") and individual=false order by val(pid),gid,id"
+                        sql = "SELECT id,ActID,Heading,SubHeading,Chapter,SubSection From Acts where (" & strWhere & ") and individual=false order by val(pid),gid,id"
                     Case "INTERNAL CIRCULAR"
-                        sql = "SELECT id, CircularNO, CDate, Subject From InternalCircular where (" & hl & ") order by val(pid),gid,id"
+                        sql = "SELECT id, CircularNO, CDate, Subject From InternalCircular where (" & strWhere & ") order by val(pid),gid,id"
                     Case "CIRCULARS"
-                        sql = "SELECT id,CircularNO,CDate,Subject From Circular where (" & hl & ") order by val(pid),gid,id"
+                        sql = "SELECT id,CircularNO,CDate,Subject From Circular where (" & strWhere & ") order by val(pid),gid,id"
                     Case "DDQS"
-                        sql = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & hl & ") order by val(M.pid),M.gid,M.id"
-                        sql = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & hl & ") order by M.ODate"
+                        sql = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & strWhere & ") order by val(M.pid),M.gid,M.id"
+                        sql = "SELECT M.ID as ID, M.Heading as Heading, M.Applicants, Schedule.ID,Schedule.ScheduleType,Schedule.ScheduleID,Schedule.Heading, M.DDQREFNo, M.ODate,m.OtherLink FROM DDQ M LEFT JOIN Schedule ON M.ScheduleID = Schedule.ID where (" & strWhere & ") order by M.ODate"
                     Case "NOTIFICATIONS"
-                        ' Only Notifications and the Schedule cases apply the year filter yh.
-                        sql = "SELECT ID,NotificationID,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption,Authority From Notifications where (" & hl & ") and " & yh & " order by val(pid),gid,id"
+                        ' Only Notifications and the Schedule cases apply the year filter strYearFilter.
+                        sql = "SELECT ID,NotificationID,Heading,DateFrom,DateTo,TillDate,ExtentOFExemption,Authority From Notifications where (" & strWhere & ") and " & strYearFilter & " order by val(pid),gid,id"
                     Case "NOTIFICATION FORMS"
                         ' The form cases share the vForm table, are split by FormType, and are
                         ' renamed so each goes to its own renderer.
                         SearchType = "VFORMSN"
-                        sql = "SELECT *  From vForm where FormType='N' and (" & hl & ") order by val(pid),gid,id"
+                        sql = "SELECT *  From vForm where FormType='N' and (" & strWhere & ") order by val(pid),gid,id"
                     Case "MISC FORMS"
                         SearchType = "VFORMSP"
-                        sql = "SELECT * From vForm where FormType='P' and (" & hl & ") order by val(pid),gid,id"
+                        sql = "SELECT * From vForm where FormType='P' and (" & strWhere & ") order by val(pid),gid,id"
                     Case "RULES"
-                        sql = "SELECT id,RuleID,SubSection,Heading,Chapter,SubHEading From Rules where (" & hl & ") and individual=false order by val(pid),gid,id"
+                        sql = "SELECT id,RuleID,SubSection,Heading,Chapter,SubHEading From Rules where (" & strWhere & ") and individual=false order by val(pid),gid,id"
                     Case "RULE FORMS"
                         SearchType = "VFORMS"
-                        sql = "SELECT * From vForm where FormType='R' and (" & hl & ") order by val(pid),gid,id"
+                        sql = "SELECT * From vForm where FormType='R' and (" & strWhere & ") order by val(pid),gid,id"
                     Case "SCHEDULE-A"
 
-                        sql = "SELECT id,ScheduleID,Schedule.Heading,DateFrom,DateTo,TillDate,RateofSalesTax,RateOFPurchaseTax From Schedule where (" & hl & ") and " & yh & " and ScheduleType='A' and individual=false order by val(pid),gid,id"
+                        sql = "SELECT id,ScheduleID,Schedule.Heading,DateFrom,DateTo,TillDate,RateofSalesTax,RateOFPurchaseTax From Schedule where (" & strWhere & ") and " & strYearFilter & " and ScheduleType='A' and individual=false order by val(pid),gid,id"
                         SearchType = "ScheduleA"
                     Case "SCHEDULE-B"
-                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & hl & ") and " & yh & " and ScheduleType='B' and individual=false order by val(pid),gid,id"
+                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & strWhere & ") and " & strYearFilter & " and ScheduleType='B' and individual=false order by val(pid),gid,id"
                         SearchType = "ScheduleB"
                     Case "SCHEDULE-C"
-                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & hl & ") and " & yh & " and ScheduleType='C' and individual=false order by val(pid),gid,id"
+                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & strWhere & ") and " & strYearFilter & " and ScheduleType='C' and individual=false order by val(pid),gid,id"
                         SearchType = "ScheduleC"
                     Case "SCHEDULE-D"
-                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & hl & ") and " & yh & " and ScheduleType='D' and individual=false order by val(pid),gid,id"
+                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & strWhere & ") and " & strYearFilter & " and ScheduleType='D' and individual=false order by val(pid),gid,id"
                         SearchType = "ScheduleD"
                     Case "SCHEDULE-E"
-                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & hl & ") and " & yh & " and ScheduleType='E' and individual=false order by val(pid),gid,id"
+                        sql = "SELECT id,ScheduleID,Schedule.Heading,RateofSalesTax,RateOFPurchaseTax,DateFrom,DateTo,TillDate From Schedule where (" & strWhere & ") and " & strYearFilter & " and ScheduleType='E' and individual=false order by val(pid),gid,id"
                         SearchType = "ScheduleE"
                     Case "LISTS"
-                        sql = "SELECT * From List where (" & hl & ")  order by val(pid),gid,id"
+                        sql = "SELECT * From List where (" & strWhere & ")  order by val(pid),gid,id"
                         SearchType = "PRINTABLELIST"
                 End Select
 
