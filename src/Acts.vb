@@ -279,7 +279,7 @@ End Try
             ' ActsHistory use a bare Throw, which keeps the original trace.
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
     End Function
@@ -593,7 +593,7 @@ End Try
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
 
 
@@ -754,7 +754,7 @@ End Try
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Function
 
@@ -891,7 +891,7 @@ End Try
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Function
 

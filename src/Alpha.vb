@@ -373,7 +373,7 @@ Module Alpha
         Catch ex As Exception
             ' After a failure the message is shown and the function returns Nothing, so the caller
             ' writes an empty or blank page file.
-            If cn.State = 1 Then
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             MessageBox.Show("Error:" & ex.Message(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -403,9 +403,9 @@ Module Alpha
                 ' val() makes gid and id sort as numbers, so 9 comes before 10 and not after 1.
                 strSQL = strSQL & " order by schedule.scheduletype, schedule.PID ,val(schedule.gid),val(schedule.id)"
             End If
-            ' State 1 is an open connection. Closing it first avoids an error from opening it
+            ' An open connection is closed first. That avoids an error from opening it
             ' twice.
-            If cn.State = 1 Then
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             cn.Open()
@@ -485,7 +485,7 @@ Module Alpha
             temprs.Close()
             temprs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function

@@ -417,7 +417,7 @@ Module Circulars
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
 
@@ -635,7 +635,7 @@ Module Circulars
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Sub
 
@@ -651,9 +651,9 @@ Module Circulars
         Dim strSQL As String = "select * FROM Circular order by val(pid) desc,gid desc ,id desc"
 
         Try
-            ' 1 is adStateOpen. The connection is closed first so the Open below does not fail on
+            ' The connection is closed first so the Open below does not fail on
             ' a connection left open elsewhere.
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             'Open the Data
             cn.Open()
             With rsCirculars
@@ -764,7 +764,7 @@ Module Circulars
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
 
         End Try
@@ -782,7 +782,7 @@ Module Circulars
 
         Try
             ' Unlike CircularHistorytemp, this method writes the module-level strSQL.
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             'Open the Data
             strSQL = "select * FROM Circular where ID=" & CLng(idName)
 
@@ -870,7 +870,7 @@ Module Circulars
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
   

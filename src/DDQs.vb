@@ -291,7 +291,7 @@ Module DDQs
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
     End Function
@@ -582,7 +582,7 @@ Module DDQs
                 frmExplorer.WebBrowser.Navigate(filepath)
             End If
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -598,9 +598,9 @@ Module DDQs
         Dim rs As New ADODB.Recordset
         notecnt = 0
         Try
-            ' State 1 means the shared connection is open. It is closed first because Open on an
+            ' The shared connection is closed first if open, because Open on an
             ' open connection raises an error.
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             ' The query has no ORDER BY, so rulings appear in whatever order the database returns
@@ -754,7 +754,7 @@ Module DDQs
             rs.Close()
             rs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             ' The bare Throw keeps the original stack trace for the caller.
             Throw
         End Try
@@ -771,7 +771,7 @@ Module DDQs
         Try
             ' The shared connection is closed if it is already open, so the Open below does not
             ' fail.
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             ' CLng forces a numeric ID into the SQL. A non-numeric idName throws before the query
@@ -897,7 +897,7 @@ Module DDQs
             rs.Close()
             rs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function

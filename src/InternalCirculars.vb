@@ -450,7 +450,7 @@ Module InternalCirculars
             End If
 
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
 
@@ -581,7 +581,7 @@ Module InternalCirculars
             rs.Close()
             rs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
 
@@ -698,7 +698,7 @@ Module InternalCirculars
             rs.Close()
             rs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
 

@@ -206,7 +206,7 @@ Module List
         Catch ex As Exception
             Throw (ex)
         Finally
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
         End Try
@@ -339,7 +339,7 @@ Module List
             strSql = "select * FROM List order by val(pid),gid,id"
             ' A state of 1 means the connection is already open. Closing it first keeps the Open
             ' below from failing.
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             cn.Open()
@@ -400,7 +400,7 @@ Module List
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Function
     Public Sub PrintableListNavigation(ByVal idname As String)
@@ -439,7 +439,7 @@ Module List
         Dim rs As New ADODB.Recordset
         notecnt = 0
         Try
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             ' Val reads only leading digits, so "12abc" queries ID 12 and text with no digits
@@ -477,7 +477,7 @@ Module List
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Function
 

@@ -305,7 +305,7 @@ Module NForms
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
 
@@ -539,7 +539,7 @@ Module NForms
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
 
     End Sub
@@ -592,9 +592,9 @@ Module NForms
         strSQL = "select * FROM vForm where formtype='N' order by val(pid),gid,id"
 
         Try
-            ' 1 is adStateOpen. An open connection is closed first, because Open fails on a
+            ' An open connection is closed first, because Open fails on a
             ' connection that is already open.
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
 
@@ -603,11 +603,9 @@ Module NForms
 
             'Open Recordset.
             With rs
-                ' 3, 3 and 4 are adUseClient, adOpenStatic and adLockBatchOptimistic, the same
-                ' settings the other methods use by name.
-                .CursorLocation = 3
-                .CursorType = 3
-                .LockType = 4
+                .CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                .CursorType = ADODB.CursorTypeEnum.adOpenStatic
+                .LockType = ADODB.LockTypeEnum.adLockBatchOptimistic
                 .Open(strSQL, cn)
                 .ActiveConnection = Nothing
             End With
@@ -725,7 +723,7 @@ Module NForms
         Catch ex As Exception
 
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
 
     End Function
@@ -741,7 +739,7 @@ Module NForms
 
         Try
             ' The open connection is closed first so that Open below does not fail.
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
 
@@ -752,9 +750,9 @@ Module NForms
 
             'Open Recordset.
             With rs
-                .CursorLocation = 3
-                .CursorType = 3
-                .LockType = 4
+                .CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                .CursorType = ADODB.CursorTypeEnum.adOpenStatic
+                .LockType = ADODB.LockTypeEnum.adLockBatchOptimistic
                 .Open(strSQL, cn)
                 .ActiveConnection = Nothing
             End With
@@ -848,7 +846,7 @@ Module NForms
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
 
 

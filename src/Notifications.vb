@@ -488,7 +488,7 @@ Module Notifications
             list += " </html>"
             Return list
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         Finally
         End Try
@@ -779,7 +779,7 @@ Module Notifications
         Try
             ' A State of 1 means the connection is open. Closing it first makes sure the Open
             ' below does not fail on a connection that is already open.
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             cn.Open()
             rsData.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             rsData.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
@@ -933,7 +933,7 @@ Module Notifications
             rsData = Nothing
 
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         Finally
         End Try
@@ -949,7 +949,7 @@ Module Notifications
         ' notecnt is reset before any field of this record is passed to replaceNote.
         notecnt = 0
         Try
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             ' Val takes the leading number of idName. For example, "12abc" gives 12, and text with
             ' no leading digits gives 0.
             strSQL = "select * from Notifications where ID=" & Val(idName)
@@ -1080,7 +1080,7 @@ Module Notifications
             rsData.Close()
             rsData = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function

@@ -303,7 +303,7 @@ Module PForms
             makeHTMLVFormsPs = makeHTMLVFormsPs & " </html>"
             Return makeHTMLVFormsPs
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
     End Function
@@ -489,7 +489,7 @@ Module PForms
                 frmExplorer.WebBrowser.Navigate(tempFilePath)
             End If
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -506,9 +506,9 @@ Module PForms
         Dim strSQL As String
         Dim rsTemp As New ADODB.Recordset
         strSQL = "select * FROM vForm where formtype='P' order by val(pid),gid,id"
-        ' State 1 is adStateOpen. Closing first stops Open from failing on a connection that is
+        ' Closing first stops Open from failing on a connection that is
         ' already open.
-        If ((cn.State = 1)) Then cn.Close()
+        If ((cn.State = ADODB.ObjectStateEnum.adStateOpen)) Then cn.Close()
         cn.Open()
         rsTemp.CursorLocation = 3
         rsTemp.CursorType = 3 'adOpenStatic
@@ -632,7 +632,7 @@ Module PForms
         notecnt = 0
         Try
 
-            If ((cn.State = 1)) Then cn.Close()
+            If ((cn.State = ADODB.ObjectStateEnum.adStateOpen)) Then cn.Close()
             ' Val keeps leading digits and gives 0 when there are none, so "12abc" looks up ID 12
             ' and "abc" looks up ID 0. CLng makes the SQL text digits only.
             strSQL = "select * FROM vForm where ID=" & CLng(Val(idName))
@@ -709,7 +709,7 @@ Module PForms
             rsTemp.Close()
             rsTemp = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             ' A bare Throw rethrows with the original stack trace.
             Throw
         End Try

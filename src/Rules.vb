@@ -596,7 +596,7 @@ Module Rules
         Try
             ' A State of 1 means the connection is open. It is closed first so the Open below does
             ' not fail on a connection that is already open.
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             cn.Open()
             rstmp2.CursorLocation = CursorLocationEnum.adUseClient
             rstmp2.CursorType = CursorTypeEnum.adOpenStatic
@@ -724,7 +724,7 @@ Module Rules
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
     End Function
@@ -740,7 +740,7 @@ Module Rules
         rstmp2 = New Recordset
         notecnt = 0
         Try
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             ' CLng turns non-numeric text into an exception before the query is built, so only a
             ' number reaches the SQL.
             strSQL = "select * FROM Rules where ID=" & CLng(idName)
@@ -848,7 +848,7 @@ Module Rules
             rstmp2.Close()
             rstmp2 = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function

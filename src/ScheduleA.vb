@@ -298,7 +298,7 @@ Module ScheduleA
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Function
 
@@ -501,7 +501,7 @@ Module ScheduleA
                 frmExplorer.WebBrowser.Navigate(file)
             End If
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -625,7 +625,7 @@ Module ScheduleA
             Rs.Close()
             Rs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function
@@ -726,7 +726,7 @@ Module ScheduleA
             Rs.Close()
             Rs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function

@@ -538,7 +538,7 @@ Module ScheduleB
                 frmExplorer.WebBrowser.Navigate(HtmlFile)
             End If
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw ex
         End Try
     End Sub
@@ -591,9 +591,9 @@ Module ScheduleB
         strSQL = "select * from Schedule where individual=false and scheduleType='B' order by val(pid),gid,id"
 
         Try
-            ' State 1 is adStateOpen. ADO raises an error when Open is called on a connection that
+            ' ADO raises an error when Open is called on a connection that
             ' is already open, so it is closed first.
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             cn.Open()
             rs.CursorLocation = 3 'adUseClient
             rs.CursorType = 3 'adOpenStatic
@@ -713,7 +713,7 @@ Module ScheduleB
         Catch ex As Exception
             Throw ex
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
 
@@ -731,7 +731,7 @@ Module ScheduleB
         Dim sTemp, hist As String
 
         Try
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             strSQL = "select * from Schedule where ID=" & CLng(idName) & " and scheduleType='B'"
             cn.Open()
             rs.CursorLocation = 3 'adUseClient
@@ -832,7 +832,7 @@ Module ScheduleB
             rs = Nothing
 
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
         Return sTemp

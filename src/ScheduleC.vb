@@ -752,7 +752,7 @@ Module ScheduleC
             Throw
 
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
     End Function
@@ -887,7 +887,7 @@ Module ScheduleC
             Rs = Nothing
 
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function

@@ -722,7 +722,7 @@ Module ScheduleD
         Catch ex As Exception
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Function
 
@@ -851,7 +851,7 @@ Module ScheduleD
             rs.Close()
             rs = Nothing
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function

@@ -655,9 +655,9 @@ Module ScheduleE
         Try
 
 
-            ' 1 is adStateOpen. The connection is closed first because Open on an already open
+            ' The connection is closed first because Open on an already open
             ' connection raises an error.
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             cn.Open()
@@ -801,7 +801,7 @@ Module ScheduleE
 
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
 
@@ -828,7 +828,7 @@ Module ScheduleE
 
 
         Try
-            If cn.State = 1 Then
+            If cn.State = ObjectStateEnum.adStateOpen Then
                 cn.Close()
             End If
             ' CLng turns idName into a number first, so a non-numeric id throws before the
@@ -950,7 +950,7 @@ Module ScheduleE
 
             Throw
         Finally
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
         End Try
 

@@ -311,7 +311,7 @@ Module vForms
             makeHTMLVForms = strHTML
             Exit Function
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function
@@ -545,7 +545,7 @@ Module vForms
             End If
 
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
 
@@ -565,9 +565,9 @@ Module vForms
         SqlQuery = "select * FROM vForm where formtype='R' order by val(pid),gid,id"
         Try
 
-            ' 1 is adStateOpen. An already open connection is closed first, because Open on an
+            ' An already open connection is closed first, because Open on an
             ' open connection raises an error.
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
 
             cn.Open()
 
@@ -708,7 +708,7 @@ Module vForms
 
             Exit Function
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function
@@ -722,7 +722,7 @@ Module vForms
         Dim rs As New ADODB.Recordset()
         notecnt = 0
         Try
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             ' Val turns idName into a number: "12abc" becomes 12, and text with no leading digits
             ' becomes 0.
             strSQL = "select * FROM vForm where ID=" & Val(idName)
@@ -810,7 +810,7 @@ Module vForms
 
             Exit Function
         Catch ex As Exception
-            If cn.State = 1 Then cn.Close()
+            If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
     End Function
