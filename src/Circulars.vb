@@ -72,7 +72,7 @@ Module Circulars
     Function makeHTMLCirculars(ByVal pg As String, Optional ByVal fromSearch As Integer = 0) As String
         Dim rs As New ADODB.Recordset
         Dim i, k As Integer
-        Dim rcdCnHitList, j As Long
+        Dim numRecords, j As Long
         Dim AltColor As Integer
         Dim HTMLstring As String
         'Create HTML String
@@ -259,9 +259,9 @@ Module Circulars
                 ' position 41, so 45 - 41 + 1 = 5 rows. With glPageSize 0 there is a single page,
                 ' so this branch gives the full RecordCount.
                 If pg = rs.PageCount Then
-                    rcdCnHitList = rs.RecordCount - CInt(rs.AbsolutePosition) + 1
+                    numRecords = rs.RecordCount - rs.AbsolutePosition + 1
                 Else
-                    rcdCnHitList = glPageSize
+                    numRecords = glPageSize
                 End If
 
                 If Not (glPageSize = 0) Then
@@ -271,7 +271,7 @@ Module Circulars
                     ' size 20 with 5 rows reads 41 - 45. CDbl is needed because pg arrives as
                     ' text.
                     HTMLstring = HTMLstring & " | Page <font class=smallfont><b>" & pg & "</b></font> of <font class=smallfont><b>" & rs.PageCount & "</b></font> " & _
-                        "|Showing records <font class=smallfont><b> " & (CDbl(pg) - 1) * glPageSize + 1 & " - " & (CDbl(pg) - 1) * glPageSize + rcdCnHitList & "</b></font> of <font class=smallfont><b>" & rs.RecordCount & "  </b></font>|<br>"
+                        "|Showing records <font class=smallfont><b> " & (CDbl(pg) - 1) * glPageSize + 1 & " - " & (CDbl(pg) - 1) * glPageSize + numRecords & "</b></font> of <font class=smallfont><b>" & rs.RecordCount & "  </b></font>|<br>"
                     If Not (glPageSize = 0) Then
                         If pg > 1 Then
                             ' Page links reuse fileName, so they lead back to the list type being
@@ -327,9 +327,9 @@ Module Circulars
 
                 ' Rows alternate between the altLight and altDark classes, starting with altLight.
                 AltColor = 0
-                ' Writes exactly rcdCnHitList rows from the AbsolutePage position, so MoveNext
+                ' Writes exactly numRecords rows from the AbsolutePage position, so MoveNext
                 ' never runs past the page.
-                For j = 0 To rcdCnHitList - 1
+                For j = 0 To numRecords - 1
                     If AltColor = 0 Then
                         HTMLstring = HTMLstring & " <tr class=altLight>"
                         AltColor = 1

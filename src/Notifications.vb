@@ -328,7 +328,7 @@ Module Notifications
                     ' counts the records that remain. For example, 23 records with a page size of
                     ' 10 on page 3 give AbsolutePosition 21 and numRecords = 23 - 21 + 1 = 3. When
                     ' glPageSize is 0 there is one page, and numRecords comes out as RecordCount.
-                    numRecords = CInt(rsList.RecordCount - CInt(rsList.AbsolutePosition) + 1)
+                    numRecords = rsList.RecordCount - rsList.AbsolutePosition + 1
                 Else
                     numRecords = glPageSize
                 End If
