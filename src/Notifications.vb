@@ -62,7 +62,6 @@ Module Notifications
             objHtmlFile.Open()
             objHtmlFile.Write(Data)
             Html2Text = objHtmlFile.body.innerText
-            Html2Text = objHtmlFile.body.innerText
         Catch ex As Exception
             Throw
         End Try

@@ -728,7 +728,7 @@ Module ScheduleB
         ' notecnt is reset once for the whole entry.
         notecnt = 0
         Dim rs As New Recordset
-        Dim sTemp, hist As String
+        Dim hist As String
 
         Try
             If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
@@ -826,7 +826,6 @@ Module ScheduleB
             hist &= " <td>&nbsp;</td>"
             hist &= " </tr>"
 
-            sTemp = hist
 
             rs.Close()
             rs = Nothing
@@ -835,7 +834,7 @@ Module ScheduleB
             If cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
             Throw
         End Try
-        Return sTemp
+        Return hist
     End Function
 
 End Module

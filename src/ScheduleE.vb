@@ -642,7 +642,6 @@ Module ScheduleE
     Public Function ScheduleEHistoryTemp() As String
 
         Dim n As Integer
-        Dim returnValue As String
         Dim strHtml As String = ""
         Dim rsTempList As Recordset = New Recordset
         Dim strSQL As String
@@ -792,8 +791,6 @@ Module ScheduleE
             strHtml = strHtml & "</html>"
 
 
-            returnValue = strHtml
-
             rsTempList.Close()
             rsTempList = Nothing
 
@@ -805,7 +802,7 @@ Module ScheduleE
 
         End Try
 
-        Return returnValue
+        Return strHtml
 
     End Function
 
@@ -816,7 +813,6 @@ Module ScheduleE
     Public Function ScheduleEHistory(ByVal idName As String) As String
 
         Dim n As Integer
-        Dim returnValue As String
         Dim strHtml As String = ""
         Dim rsTempList As Recordset = New Recordset
 
@@ -940,8 +936,6 @@ Module ScheduleE
             strHtml = strHtml & " <td >&nbsp;</td>"
             strHtml = strHtml & " </tr>"
 
-            returnValue = strHtml
-
             rsTempList.Close()
             rsTempList = Nothing
 
@@ -954,7 +948,7 @@ Module ScheduleE
 
         End Try
 
-        Return returnValue
+        Return strHtml
 
     End Function
 

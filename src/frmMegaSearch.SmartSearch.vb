@@ -23,8 +23,6 @@ Partial Public Class frmMegaSearch
                 If Len(Trim(strQ)) = 0 Then
                     Exit Sub
                 End If
-                Dim strAr As String = Replace(strQ, "'", "''")
-                Dim strWord() = Split(strAr, " ")
                 strSearch = ""
                 Dim keyWObj As Object = strQ
                 Dim cnt As Long = 0
