@@ -150,11 +150,9 @@ Module List
             Dim tempst As Integer
             tempst = 0
             Dim j As Long
-            Dim tempsize As Long
-            tempsize = fsize - 1
             ' Writes exactly fsize rows starting at the page's first record, alternating the light
             ' and dark row classes. The Sr. No column restarts at 1 on every page.
-            For j = 0 To tempsize
+            For j = 0 To fsize - 1
                 If tempst = 0 Then
                     strHTML = strHTML & " <tr class=altLight>"
                     tempst = 1

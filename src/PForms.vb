@@ -501,7 +501,6 @@ Module PForms
     Public Function VFormsPHistoryTemp() As String
         Dim i As Long
         Dim strHTML As String
-        Dim VFormsPHistory_Temp As String
         ' This local strSQL hides the module-level strSQL shared by the other methods.
         Dim strSQL As String
         Dim rsTemp As New ADODB.Recordset
@@ -614,10 +613,9 @@ Module PForms
         strHTML = strHTML & " </table>"
         strHTML = strHTML & "</body>"
         strHTML = strHTML & "</html>"
-        VFormsPHistory_Temp = strHTML
         rsTemp.Close()
         rsTemp = Nothing
-        Return VFormsPHistory_Temp
+        Return strHTML
     End Function
 
     ''' <summary>

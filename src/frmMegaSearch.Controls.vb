@@ -12,7 +12,6 @@ Partial Public Class frmMegaSearch
     ''' it only ever holds the current category's fields.
     ''' </summary>
     Private Sub SearchField_FillCombo()
-        Dim counter As Integer
         Dim ctr As Integer
         Dim CboID As String
 
@@ -117,10 +116,9 @@ Partial Public Class frmMegaSearch
                     obj.CAdd("Description", "Description", CCollection.FDataType.DtString)
             End Select
 
-            counter = 1
             ' The loop runs from 1 through Count, so mcDesc is read as a 1-based list; the field
             ' combo keeps the CAdd order.
-            For ctr = counter To obj.mcDesc.Count
+            For ctr = 1 To obj.mcDesc.Count
                 SearchField.Items.Add(obj.mcDesc.Item(ctr))
             Next
         End If
