@@ -530,7 +530,7 @@ Module Circulars
                 strCircular = strCircular & " </tr>"
             End If
 
-            If Len(Trim(Convert.ToString(rsCirculars.Fields("Reference").Value))) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Reference").Value & "")) <> 0 Then
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strCircular = strCircular & " <td width='2%' valign='top'><b>:</b></td>"
@@ -544,7 +544,7 @@ Module Circulars
                 ' Description, MoreDescription, MoreDescription1, MoreDescription2.
                 strCircular = strCircular + "<br>" & rsCirculars.Fields("Description").Value & rsCirculars.Fields("MoreDescription").Value & rsCirculars.Fields("MoreDescription1").Value & rsCirculars.Fields("MoreDescription2").Value
             End If
-            If Len(Trim(Convert.ToString(rsCirculars.Fields("Comments").Value))) <> 0 Then
+            If Len(Trim(rsCirculars.Fields("Comments").Value & "")) <> 0 Then
                 strCircular = strCircular & "<table width='100%' border='0' cellspacing='0' class=midtable>"
                 strCircular = strCircular & " <tr>"
                 strCircular = strCircular & " <td width='25%' class=left valign='top'><b>Comments</b></td>"

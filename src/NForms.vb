@@ -386,7 +386,7 @@ Module NForms
                 s &= " </tr>"
             End If
 
-            If Not IsDBNull(rs.Fields.Item("Heading").Value) AndAlso Len(Trim(rs.Fields.Item("Heading").Value)) Then
+            If Len(Trim(rs.Fields.Item("Heading").Value & "")) Then
                 s &= " <tr >"
                 s &= " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 s &= " <td width='2%' valign='top'><b>:</b></td>"

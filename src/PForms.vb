@@ -368,35 +368,35 @@ Module PForms
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("Heading").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsV.Fields("LinkedRule").Value) AndAlso Len(Trim(rsV.Fields("LinkedRule").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("LinkedRule").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("LinkedRule").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsV.Fields("LinkedAct").Value) AndAlso Len(Trim(rsV.Fields("LinkedAct").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("LinkedAct").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("LinkedAct").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsV.Fields("BriefFacts").Value) AndAlso Len(Trim(rsV.Fields("BriefFacts").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("BriefFacts").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("BriefFacts").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsV.Fields("References").Value) AndAlso Len(Trim(rsV.Fields("References").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("References").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsV.Fields("References").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsV.Fields("Comments").Value) AndAlso Len(Trim(rsV.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsV.Fields("Comments").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -644,56 +644,56 @@ Module PForms
             strHTML = strHTML & " <tr>"
             strHTML = strHTML & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
             strHTML = strHTML & " </tr>"
-            If Not IsDBNull(rsTemp.Fields("FormName").Value) AndAlso Len(Trim(rsTemp.Fields("FormName").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("FormName").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("FormName").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsTemp.Fields("Heading").Value) AndAlso Len(Trim(rsTemp.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Heading").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr >"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Heading").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsTemp.Fields("LinkedRule").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedRule").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("LinkedRule").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedRule").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsTemp.Fields("LinkedAct").Value) AndAlso Len(Trim(rsTemp.Fields("LinkedAct").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("LinkedAct").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("LinkedAct").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsTemp.Fields("BriefFacts").Value) AndAlso Len(Trim(rsTemp.Fields("BriefFacts").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("BriefFacts").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("BriefFacts").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsTemp.Fields("References").Value) AndAlso Len(Trim(rsTemp.Fields("References").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("References").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("References").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsTemp.Fields("Comments").Value) AndAlso Len(Trim(rsTemp.Fields("Comments").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Comments").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rsTemp.Fields("Comments").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rsTemp.Fields("Popup").Value) AndAlso Len(Trim(rsTemp.Fields("Popup").Value)) <> 0 Then
+            If Len(Trim(rsTemp.Fields("Popup").Value & "")) <> 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"

@@ -353,7 +353,7 @@ Module Rules
                 strAttach = strAttach & " <td width='73%' valign='top'>" & UCase(rstmp2.Fields("Chapter").Value) & "</td>"
                 strAttach = strAttach & " </tr>"
             End If
-            If Not IsDBNull(rstmp2.Fields("Heading").Value) AndAlso Len(Trim(rstmp2.Fields("Heading").Value)) <> 0 Then
+            If Len(Trim(rstmp2.Fields("Heading").Value & "")) <> 0 Then
                 strAttach = strAttach & " <tr class=highlight>"
                 strAttach = strAttach & " <td width='25%' class=left valign='top'><b>Heading</b></td>"
                 strAttach = strAttach & " <td width='2%' valign='top'><b>:</b></td>"

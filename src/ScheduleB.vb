@@ -390,7 +390,7 @@ Module ScheduleB
                 HtmlDESC &= " <td width='73%' valign='top'>" & rs1.Fields("Heading").Value & "</td>"
                 HtmlDESC &= " </tr>"
             End If
-            If Len(Trim(rs1.Fields("Description").Value.ToString)) <> 0 Then
+            If Len(Trim(rs1.Fields("Description").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"
@@ -430,7 +430,7 @@ Module ScheduleB
                 HtmlDESC &= " </tr>"
             End If
 
-            If Len(Trim(rs1.Fields("Comments").Value.ToString)) <> 0 Then
+            If Len(Trim(rs1.Fields("Comments").Value & "")) <> 0 Then
                 HtmlDESC &= " <tr>"
                 HtmlDESC &= " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 HtmlDESC &= " <td width='2%' valign='top'><b>:</b></td>"

@@ -741,36 +741,36 @@ Module vForms
             strHTML = strHTML & " <tr>"
             strHTML = strHTML & " <td colspan=3><b><u>Rule Forms</u> </b></td>"
             strHTML = strHTML & " </tr>"
-            ' As in vFormsHistoryTemp, IsDBNull is tested before Trim, so Null and blank fields are skipped.
-            If Not IsDBNull(rs.Fields("FormName").Value) AndAlso Not Len(Trim(rs.Fields("FormName").Value)) = 0 Then
+            ' Null and blank fields alike are skipped.
+            If Not Len(Trim(rs.Fields("FormName").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Form Name</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("FormName").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rs.Fields("Heading").Value) AndAlso Not Len(Trim(rs.Fields("Heading").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("Heading").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr >"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Description</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("Heading").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rs.Fields("LinkedRule").Value) AndAlso Not Len(Trim(rs.Fields("LinkedRule").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("LinkedRule").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Rule</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("LinkedRule").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rs.Fields("LinkedAct").Value) AndAlso Not Len(Trim(rs.Fields("LinkedAct").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("LinkedAct").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Related Act</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
                 strHTML = strHTML & " <td width='73%' valign='top'>" & rs.Fields("LinkedAct").Value & "</td>"
                 strHTML = strHTML & " </tr>"
             End If
-            If Not IsDBNull(rs.Fields("BriefFacts").Value) AndAlso Not Len(Trim(rs.Fields("BriefFacts").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("BriefFacts").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Brief Facts</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -778,7 +778,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not IsDBNull(rs.Fields("References").Value) AndAlso Not Len(Trim(rs.Fields("References").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("References").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>References</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -786,7 +786,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not IsDBNull(rs.Fields("Comments").Value) AndAlso Not Len(Trim(rs.Fields("Comments").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("Comments").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Comments</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
@@ -794,7 +794,7 @@ Module vForms
                 strHTML = strHTML & " </tr>"
             End If
 
-            If Not IsDBNull(rs.Fields("Popup").Value) AndAlso Not Len(Trim(rs.Fields("Popup").Value)) = 0 Then
+            If Not Len(Trim(rs.Fields("Popup").Value & "")) = 0 Then
                 strHTML = strHTML & " <tr>"
                 strHTML = strHTML & " <td width='25%' class=left valign='top'><b>Note</b></td>"
                 strHTML = strHTML & " <td width='2%' valign='top'><b>:</b></td>"
