@@ -278,9 +278,16 @@ Public Class frmEntireView
         ' A copy is made only when the dialog is answered OK, a page has been chosen and the dialog
         ' holds a file name. Save copies the HTML file on disk, not the page as rendered or zoomed.
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK And currentFile <> "" And SaveFileDialog1.FileName <> "" Then
-            FileCopy(currentFile, SaveFileDialog1.FileName)
-            ' Later saves copy from this saved file, not from the html folder.
-            currentFile = SaveFileDialog1.FileName
+            Try
+                ' Saving again onto the file already shown has nothing to copy.
+                If String.Compare(System.IO.Path.GetFullPath(currentFile), System.IO.Path.GetFullPath(SaveFileDialog1.FileName), True) <> 0 Then
+                    FileCopy(currentFile, SaveFileDialog1.FileName)
+                End If
+                ' Later saves copy from this saved file, not from the html folder.
+                currentFile = SaveFileDialog1.FileName
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
         End If
     End Sub
 

@@ -37,10 +37,14 @@ Public Class frmHTMLPreview
         If SaveFileDialog1.FileName <> "" Then
             ' This copies whatever page is currently shown, the generated temp page after load,
             ' and then treats the new copy as the current page for later saves.
-            If String.Compare(System.IO.Path.GetFullPath(currentFile), System.IO.Path.GetFullPath(SaveFileDialog1.FileName), True) <> 0 Then
-                FileCopy(currentFile, SaveFileDialog1.FileName)
-            End If
-            currentFile = SaveFileDialog1.FileName
+            Try
+                If String.Compare(System.IO.Path.GetFullPath(currentFile), System.IO.Path.GetFullPath(SaveFileDialog1.FileName), True) <> 0 Then
+                    FileCopy(currentFile, SaveFileDialog1.FileName)
+                End If
+                currentFile = SaveFileDialog1.FileName
+            Catch ex As Exception
+                MsgBox("Error:" & ex.Message)
+            End Try
         End If
     End Sub
 

@@ -110,6 +110,8 @@ Public Class PageWindowTests
         Try
             view.btnSchB.PerformClick()
             SavingAs(saved, Sub() view.toolsave.PerformClick())
+            view.SaveFileDialog1.OverwritePrompt = False ' as if answered Yes
+            SavingAs(saved, Sub() view.toolsave.PerformClick()) ' onto the page it saved
             Dim earlier As String = File.ReadAllText(saved)
             view.btnSchC.PerformClick()
             Answering(DialogResult.Cancel, Sub() view.toolsave.PerformClick())
