@@ -445,7 +445,8 @@ Public Class frmEntireView
         ' Maximum is set before Value so the new CurrentProgress is not checked against the old
         ' Maximum.
         frmMainMDI.ProgressBar1.Maximum = e.MaximumProgress
-        frmMainMDI.ProgressBar1.Value = e.CurrentProgress
+        ' The browser reports -1 once the download is complete: the bar is then full.
+        frmMainMDI.ProgressBar1.Value = If(e.CurrentProgress < 0, e.MaximumProgress, Math.Min(e.CurrentProgress, e.MaximumProgress))
     End Sub
 
     Private Sub WebBrowser_StatusTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser.StatusTextChanged

@@ -3,7 +3,8 @@
 ' file, shows its text plainly (tags left out, entities decoded) and lists the page's links as
 ' buttons below it; a click follows a link as a browser would. Navigations complete after Navigate
 ' returns (posted to the message loop; the latest wins) and raise Navigating (cancellable),
-' Navigated, ProgressChanged, StatusTextChanged and DocumentCompleted with the page's file:/// URL.
+' Navigated, ProgressChanged (-1 once complete, as the control reports), StatusTextChanged and
+' DocumentCompleted with the page's file:/// URL.
 ' Only the members the program uses are here.
 Imports System.Drawing.Printing
 Imports System.IO
@@ -101,7 +102,7 @@ Namespace Global.System.Windows.Forms
                 place = travel.Count - 1
             End If
             RaiseEvent Navigated(Me, New WebBrowserNavigatedEventArgs(target))
-            RaiseEvent ProgressChanged(Me, New WebBrowserProgressChangedEventArgs(100, 100))
+            RaiseEvent ProgressChanged(Me, New WebBrowserProgressChangedEventArgs(-1, 100))
             SetStatus("Done")
             RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(target))
         End Sub

@@ -87,6 +87,7 @@ Public Class PageWindowTests
             view.btnSchA.PerformClick()
             Pump()
             Assert.EndsWith("/html/PrintScheduleA.html", view.WebBrowser.Url.AbsoluteUri)
+            Assert.Equal(main.ProgressBar1.Maximum, main.ProgressBar1.Value) ' the browser reports -1 once complete
             Dim written As String = File.ReadAllText(Path.Combine(Folder, "html", "PrintScheduleA.html"))
             Dim rows As DataTable = Query("select Heading from Schedule where individual=false and scheduleType='A'")
             Assert.NotEmpty(rows.Rows)

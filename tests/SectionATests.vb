@@ -44,6 +44,7 @@ Public Class SectionATests
         Pump()
         GoTo_(page, 0)
         Assert.EndsWith("/html/2Schedule-A.html", page.WebBrowser.Url.AbsoluteUri)
+        Assert.Equal(main.ProgressBar1.Maximum, main.ProgressBar1.Value) ' the browser reports -1 once complete
         Assert.Contains("Other Details", Shown(page))
         Follow(page, Links(page).Select(Function(b) b.Text).Single(Function(t) Not t.StartsWith("Show ")))
         Assert.EndsWith("/html/1Schedule-A.html", page.WebBrowser.Url.AbsoluteUri)
